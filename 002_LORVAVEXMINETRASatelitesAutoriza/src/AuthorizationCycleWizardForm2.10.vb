@@ -1,0 +1,393 @@
+Imports DevExpress.Utils
+Imports DevExpress.XtraBars
+Imports DevExpress.XtraEditors
+Imports DevExpress.XtraEditors.Controls
+Imports DevExpress.XtraGrid.Columns
+Imports DevExpress.XtraGrid.Views.Grid
+Imports DevExpress.XtraLayout
+Imports DevExpress.XtraTreeList.Columns
+Imports LORVAVEX.MINETRA.CoreFoundation.ABCP
+Imports LORVAVEX.MINETRA.CoreFoundation.ABCP.BusinessLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.ABCP.EntityObjects
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.InternalBooks
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.InternalBooks
+Imports LORVAVEX.MINETRA.Satelites.AutorizaNET.Core.BusinessLayer
+Imports LORVAVEX.MINETRA.Satelites.AutorizaNET.Core.EntityObjects
+Imports LORVAVEX.MINETRA.Windows.Presentation
+Imports LORVAVEX.MINETRA.WinForms
+
+Partial Class AuthorizationCycleWizardForm2
+    Inherits eBookGeneralRibbonForm
+
+#Region "Métodos"
+    ''' <summary>
+    ''' Fills the header controls from CicloInfo. Tags hold keys and Text holds what is shown. On
+    ''' error the message is shown and the remaining controls keep their previous values.
+    ''' </summary>
+    Private Sub LoadCiclo()
+        Try
+            With CicloInfo
+                TextEditClaveCiclo.Text = .Clave
+                MemoEditDescripcion.Text = .Descripcion
+                TextEditNombreCiclo.Text = .Nombre
+                ButtonEditBook.Tag = .BookId
+                ButtonEditBook.Text = .DocumentoDigital
+                CheckEditFiltrarBook.Checked = .UsarFiltro
+                If .UsarFiltro Then
+                    If .IdFiltro > 0 Then
+                        Dim DTFilter As DataTable = EstacionBAL.GetFilterSimpleHelpTable(.BookId)
+                        ' IdFiltro goes unquoted into the Select expression, so NUM_DOC is
+                        ' compared as a number, e.g. "NUM_DOC=12".
+                        Dim drFiltro As DataRow() = DTFilter.Select(String.Format("NUM_DOC={0}", .IdFiltro))
+                        ' When no filter row matches, the filter editor is left as it was.
+                        If drFiltro.Length > 0 Then
+                            ButtonEditFiltro.Tag = drFiltro(0)("NUM_DOC")
+                            ButtonEditFiltro.Text = drFiltro(0)("FilterDescrip")
+                        End If
+                    End If
+                End If
+                ' The supervisor lookup runs only when a supervisor is set. The Tag stores the
+                ' initials and the Text stores the name.
+                If Not String.IsNullOrEmpty(.Supervisor) Then
+                    Dim BLUsuario As New CLS_User
+                    Dim UsuarioInfo As New CLS_UserInfo
+                    UsuarioInfo = BLUsuario.GetUser(.Supervisor)
+                    ButtonEditSupervisor.Tag = UsuarioInfo.Initials
+                    ButtonEditSupervisor.Text = UsuarioInfo.Name
+                End If
+                TextEditMinutos.EditValue = .ActualizarCada
+            End With
+        Catch ex As Exception
+            MessageBox.Show(String.Format("LoadCiclo: {0}", ex.Message), "Error", MessageBoxButtons.OK)
+        End Try
+    End Sub
+    ''' <summary>
+    ''' Order matters here. Stations must be loaded before rules and signer groups, and signer
+    ''' groups before signers and process buttons, because each query takes the previous list as
+    ''' input.
+    ''' </summary>
+    Private Sub LoadDataCycle()
+        Try
+            'Cargar la lista de campos libres del libro de esta ensamble
+            ListFieldsBookInfo = FieldBookBAL.GetListEntityObject(CicloInfo.Clave)
+            ' An empty result becomes an empty list so later code can enumerate it without a null
+            ' check.
+            If ListFieldsBookInfo Is Nothing Then ListFieldsBookInfo = New List(Of CLS_iCIcloFieldsBookDD_Info)
+            ' When no station cycle key has been set yet, the key typed in the form is used.
+            If String.IsNullOrEmpty(CicloEstacion) Then CicloEstacion = TextEditClaveCiclo.EditValue
+            'Carga el grid de etapas
+            ListEstacionesInfo = EstacionBAL.GetStationsList(CicloEstacion)
+            ListEstacionesInfo.OrderBy(Function(x) x.OrdenEstacion)
+            GridControlEstaciones.DataSource = ListEstacionesInfo
+            GridControlEstaciones.RefreshDataSource()
+            ' Rules are loaded only when the cycle has at least one station. Otherwise
+            ' ListReglasInfo keeps whatever it held before.
+            If ListEstacionesInfo IsNot Nothing AndAlso ListEstacionesInfo.Count > 0 Then
+                'Carga de la lista de reglas para cada estacion
+                ListReglasInfo = ReglaBAL.ListRulesStation(ListEstacionesInfo)
+            End If
+            'Cargar la lista de procesos del libro de esta ensamble
+            ListProcesosEstacionesInfo = ProcesosEstacionBAL.GetListProcessObject(CicloInfo.Clave)
+            'Cargar la lista de procesos del ciclo
+            ListaProcesosCicloInfo = ProcesosCicloBAL.GetListProcessObject2(CicloInfo.Clave)
+            'Carga el grid de procesos
+            ListaProcesosCicloInfo.OrderBy(Function(x) x.Id)
+            GridControlProcesos.DataSource = ListaProcesosCicloInfo
+            If ListEstacionesInfo IsNot Nothing AndAlso ListEstacionesInfo.Count > 0 Then
+                ' The signer group list is recreated on every call and filled with one query per
+                ' station of the cycle.
+                ListGruposFirmantesInfo = New List(Of CLS_iCicloConfigGruposFirmantesInfo)
+                'Cargar lista de grupos de firmas
+                For Each estacionInfo In ListEstacionesInfo
+                    Dim lstgrupos As List(Of CLS_iCicloConfigGruposFirmantesInfo) =
+                            GruposFirmantesBAL.ListGroupsSignatories(estacionInfo.Clave, CicloEstacion)
+                    If lstgrupos IsNot Nothing AndAlso lstgrupos.Count > 0 Then
+                        ListGruposFirmantesInfo.AddRange(lstgrupos)
+                    End If
+                Next
+                If ListGruposFirmantesInfo IsNot Nothing AndAlso ListGruposFirmantesInfo.Count > 0 Then
+                    'Cargar la lista de los usuarios firmantes
+                    Dim lstUsuariosFirmantes As List(Of CLS_iCicloConfigUsuariosFirmantesInfo) =
+                        UsuariosFirmantesBAL.SigningUsersList(ListGruposFirmantesInfo)
+                    If lstUsuariosFirmantes IsNot Nothing AndAlso lstUsuariosFirmantes.Count > 0 Then
+                        ' Signers and process buttons are appended to lists that must already
+                        ' exist, not rebuilt. Calling this again adds the same entries a second
+                        ' time.
+                        ListUsuariosFirmantesInfo.AddRange(lstUsuariosFirmantes)
+                    End If
+                    'Cargar la lista de los botones de procesos
+                    Dim lstBotonesProcesos As List(Of CLS_iCicloGrupoProcesoInfo) =
+                    BotonesProcesoBAL.GroupProcessesList(ListGruposFirmantesInfo)
+                    If lstBotonesProcesos IsNot Nothing AndAlso lstBotonesProcesos.Count > 0 Then
+                        ListBotonesProcesoInfo.AddRange(lstBotonesProcesos)
+                    End If
+                End If
+            End If
+        Catch ex As Exception
+            MessageBox.Show(String.Format("LoadDataCycle: {0}", ex.Message), "Error", MessageBoxButtons.OK)
+        End Try
+    End Sub
+    ''' <summary>
+    ''' Shows only the rules of the current ClaveEstacion. A station with no rules gives an empty
+    ''' list, and the grid shows an empty "Encabezado" table.
+    ''' </summary>
+    Private Sub LoadGridControlReglas()
+        Try
+            Dim lstReglas As New List(Of CLS_iCicloReglasInfo)
+            lstReglas = ListReglasInfo.FindAll(Function(x) x.ClaveEstacion = ClaveEstacion)
+            lstReglas.OrderBy(Function(x) x.ClaveCiclo And x.ClaveEstacion And x.Id)
+            Dim dsReglas As DataSet = ReglaBAL.ConvertDatasetRegla(lstReglas)
+            GridViewReglas.ViewCaption = String.Format("Estacion: {0}", ClaveEstacion)
+            GridControlReglas.DataSource = dsReglas.Tables("Encabezado")
+            GridViewReglas.ExpandAllGroups()
+        Catch ex As Exception
+            MessageBox.Show(String.Format("LoadGridControlReglas: {0}", ex.Message), "Error", MessageBoxButtons.OK)
+        End Try
+    End Sub
+
+#End Region
+
+#Region "Procedimiento de pestaña Panel Procesos"
+
+#Region "Metodos"
+    ''' <summary>
+    ''' The edit panel and New/Modify/Delete are mutually exclusive, so only one station process is
+    ''' edited at a time.
+    ''' </summary>
+    Private Sub ViewNewAndModifyProcess2()
+        LayoutControlItemProcbyEstacion.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
+        SimpleButtonNuePxE.Enabled = False
+        SimpleButtonModPxE.Enabled = False
+        SimpleButtonEliPxE.Enabled = False
+        SimpleButtonConPxE.Enabled = True
+        SimpleButtonCanPxE.Enabled = True
+        SimpleButtonCanPxE.Visible = True
+        SimpleButtonConPxE.Visible = True
+    End Sub
+    ''' <summary>
+    ''' Only the key, name, checks and button texts are cleared. Parameter boxes and the Tag values
+    ''' keep their contents until overwritten.
+    ''' </summary>
+    Private Sub HideNewAndModifyProcess2()
+        LayoutControlItemProcbyEstacion.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
+        SimpleButtonNuePxE.Enabled = True
+        SimpleButtonModPxE.Enabled = True
+        SimpleButtonEliPxE.Enabled = True
+        SimpleButtonConPxE.Enabled = False
+        SimpleButtonCanPxE.Enabled = False
+        SimpleButtonCanPxE.Visible = False
+        SimpleButtonConPxE.Visible = False
+        TextEditcveProcesoE.Text = ""
+        TextEditNombreProcesoE.Text = ""
+        CheckEditAutorizarE.Checked = False
+        ButtonEditProcesoAutorizarE.Text = ""
+        CheckEditRechazarE.Checked = False
+        ButtonEditProcesoRechazarE.Text = ""
+    End Sub
+    ''' <summary>
+    ''' Fills the station process editor. Process names come from the help table, looked up by the
+    ''' stored process Id.
+    ''' </summary>
+    Private Sub LoadCycleProcess2(NuevoProcesoInfo As CLS_iCicloProcesosEstacionesInfo)
+        Try
+            Dim procesoBAL As New CLS_CicloDeFirmasBAL
+            Dim dtProceso As DataTable = procesoBAL.GetProcessHelpTable
+            Dim drProceso As DataRow()
+            With NuevoProcesoEstacionInfo
+                TextEditcveProcesoE.EditValue = .ClaveProceso
+                TextEditNombreProcesoE.EditValue = .Nombre
+                CheckEditAutorizarE.Checked = .Autorizar
+                If .Autorizar Then
+                    ' Id goes unquoted into the filter, e.g. "Id=5". When no row matches, the
+                    ' editor keeps its earlier text and Tag.
+                    drProceso = dtProceso.Select(String.Format("Id={0}", .ProcesoAutorizar))
+                    If drProceso IsNot Nothing AndAlso drProceso.Length > 0 Then
+                        ButtonEditProcesoAutorizarE.Tag = drProceso(0)("Id")
+                        ButtonEditProcesoAutorizarE.EditValue = drProceso(0)("Nombre")
+                    End If
+                    TextEditParametrosAutorizarE.EditValue = .ParametrosAutorizar
+                End If
+                CheckEditRechazarE.Checked = .Rechazar
+                If .Rechazar Then
+                    drProceso = dtProceso.Select(String.Format("Id={0}", .ProcesoRechazar))
+                    If drProceso IsNot Nothing AndAlso drProceso.Length > 0 Then
+                        ButtonEditProcesoRechazarE.Tag = drProceso(0)("Id")
+                        ButtonEditProcesoRechazarE.EditValue = drProceso(0)("Nombre")
+                    End If
+                    TextEditParametrosRechazarE.EditValue = .ParametrosRechazado
+                End If
+                ' TipoProceso is used directly as the combo index, so stored values must follow
+                ' the order of the combo items. It is saved back the same way in
+                ' EndBindingCycleProcessE.
+                ComboBoxEditTipoE.SelectedIndex = .TipoProceso
+
+            End With
+        Catch ex As Exception
+            MessageBox.Show(String.Format("LoadCycleProcess2: {0}", ex.Message), "Error", MessageBoxButtons.OK)
+        End Try
+
+    End Sub
+    ''' <summary>
+    ''' With isClick the first node is selected, which needs at least one node in the tree. The
+    ''' station key is always read from the focused node's "Clave" column.
+    ''' </summary>
+    Private Sub SelectEstacion2(Optional isClick As Boolean = False)
+        If TreeListEscacionesProc IsNot Nothing And isClick Then
+            TreeListEscacionesProc.Nodes(0).Selected = True
+        End If
+        ClaveEstacionE = TreeListEscacionesProc.FocusedNode.GetDisplayText("Clave")
+        ' The process grid and SeleccionE are updated only when rules are loaded. With no rules
+        ' the grid keeps the previous station's processes.
+        If ListReglasInfo IsNot Nothing AndAlso ListReglasInfo.Count > 0 Then
+            Dim lstProcesos As New List(Of CLS_iCicloProcesosEstacionesInfo)
+            lstProcesos = ListProcesosEstacionesInfo.FindAll(Function(x) x.ClaveEstacion = ClaveEstacionE)
+            Dim dsProcesos As DataSet = ProcesosEstacionBAL.ConvertDatasetStationProcess(lstProcesos)
+            GridViewProcessE.ViewCaption = String.Format("Estacion: {0}", ClaveEstacionE)
+            GridControlProcessE.DataSource = dsProcesos.Tables("Encabezado")
+            GridViewProcessE.ExpandAllGroups()
+            SeleccionE = True
+        End If
+    End Sub
+    ''' <summary>
+    ''' Every failed check shows its own message instead of stopping at the first one, so focus ends
+    ''' on the last field that failed. The result is True only when all checks pass.
+    ''' </summary>
+    Private Function ValidateProcessE() As Boolean
+        Try
+            Dim ProcesoBAL As New CLS_ProgramParametersBAL
+            Dim ListParametros As List(Of CLS_ProgramParametersInfo)
+            Dim isValid As Boolean = True
+            If String.IsNullOrEmpty(TextEditcveProcesoE.EditValue) Then
+                MessageBox.Show("El campo clave proceso es obligatorio.", "Validar", MessageBoxButtons.OK)
+                TextEditcveProcesoE.Focus()
+                isValid = False
+            End If
+            If String.IsNullOrEmpty(TextEditNombreProcesoE.EditValue) Then
+                MessageBox.Show("El campo nombre proceso es obligatorio.", "Validar", MessageBoxButtons.OK)
+                TextEditNombreProcesoE.Focus()
+                isValid = False
+            End If
+
+            If CheckEditAutorizarE.Checked Then
+                If String.IsNullOrEmpty(ButtonEditProcesoAutorizarE.EditValue) Then
+                    MessageBox.Show("No se ha seleccionado un proceso de autorizacion.", "Validar", MessageBoxButtons.OK)
+                    ButtonEditProcesoAutorizarE.Focus()
+                    isValid = False
+                Else
+                    ' Parameters are required only when the chosen process has entries in its
+                    ' program parameters. The lookup uses the process Id kept in the editor's Tag,
+                    ' not the displayed name.
+                    ListParametros = ProcesoBAL.GetEntityObjectsList(ButtonEditProcesoAutorizarE.Tag)
+                    If ListParametros IsNot Nothing AndAlso ListParametros.Count > 0 Then
+                        If String.IsNullOrEmpty(TextEditParametrosAutorizarE.EditValue) Then
+                            MessageBox.Show("No se ha capturado los parametros del proceso de autorizacion.", "Validar", MessageBoxButtons.OK)
+                            TextEditParametrosAutorizarE.Focus()
+                            isValid = False
+                        End If
+                    End If
+                End If
+            End If
+            If CheckEditRechazarE.Checked Then
+                If String.IsNullOrEmpty(ButtonEditProcesoRechazarE.EditValue) Then
+                    MessageBox.Show("No se ha seleccionado un proceso de rechazo.", "Validar", MessageBoxButtons.OK)
+                    ButtonEditProcesoRechazarE.Focus()
+                    isValid = False
+                Else
+                    ListParametros = ProcesoBAL.GetEntityObjectsList(ButtonEditProcesoRechazarE.Tag)
+                    If ListParametros IsNot Nothing AndAlso ListParametros.Count > 0 Then
+                        If String.IsNullOrEmpty(TextEditParametrosRechazarE.EditValue) Then
+                            MessageBox.Show("No se ha capturado los parametros del proceso de rechazo.", "Validar", MessageBoxButtons.OK)
+                            TextEditParametrosRechazarE.Focus()
+                            isValid = False
+                        End If
+                    End If
+                End If
+            End If
+            Return isValid
+        Catch ex As Exception
+            MessageBox.Show(String.Format("ValidateProcessE: {0}", ex.Message), "Error", MessageBoxButtons.OK)
+        End Try
+
+    End Function
+    ''' <summary>
+    ''' Copies the editor into the object, saves it, and stores the Id returned by Save so later
+    ''' edits of this object address the saved row.
+    ''' </summary>
+    Private Function EndBindingCycleProcessE(NewProcessInfo As CLS_iCicloProcesosEstacionesInfo)
+        Try
+            Dim processid As Integer
+            With NewProcessInfo
+                .ClaveCiclo = Convert.ToString(TextEditClaveCiclo.EditValue)
+                .ClaveProceso = Convert.ToString(TextEditcveProcesoE.EditValue)
+                .ClaveEstacion = ClaveEstacionE
+                .Nombre = Convert.ToString(TextEditNombreProcesoE.EditValue)
+                .Autorizar = CheckEditAutorizarE.Checked
+                ' When authorize is unchecked, ProcesoAutorizar and ParametrosAutorizar on the
+                ' object keep their earlier values. Only the Autorizar flag changes.
+                If CheckEditAutorizarE.Checked Then
+                    .ProcesoAutorizar = ButtonEditProcesoAutorizarE.Tag
+                    .ParametrosAutorizar = Convert.ToString(TextEditParametrosAutorizarE.EditValue)
+                End If
+                .Rechazar = CheckEditRechazarE.Checked
+                ' The same applies to the reject action when Rechazar is unchecked.
+                If CheckEditRechazarE.Checked Then
+                    .ProcesoRechazar = ButtonEditProcesoRechazarE.Tag
+                    .ParametrosRechazado = Convert.ToString(TextEditParametrosRechazarE.EditValue)
+                End If
+                .TipoProceso = ComboBoxEditTipoE.SelectedIndex
+            End With
+            processid = ProcesosEstacionBAL.Save(NewProcessInfo)
+            NewProcessInfo.Id = processid
+            Return NewProcessInfo
+        Catch ex As Exception
+            MessageBox.Show(String.Format("EndBindingCycleProcessE: {0}", ex.Message), "Error", MessageBoxButtons.OK)
+        End Try
+    End Function
+
+
+#End Region
+
+#End Region
+
+#Region "Procedimiento de pestaña Panel Procesos"
+
+#Region "Metodos"
+    ''' <summary>
+    ''' Same mutual exclusion as the station process panel, applied to the cycle process panel.
+    ''' </summary>
+    Private Sub ViewNewAndModifyProcess()
+        LayoutControlItemPanelProcesos.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
+        SimpleButtonNuevoProceso.Enabled = False
+        SimpleButtonModificarProceso.Enabled = False
+        SimpleButtonEliminarProceso.Enabled = False
+        SimpleButtonConfirmarProceso.Enabled = True
+        SimpleButtonCancelarProceso.Enabled = True
+        SimpleButtonConfirmarProceso.Visible = True
+        SimpleButtonCancelarProceso.Visible = True
+    End Sub
+    ''' <summary>
+    ''' Reverses ViewNewAndModifyProcess and clears the key, name, checks and button texts of the
+    ''' cycle process editor.
+    ''' </summary>
+    Private Sub HideNewAndModifyProcess()
+        LayoutControlItemPanelProcesos.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
+        SimpleButtonNuevoProceso.Enabled = True
+        SimpleButtonModificarProceso.Enabled = True
+        SimpleButtonEliminarProceso.Enabled = True
+        SimpleButtonConfirmarProceso.Enabled = False
+        SimpleButtonCancelarProceso.Enabled = False
+        SimpleButtonConfirmarProceso.Visible = False
+        SimpleButtonCancelarProceso.Visible = False
+        TextEditcveProceso.Text = ""
+        TextEditNombreProceso.Text = ""
+        CheckEditAutorizar.Checked = False
+        ButtonEditProcesoAutorizar.Text = ""
+        CheckEditRechazar.Checked = False
+        ButtonEditProcesoRechazar.Text = ""
+    End Sub
+#End Region
+
+#End Region
+
+End Class

@@ -1,0 +1,57 @@
+Partial Class AuthorizationCycleWizardForm2
+    Inherits LORVAVEX.MINETRA.WinForms.eBookGeneralRibbonForm
+
+    Friend WithEvents DiagramShape1 As DevExpress.XtraDiagram.DiagramShape
+    Friend WithEvents DiagramShape2 As DevExpress.XtraDiagram.DiagramShape
+    Friend WithEvents DiagramShape3 As DevExpress.XtraDiagram.DiagramShape
+    Friend WithEvents DiagramConnector1 As DevExpress.XtraDiagram.DiagramConnector
+    Friend WithEvents DiagramConnector2 As DevExpress.XtraDiagram.DiagramConnector
+    Friend WithEvents DiagramConnector3 As DevExpress.XtraDiagram.DiagramConnector
+    Friend WithEvents ComboBoxEditTipo As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents LayoutControlItem10 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents EmptySpaceItem11 As DevExpress.XtraLayout.EmptySpaceItem
+    Friend WithEvents EmptySpaceItem19 As DevExpress.XtraLayout.EmptySpaceItem
+    Friend WithEvents LayoutControlItem32 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem33 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents TextEditParametrosAutorizar As DevExpress.XtraEditors.ButtonEdit
+    Friend WithEvents TextEditParametrosRechazar As DevExpress.XtraEditors.ButtonEdit
+    Friend WithEvents SimpleButtonCambiar As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents SimpleButtonBajar As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents SimpleButtonSubir As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents GridColumn17 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents RepositoryItemCheckEdit3 As DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit
+    Friend WithEvents GridColumn20 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents CheckEditEjcutarCiclo As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents WizardPageProcesosPorEstacion As DevExpress.XtraWizard.WizardPage
+    Friend WithEvents LayoutControl9 As DevExpress.XtraLayout.LayoutControl
+    Friend WithEvents GridControlProcessE As DevExpress.XtraGrid.GridControl
+    Friend WithEvents GridViewProcessE As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents GridColumn22 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn30 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn31 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn32 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents RepositoryItemCheckEdit4 As DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit
+    Friend WithEvents GridColumn33 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents RepositoryItemCheckEdit5 As DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit
+    Friend WithEvents RepositoryItemComboBox1 As DevExpress.XtraEditors.Repository.RepositoryItemComboBox
+    Friend WithEvents RepositoryItemComboBox2 As DevExpress.XtraEditors.Repository.RepositoryItemComboBox
+    Friend WithEvents TreeListEscacionesProc As DevExpress.XtraTreeList.TreeList
+    Friend WithEvents TreeListColumn4 As DevExpress.XtraTreeList.Columns.TreeListColumn
+    Friend WithEvents TreeListColumn5 As DevExpress.XtraTreeList.Columns.TreeListColumn
+    Friend WithEvents TreeListColumn6 As DevExpress.XtraTreeList.Columns.TreeListColumn
+    Friend WithEvents LayoutControlGroup8 As DevExpress.XtraLayout.LayoutControlGroup
+    Friend WithEvents LayoutControlItem6 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem34 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents PanelControl5 As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents SimpleButtonConPxE As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents SimpleButtonCanPxE As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents SimpleButtonEliPxE As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents SimpleButtonModPxE As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents SimpleButtonNuePxE As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents LayoutControlItem35 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents PanelControl7 As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents LayoutControl10 As DevExpress.XtraLayout.LayoutControl
+    Friend WithEvents ComboBoxEditTipoE As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents ButtonEditProcesoRechazarE As DevExpress.XtraEditors.ButtonEdit
+    Friend WithEvents CheckEditRechazarE As DevExpress.XtraEditors.CheckEdit
+End Class

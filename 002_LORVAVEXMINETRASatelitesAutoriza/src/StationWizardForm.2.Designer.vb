@@ -1,0 +1,51 @@
+Partial Class StationWizardForm
+    Inherits LORVAVEX.MINETRA.WinForms.eBookGeneralRibbonForm
+
+    Friend WithEvents WizardControl1 As DevExpress.XtraWizard.WizardControl
+    Friend WithEvents WelcomeWizardPage1 As DevExpress.XtraWizard.WelcomeWizardPage
+    Friend WithEvents WizardPageEstacion As DevExpress.XtraWizard.WizardPage
+    Friend WithEvents CompletionWizardPageFinalizar As DevExpress.XtraWizard.CompletionWizardPage
+    Friend WithEvents LayoutControl1 As DevExpress.XtraLayout.LayoutControl
+    Friend WithEvents ButtonEditClaveCiclo As DevExpress.XtraEditors.ButtonEdit
+    Friend WithEvents SpinEditOrdenEstacion As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents ButtonEditReporteDevolucion As DevExpress.XtraEditors.ButtonEdit
+    Friend WithEvents CheckEditDevoluciones As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents TextEditTiempoLimite As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents TextEditMinFirmas As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents ReporteFirmaLoteButtonEdit As DevExpress.XtraEditors.ButtonEdit
+    Friend WithEvents FirmaLoteCheckEdit As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents UseScheduleCheckEdit As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents BookIdButtonEdit As DevExpress.XtraEditors.ButtonEdit
+    Friend WithEvents CodeTextEdit As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents NameTextEdit As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents DescriptionTextEdit As DevExpress.XtraEditors.MemoEdit
+    Friend WithEvents ScheduleLookUpEdit As DevExpress.XtraEditors.LookUpEdit
+    Friend WithEvents LayoutControlGroup1 As DevExpress.XtraLayout.LayoutControlGroup
+    Friend WithEvents LayoutControlItem1 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem2 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem3 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents EmptySpaceItem1 As DevExpress.XtraLayout.EmptySpaceItem
+    Friend WithEvents BookIdLayoutControlItem As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem7 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItemReporteFirmas As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem6 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents ScheduleLayoutControlItem As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem10 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem12 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItemReporteDevolucion As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem11 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents EmptySpaceItem3 As DevExpress.XtraLayout.EmptySpaceItem
+    Friend WithEvents EmptySpaceItem5 As DevExpress.XtraLayout.EmptySpaceItem
+    Friend WithEvents EmptySpaceItem2 As DevExpress.XtraLayout.EmptySpaceItem
+    Friend WithEvents LayoutControlItem5 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem9 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents WizardPageGruposFirmantes As DevExpress.XtraWizard.WizardPage
+    Friend WithEvents WizardPageUsuariosFirmantes As DevExpress.XtraWizard.WizardPage
+    Friend WithEvents WizardPageProcesosGruposFirmantes As DevExpress.XtraWizard.WizardPage
+    Friend WithEvents LayoutControl2 As DevExpress.XtraLayout.LayoutControl
+    Friend WithEvents PanelControl1 As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents Root As DevExpress.XtraLayout.LayoutControlGroup
+    Friend WithEvents LayoutControlItem13 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents GruposFirmantesGridControl As DevExpress.XtraGrid.GridControl
+    Friend WithEvents GruposFirmantesGridView As DevExpress.XtraGrid.Views.Grid.GridView
+End Class
