@@ -112,8 +112,8 @@ Public Class CLS_iCicloDocumentosCanceladosBAL
         ' This is the widest field, with width 300 and length 500, against 112 and 50 for every
         ' other row.
         colFields.Add(String.Format("{0},{1},{2},FirmaEncriptada,Texto,,{3},{4},No,0,No,No,No,No,,E,Firma encriptada del documento", 0, 240, "FirmaEncriptada", 300, 500))
-        colFields.Add(String.Format("{0},{1},{2},Firmado,SINO,,{3},{4},No,0,No,No,No,No,,E,Permite saber si el documento fue firmado automaticamente por un superior", 0, 260, "Firmado", 112, 50))
-        colFields.Add(String.Format("{0},{1},{2},Firmado,SINO,,{3},{4},No,0,No,No,No,No,,E,Permite saber si el documento fue firmado automaticamente de forma mancomunada", 0, 280, "Firmado", 112, 50))
+        colFields.Add(String.Format("{0},{1},{2},FirmaSuperior,SINO,,{3},{4},No,0,No,No,No,No,,E,Permite saber si el documento fue firmado automaticamente por un superior", 0, 260, "FirmaSuperior", 112, 50))
+        colFields.Add(String.Format("{0},{1},{2},FirmaMancomunada,SINO,,{3},{4},No,0,No,No,No,No,,E,Permite saber si el documento fue firmado automaticamente de forma mancomunada", 0, 280, "FirmaMancomunada", 112, 50))
         colFields.Add(String.Format("{0},{1},{2},Descartado,SINO,,{3},{4},No,0,No,No,No,No,,E,Permite saber si el documento fue descartado", 0, 300, "Descartado", 112, 50))
         colFields.Add(String.Format("{0},{1},{2},FechaDescartado,Fecha,,{3},{4},No,0,No,No,No,No,,E,Fecha y hora en la cual el documento fue descartado", 0, 320, "FechaDescartado", 112, 50))
         colFields.Add(String.Format("{0},{1},{2},Devolvolucion,SINO,,{3},{4},No,0,No,No,No,No,,E,Permite saber si el documento fue devuelto", 0, 340, "Devolvolucion", 112, 50))

@@ -164,7 +164,7 @@ Namespace BusinessLayer
           .Visto = PendienteInfo.Visto
           .FechaVista = PendienteInfo.FechaVista
           ' The status is always set to signed, whatever status the pending record had.
-          .Estatus = CLS_EnumInfo.EstatusDocumentoDigital.eFirmado
+          .Estatus = CLS_EnumInfo.EstatusDocumentoDigital.Firmado
           .Finalizado = Finalizado
         End With
         Return iDocumentosFirmadosInfo

@@ -203,9 +203,9 @@ Partial Public Class CLS_iCicloDocumentosPendientesBAL
                                                     'busqueda del elemento actual en la estacion para saber el siguiente
 
 
-                                                    Dim NextCycleStation = lstoListStationsEnabled.FindAll(Function(x) x.CambiarOrden AndAlso x.ClaveEstacionOrigenCambioOrden = stationF.Clave).FirstOrDefault()
+                                                    Dim NextCycleStation = lstoListStationsEnabled.FindAll(Function(x) x.CambiarOrden AndAlso x.SiguienteEstacion = stationF.Clave).FirstOrDefault()
                                                     If stationF.CambiarOrden Then
-                                                        NextCycleStation = lstoListStationsEnabled.FindAll(Function(x) x.ClaveEstacion = stationF.ClaveEstacionOrigenCambioOrden).FirstOrDefault()
+                                                        NextCycleStation = lstoListStationsEnabled.FindAll(Function(x) x.Clave = stationF.SiguienteEstacion).FirstOrDefault()
                                                     End If
 
                                                     'validamos reglas en la estacion actual
@@ -800,7 +800,7 @@ Partial Public Class CLS_iCicloDocumentosPendientesBAL
 
                                                         'busqueda del elemento actual en la estacion para saber el siguiente
 
-                                                        Dim NextCycleStation = lstoListStationsEnabled.FindAll(Function(x) x.CambiarOrden AndAlso x.ClaveEstacionOrigenCambioOrden = stationF.Clave).FirstOrDefault()
+                                                        Dim NextCycleStation = lstoListStationsEnabled.FindAll(Function(x) x.CambiarOrden AndAlso x.SiguienteEstacion = stationF.Clave).FirstOrDefault()
 
                                                         'buscamos grupos firmantes con el orden de entrega 1
 
@@ -808,12 +808,12 @@ Partial Public Class CLS_iCicloDocumentosPendientesBAL
 
                                                         ' Because of the filter above, any station found has
                                                         ' CambiarOrden True. The lookup by this station's
-                                                        ' ClaveEstacionOrigenCambioOrden therefore always
+                                                        ' SiguienteEstacion therefore always
                                                         ' runs, and the station it finds is the one used
                                                         ' below.
                                                         If NextCycleStation.CambiarOrden Then
                                                             ' se hace nuevamente la busqueda de la siguiente estacion en base a la clave del proceso de orden de cambio
-                                                            NextCycleStation = lstoListStationsEnabled.FindAll(Function(x) x.ClaveEstacion = stationF.ClaveEstacionOrigenCambioOrden).FirstOrDefault()
+                                                            NextCycleStation = lstoListStationsEnabled.FindAll(Function(x) x.Clave = stationF.SiguienteEstacion).FirstOrDefault()
                                                         End If
 
                                                         'inicio de envio a la siguiente estacion

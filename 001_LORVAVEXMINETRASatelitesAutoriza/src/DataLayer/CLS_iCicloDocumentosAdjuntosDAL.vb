@@ -273,7 +273,7 @@ Public Class CLS_iCicloDocumentosAdjuntosDAL
                 End If
 
                 Dim str As New System.IO.FileStream(DocumentoInfo.FileFullName, IO.FileMode.Open, IO.FileAccess.Read)
-                Dim Ficha_imagen_b(str.Length) As Byte
+                Dim Ficha_imagen_b(str.Length - 1) As Byte
                 dReadBytes = str.Read(Ficha_imagen_b, 0, Ficha_imagen_b.Length)
                 str.Close()
 

@@ -46,8 +46,8 @@ Namespace DataLayer
         ''' Permite crear una nueva instacia.
         ''' </summary>
         Public Sub New()
-            If GLOBAL.CONFIG IsNot Nothing AndAlso Not String.IsNullOrEmpty(GLOBAL.CONFIG.SystemConnectionString) Then
-                ConnectionString = GLOBAL.CONFIG.SystemConnectionString
+            If [GLOBAL].CONFIG IsNot Nothing AndAlso Not String.IsNullOrEmpty([GLOBAL].CONFIG.SystemConnectionString) Then
+                ConnectionString = [GLOBAL].CONFIG.SystemConnectionString
                 '------------------------------------------------------------------------------
                 ' Obtener nombre de la tabla generada en eBOOK.
                 '------------------------------------------------------------------------------

@@ -316,6 +316,68 @@ Public Class CLS_iCicloConfigGruposFirmantesInfo
     #End Region
 
   
+    #Region " Firmantes "
+    ''' <summary>
+    ''' Iniciales del firmante del grupo que tiene el documento en turno.
+    ''' </summary>
+    Public Property Iniciales As String
+
+    Private _ClaveGrupoDestino As String
+    Private _OrdenActual As Integer
+
+    ''' <summary>
+    ''' Predicado: el grupo de la misma estación que sigue a éste en el orden de entrega (a donde se
+    ''' escala el documento). Recuerda su clave para FindUserAutho.
+    ''' </summary>
+    Public Function ExistOnMoved(ByVal Grupo As CLS_iCicloConfigGruposFirmantesInfo) As Boolean
+        Dim Existe As Boolean = Grupo.ClaveCiclo = ClaveCiclo AndAlso Grupo.ClaveEstacion = ClaveEstacion AndAlso Grupo.OrdenEntrega = OrdenEntrega + 1
+        If Existe Then _ClaveGrupoDestino = Grupo.ClaveGrupo
+        Return Existe
+    End Function
+
+    ''' <summary>Predicado: usuario de este grupo.</summary>
+    Public Function FindUserLast(ByVal Usuario As CLS_iCicloConfigUsuariosFirmantesInfo) As Boolean
+        Return Usuario.ClaveCiclo = ClaveCiclo AndAlso Usuario.ClaveEstacion = ClaveEstacion AndAlso Usuario.ClaveGrupo = ClaveGrupo
+    End Function
+
+    ''' <summary>Predicado: usuario de este grupo que tiene el documento.</summary>
+    Public Function FindUserLogin(ByVal Usuario As CLS_iCicloConfigUsuariosFirmantesInfo) As Boolean
+        Return FindUserLast(Usuario)
+    End Function
+
+    ''' <summary>Predicado: usuario del grupo al que se escala el documento (ver ExistOnMoved).</summary>
+    Public Function FindUserAutho(ByVal Usuario As CLS_iCicloConfigUsuariosFirmantesInfo) As Boolean
+        Return Usuario.ClaveCiclo = ClaveCiclo AndAlso Usuario.ClaveEstacion = ClaveEstacion AndAlso Usuario.ClaveGrupo = _ClaveGrupoDestino
+    End Function
+
+    ''' <summary>
+    ''' Predicado: firmante en turno del grupo (el de Iniciales, o el primero en orden interno cuando
+    ''' no hay iniciales). Recuerda su orden para FindUserForLastStep.
+    ''' </summary>
+    Public Function FindUseFirm(ByVal Usuario As CLS_iCicloConfigUsuariosFirmantesInfo) As Boolean
+        Dim Existe As Boolean = FindUserLast(Usuario) AndAlso If(String.IsNullOrEmpty(Iniciales), Usuario.OrdenEntregaInterno <= 1, Usuario.Iniciales = Iniciales)
+        If Existe Then _OrdenActual = Usuario.OrdenEntregaInterno
+        Return Existe
+    End Function
+
+    ''' <summary>Predicado: usuario del grupo que sigue en orden interno al firmante en turno.</summary>
+    Public Function FindUserForLastStep(ByVal Usuario As CLS_iCicloConfigUsuariosFirmantesInfo) As Boolean
+        Return FindUserLast(Usuario) AndAlso Usuario.OrdenEntregaInterno = _OrdenActual + 1
+    End Function
+    #End Region
+    #Region " Enlaces del asistente "
+    ''' <summary>Id de la estación del grupo mientras se configura en el asistente.</summary>
+    Public Property Estacion As Integer
+    ''' <summary>Clave de la estación del grupo (la misma ClaveEstacion).</summary>
+    Public Property Clave As String
+        Get
+            Return ClaveEstacion
+        End Get
+        Set(ByVal Value As String)
+            ClaveEstacion = Value
+        End Set
+    End Property
+    #End Region
     Public Class FieldNames
 
         #Region " Public Constants "
@@ -437,6 +499,83 @@ Public Class CLS_iCicloConfigUsuariosFirmantesInfo
     #End Region
 
   
+    #Region " Turno "
+    Private _Firmante As Boolean?
+    Private _UsuarioTurno As Boolean?
+    Private _UsuarioMancomunado As Boolean?
+
+    ''' <summary>Firmante del grupo; si no se indica, el primero en orden interno.</summary>
+    Public Property Firmante As Boolean
+        Get
+            Return If(_Firmante, OrdenEntregaInterno <= 1)
+        End Get
+        Set(ByVal Value As Boolean)
+            _Firmante = Value
+        End Set
+    End Property
+
+    ''' <summary>Usuario al que le toca firmar; si no se indica, el primero en orden interno.</summary>
+    Public Property UsuarioTurno As Boolean
+        Get
+            Return If(_UsuarioTurno, OrdenEntregaInterno <= 1)
+        End Get
+        Set(ByVal Value As Boolean)
+            _UsuarioTurno = Value
+        End Set
+    End Property
+
+    ''' <summary>Usuario que firma mancomunado; si no se indica, el primero en orden interno.</summary>
+    Public Property UsuarioMancomunado As Boolean
+        Get
+            Return If(_UsuarioMancomunado, OrdenEntregaInterno <= 1)
+        End Get
+        Set(ByVal Value As Boolean)
+            _UsuarioMancomunado = Value
+        End Set
+    End Property
+    #End Region
+    #Region " Enlaces del asistente "
+    ''' <summary>Id de la estación del usuario mientras se configura en el asistente.</summary>
+    Public Property Estacion As Integer
+    ''' <summary>Id del grupo firmante del usuario mientras se configura en el asistente.</summary>
+    Public Property Grupo As Integer
+    ''' <summary>Id del grupo firmante (el mismo Grupo).</summary>
+    Public Property IdGrupo As Integer
+        Get
+            Return Grupo
+        End Get
+        Set(ByVal Value As Integer)
+            Grupo = Value
+        End Set
+    End Property
+    ''' <summary>Id del grupo firmante (el mismo Grupo).</summary>
+    Public Property IdGrupoFirmante As Integer
+        Get
+            Return Grupo
+        End Get
+        Set(ByVal Value As Integer)
+            Grupo = Value
+        End Set
+    End Property
+    ''' <summary>Clave de la estación del usuario (la misma ClaveEstacion).</summary>
+    Public Property Clave As String
+        Get
+            Return ClaveEstacion
+        End Get
+        Set(ByVal Value As String)
+            ClaveEstacion = Value
+        End Set
+    End Property
+    ''' <summary>Clave del usuario firmante (sus Iniciales).</summary>
+    Public Property ClaveUsuarioFirmante As String
+        Get
+            Return Iniciales
+        End Get
+        Set(ByVal Value As String)
+            Iniciales = Value
+        End Set
+    End Property
+    #End Region
     Public Class FieldNames
 
         #Region " Public Constants "
@@ -989,7 +1128,7 @@ Public Class CLS_iCicloDocumentosFirmadosInfo
     #End Region
 
     
-    Public Class FieldNames
+    Public Class Columnas
 
         #Region " Public Constants "
         ''' <summary>

@@ -39,6 +39,39 @@ Public Class CLS_iCicloGrupoProcesoInfo
    Private _GroupKey As String
 
 
+    #Region " Enlaces del asistente "
+    ''' <summary>Id de la estación del botón mientras se configura en el asistente.</summary>
+    Public Property Estacion As Integer
+    ''' <summary>Id del grupo firmante del botón mientras se configura en el asistente.</summary>
+    Public Property Grupo As Integer
+    ''' <summary>Id del grupo firmante (el mismo Grupo).</summary>
+    Public Property IdGrupoFirmante As Integer
+        Get
+            Return Grupo
+        End Get
+        Set(ByVal Value As Integer)
+            Grupo = Value
+        End Set
+    End Property
+    ''' <summary>Clave de la estación del botón (la misma ClaveEstacion).</summary>
+    Public Property Clave As String
+        Get
+            Return ClaveEstacion
+        End Get
+        Set(ByVal Value As String)
+            ClaveEstacion = Value
+        End Set
+    End Property
+    ''' <summary>Clave del proceso (la misma ClaveBotonProceso).</summary>
+    Public Property ClaveProceso As String
+        Get
+            Return ClaveBotonProceso
+        End Get
+        Set(ByVal Value As String)
+            ClaveBotonProceso = Value
+        End Set
+    End Property
+    #End Region
    Public Class FieldNames
       ''' <summary>
       ''' Id maps to the column Num_Doc here too, although this holder describes a button rather

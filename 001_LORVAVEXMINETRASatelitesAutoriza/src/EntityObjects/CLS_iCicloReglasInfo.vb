@@ -133,6 +133,17 @@ Public Class CLS_iCicloReglasInfo
     ''' <summary>
     ''' Id maps to "Num_Doc", and the other constants equal their property names.
     ''' </summary>
+    #Region " Enlaces del asistente "
+    ''' <summary>Estación de la regla (la misma ClaveEstacion).</summary>
+    Public Property Estacion As String
+        Get
+            Return ClaveEstacion
+        End Get
+        Set(ByVal Value As String)
+            ClaveEstacion = Value
+        End Set
+    End Property
+    #End Region
     Public Class FieldNames
         ''' <summary>Nombre del Campo para el Consecutivo interno.</summary>
         Public Const Id As String = "Num_Doc"
