@@ -185,30 +185,6 @@ Partial Public Class AuthorizationCycleWizardForm
         End Try
     End Sub
     ''' <summary>
-    ''' Reads the focused station's key and order; with isClick True it first selects the first tree
-    ''' node.
-    ''' </summary>
-    Private Sub SelectEstacion(Optional isClick As Boolean = False)
-        If TreeListEstaciones IsNot Nothing And isClick Then
-            TreeListEstaciones.Nodes(0).Selected = True
-        End If
-        ClaveEstacion = TreeListEstaciones.FocusedNode.GetDisplayText("Clave")
-        OrdenEntrega = CType(TreeListEstaciones.FocusedNode.GetDisplayText("OrdenEstacion"), Integer)
-        ' When there are no rules, the station key and order are still updated but the grid, its
-        ' caption and Seleccion keep their earlier state.
-        If ListReglasInfo Is Nothing OrElse ListReglasInfo.Count = 0 Then Exit Sub
-        GridViewReglas.ViewCaption = String.Format("Estacion: [{0}]", ClaveEstacion)
-        Dim ListReglasSeleccionada As New List(Of EntityObjects.CLS_iCicloReglasInfo)
-        ' Only rules of the current station are shown; ConvertDatasetRegla's "Encabezado" table is
-        ' the grid source.
-        ListReglasSeleccionada = ListReglasInfo.FindAll(Function(x) x.ClaveEstacion = ClaveEstacion)
-        Dim DSOrigen = ReglaBAL.ConvertDatasetRegla(ListReglasSeleccionada)
-        GridViewReglas.ViewCaption = String.Format("Estacion: {0}", ClaveEstacion)
-        GridControlReglas.DataSource = DSOrigen.Tables("Encabezado")
-        GridViewReglas.ExpandAllGroups()
-        Seleccion = True
-    End Sub
-    ''' <summary>
     ''' Opening the rules page always starts on the first station.
     ''' </summary>
     Private Sub WizardPageReglas_PageInit(sender As Object, e As EventArgs) Handles WizardPageReglas.PageInit

@@ -138,50 +138,6 @@ Partial Public Class AuthorizationCycleWizardForm
 
     End Sub
 
-    ''' <summary>
-    ''' Every check runs even after one fails, so the user can see several messages. Focus ends on
-    ''' the last field that failed. An exception returns False.
-    ''' </summary>
-    Private Function ValidateProcess() As Boolean
-        Try
-            Dim isValid As Boolean = True
-
-            ' EditValue is passed to IsNullOrEmpty as a string, so a blank edit counts as missing.
-            If String.IsNullOrEmpty(TextEditcveProceso.EditValue) = True Then
-                MessageBox.Show("El campo clave proceso es obligatorio.", "Validar", MessageBoxButtons.OK)
-                TextEditcveProceso.Focus()
-                isValid = False
-            End If
-
-            If String.IsNullOrEmpty(TextEditNombreProceso.EditValue) = True Then
-                MessageBox.Show("El campo nombre proceso es obligatorio.", "Validar", MessageBoxButtons.OK)
-                TextEditNombreProceso.Focus()
-                isValid = False
-            End If
-
-            If CheckEditAutorizar.Checked = True Then
-                If String.IsNullOrEmpty(ButtonEditProcesoAutorizar.EditValue) = True Then
-                    MessageBox.Show("No se ha seleccionado un proceso de autorizacion.", "Validar", MessageBoxButtons.OK)
-                    ButtonEditProcesoAutorizar.Focus()
-                    isValid = False
-                End If
-            End If
-
-            If CheckEditRechazar.Checked = True Then
-                If String.IsNullOrEmpty(ButtonEditProcesoRechazar.EditValue) = True Then
-                    MessageBox.Show("No se ha seleccionado un proceso de rechazo.", "Validar", MessageBoxButtons.OK)
-                    ButtonEditProcesoRechazar.Focus()
-                    isValid = False
-                End If
-            End If
-
-            Return isValid
-
-        Catch ex As Exception
-            MessageBox.Show(String.Format("ValidateProcess: {0}", ex.Message), "Error", MessageBoxButtons.OK)
-        End Try
-
-    End Function
 
     Private Function EndBindingCycleProcess(ByVal Id As Integer) As CLS_iCicloProcesosInfo
         Try
@@ -222,108 +178,12 @@ Partial Public Class AuthorizationCycleWizardForm
 
     End Function
 
-    ''' <summary>
-    ''' Fills the caller's object in place and leaves its Id untouched, so an existing record stays
-    ''' identified.
-    ''' </summary>
-    Private Sub EndBindingCycleProcess2(ByRef NuevoProcesoInfo As CLS_iCicloProcesosInfo)
-        Try
-            With NuevoProcesoInfo
-                .ClaveCiclo = TextEditClaveCiclo.EditValue
-                .ClaveProceso = TextEditcveProceso.EditValue
-                .Nombre = TextEditNombreProceso.EditValue
-                .Autorizar = CheckEditAutorizar.Checked
-                If CheckEditAutorizar.Checked Then
-                    .ProcesoAutorizar() = ButtonEditProcesoAutorizar.Tag
-                    .ParametrosAutorizar = TextEditParametrosAutorizar.EditValue
-                End If
-                .Rechazar = CheckEditRechazar.Checked
-                ' When a box is unchecked, the object keeps whatever process and parameters it
-                ' already had. Only the flag changes.
-                If CheckEditRechazar.Checked Then
-                    .ProcesoRechazar() = ButtonEditProcesoRechazar.Tag
-                    .ParametrosRechazado = TextEditParametrosRechazar.EditValue
-                End If
-                .TipoProceso = ComboBoxEditTipo.SelectedIndex
-            End With
-        Catch ex As Exception
-            MessageBox.Show(String.Format("EndBindingGrupoFirmante: {0}", ex.Message), "Error", MessageBoxButtons.OK)
-        End Try
 
 
-    End Sub
 
-    Private Sub LoadCycleProcess(ByVal NuevoProcesoInfo As CLS_iCicloProcesosInfo)
-        Try
-            Dim ProcessBL As New CLS_CicloDeFirmasBAL
-            Dim ProcessTable As DataTable = ProcessBL.GetProcessHelpTable()
-            Dim filteredTable As DataRow()
-
-            With NuevoProcesoInfo
-                TextEditcveProceso.EditValue = .ClaveProceso
-                TextEditNombreProceso.EditValue = .Nombre
-                CheckEditAutorizar.Checked = .Autorizar
-                If .Autorizar = True Then
-                    ' The Id lookup must find a row. If it finds none, indexing row 0 throws, and
-                    ' the fields after this point keep their old values.
-                    filteredTable = ProcessTable.Select(String.Format("Id={0}", .ProcesoAutorizar))
-                    ButtonEditProcesoAutorizar.Tag = filteredTable(0)("Id")
-                    ButtonEditProcesoAutorizar.EditValue = filteredTable(0)("Nombre")
-                    TextEditParametrosAutorizar.EditValue = .ParametrosAutorizar
-                End If
-
-                CheckEditRechazar.Checked = .Rechazar
-                If .Rechazar = True Then
-                    filteredTable = ProcessTable.Select(String.Format("Id={0}", .ProcesoRechazar))
-                    ButtonEditProcesoRechazar.Tag = filteredTable(0)("Id")
-                    ButtonEditProcesoRechazar.EditValue = filteredTable(0)("Nombre")
-                    TextEditParametrosRechazar.EditValue = .ParametrosRechazado
-                End If
-
-                ' Mirrors the SelectedIndex read in EndBindingCycleProcess, so the combo order
-                ' must match on both sides.
-                ComboBoxEditTipo.SelectedIndex = .TipoProceso
-            End With
-
-        Catch ex As Exception
-            MessageBox.Show(String.Format("LoadCycleProcess: {0}", ex.Message), "Error", MessageBoxButtons.OK)
-        End Try
-    End Sub
-
-
-    Private Function ValidateProcessKey() As Boolean
-        Try
-            ' Always returns True.
-            Return True
-        Catch ex As Exception
-            MessageBox.Show(String.Format("ValidateProcess: {0}", ex.Message), "Error", MessageBoxButtons.OK)
-        End Try
-    End Function
 
 #End Region
 
-    Public Function GetProcess() As CLS_LorvavexProcess_Info
-        Try
-            ' Each call builds a new descriptor with the same fixed values.
-            Dim process As New CLS_LorvavexProcess_Info With {
-                .Id = 1,
-                .PROCESSID = "f3f4b60f-d98b-4697-9b32-9579acb8d9d1",
-                .MODULE = "CicloDeAutorizaciones",
-                .NAME = "Ciclo de Autorizaciones",
-                .DESCRIPTION = "Configuracion de ciclo de autorizacion",
-                .ISAUTO = True,
-                .SERVER0 = False,
-                .FORM = False,
-                .SERVER0IP = "localhost",
-                .SERVER0PORT = 3578
-            }
-            Return process
-
-        Catch ex As Exception
-            MessageBox.Show(ex.Message)
-            Return Nothing
-        End Try
-    End Function
 
 #Region "Diagram"
 

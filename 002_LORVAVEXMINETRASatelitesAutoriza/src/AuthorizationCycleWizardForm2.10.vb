@@ -63,6 +63,90 @@ Partial Class AuthorizationCycleWizardForm2
         End Try
     End Sub
     ''' <summary>
+    ''' Inverse of LoadCiclo: copies the general data page into CicloInfo, which is saved at Finish.
+    ''' Tags hold the keys (book id, filter NUM_DOC, supervisor initials). Without the filter check
+    ''' IdFiltro goes back to 0.
+    ''' </summary>
+    Private Sub EndBindingCiclo()
+        Try
+            With CicloInfo
+                .Clave = Convert.ToString(TextEditClaveCiclo.EditValue)
+                .Nombre = TextEditNombreCiclo.Text
+                .Descripcion = MemoEditDescripcion.Text
+                .BookId = CInt(ButtonEditBook.Tag)
+                .DocumentoDigital = ButtonEditBook.Text
+                .UsarFiltro = CheckEditFiltrarBook.Checked
+                .IdFiltro = If(CheckEditFiltrarBook.Checked, CInt(ButtonEditFiltro.Tag), 0)
+                .Supervisor = Convert.ToString(ButtonEditSupervisor.Tag)
+                .ActualizarCada = CInt(TextEditMinutos.EditValue)
+            End With
+        Catch ex As Exception
+            MessageBox.Show(String.Format("EndBindingCiclo: {0}", ex.Message), "Error", MessageBoxButtons.OK)
+        End Try
+    End Sub
+    ''' <summary>
+    ''' View mode: the loaded cycle stays visible but its data and lists cannot be changed. The
+    ''' stations' Modificar button stays on, because it opens a station read-only in this mode.
+    ''' </summary>
+    Private Sub LockControls()
+        Try
+            For Each Editor As Control In New Control() {TextEditNombreCiclo, MemoEditDescripcion, CheckEditFiltrarBook, ButtonEditFiltro,
+                ButtonEditSupervisor, TextEditMinutos, SimpleButtonNuevoFiltro, SimpleButtonNuevo, SimpleButtonEliminar, SimpleButtonCambiar,
+                SimpleButtonNuevoCampo, SimpleButtonModificarCampo, SimpleButtonELiminarCampo, SimpleButtonNuevaRegla, SimpleButtonModificarRegla,
+                SimpleButtonEliminarRegla, SimpleButtonNuePxE, SimpleButtonModPxE, SimpleButtonEliPxE, SimpleButtonNuevoProceso,
+                SimpleButtonModificarProceso, SimpleButtonEliminarProceso, CheckEditEjcutarCiclo}
+                Editor.Enabled = False
+            Next
+        Catch ex As Exception
+            MessageBox.Show(String.Format("LockControls: {0}", ex.Message), "Error", MessageBoxButtons.OK)
+        End Try
+    End Sub
+    ''' <summary>
+    ''' OptionHelp: 0 processes, 1 filters of the cycle's book, 2 users (supervisor). Any other value
+    ''' does nothing. The sender is late bound: Tag gets the key and Text what is shown.
+    ''' </summary>
+    Private Sub GetHelp(ByVal sender As Object, ByVal OptionHelp As Integer)
+        Try
+            Dim Table As DataTable
+            Dim DtSel As DataRow
+            Select Case OptionHelp
+                Case 0 '\\ Help proceso
+                    SetProgramMessage("Obteniendo la tabla de Procesos...")
+                    Table = New CLS_CicloDeFirmasBAL().GetProcessHelpTable
+                    DtSel = PROCNASA.Funciones.ayudaF4x_(Table, "", "Ayuda de Procesos", Table.Columns(0).ColumnName, "Id", Table.Columns(1).ColumnName, "Nombre", Table.Columns(2).ColumnName, "Clave", "", "")
+                    If DtSel IsNot Nothing Then
+                        sender.Tag = DtSel(Table.Columns(0).ColumnName).ToString()
+                        sender.Text = DtSel(Table.Columns(1).ColumnName).ToString()
+                    End If
+
+                Case 1 '\\ Help filtro
+                    SetProgramMessage("Obteniendo la tabla de filtros...")
+                    Table = EstacionBAL.GetFilterSimpleHelpTable(ButtonEditBook.Tag)
+                    If Table IsNot Nothing AndAlso Table.Rows.Count > 0 Then
+                        DtSel = PROCNASA.Funciones.ayudaF4x_(Table, "", "Ayuda de Filtros", Table.Columns(0).ColumnName, "NUM_DOC", Table.Columns(1).ColumnName, "FilterString", Table.Columns(2).ColumnName, "FilterDescrip", "", "")
+                        If DtSel IsNot Nothing Then
+                            sender.Tag = DtSel(Table.Columns(0).ColumnName).ToString()
+                            sender.Text = DtSel(Table.Columns(2).ColumnName).ToString()
+                        End If
+                    Else
+                        MessageBox.Show("No existen filtros del Book Origen del para desplegar")
+                    End If
+
+                Case 2 '\\ Help supervisor
+                    SetProgramMessage("Obteniendo la tabla de usuarios...")
+                    ' Same user table as NewSignerUserForm: column 1 holds the initials, column 2 the login.
+                    Table = New CLS_User().GetSimpleHelpTable()
+                    DtSel = PROCNASA.Funciones.ayudaF4x_(Table, "", "Ayuda de Usuarios", Table.Columns(1).ColumnName, "Iniciales", Table.Columns(2).ColumnName, "Usuario", "", "", "", "")
+                    If DtSel IsNot Nothing Then
+                        sender.Tag = DtSel(Table.Columns(1).ColumnName).ToString()
+                        sender.Text = DtSel(Table.Columns(2).ColumnName).ToString()
+                    End If
+            End Select
+        Catch ex As Exception
+            MessageBox.Show(String.Format("GetHelp: {0}", ex.Message), "Error", MessageBoxButtons.OK)
+        End Try
+    End Sub
+    ''' <summary>
     ''' Order matters here. Stations must be loaded before rules and signer groups, and signer
     ''' groups before signers and process buttons, because each query takes the previous list as
     ''' input.
@@ -144,6 +228,30 @@ Partial Class AuthorizationCycleWizardForm2
         Catch ex As Exception
             MessageBox.Show(String.Format("LoadGridControlReglas: {0}", ex.Message), "Error", MessageBoxButtons.OK)
         End Try
+    End Sub
+    ''' <summary>
+    ''' Reads the focused station's key and order; with isClick True it first selects the first tree
+    ''' node.
+    ''' </summary>
+    Private Sub SelectEstacion(Optional isClick As Boolean = False)
+        If TreeListEstaciones IsNot Nothing And isClick Then
+            TreeListEstaciones.Nodes(0).Selected = True
+        End If
+        ClaveEstacion = TreeListEstaciones.FocusedNode.GetDisplayText("Clave")
+        OrdenEntrega = CType(TreeListEstaciones.FocusedNode.GetDisplayText("OrdenEstacion"), Integer)
+        ' When there are no rules, the station key and order are still updated but the grid, its
+        ' caption and Seleccion keep their earlier state.
+        If ListReglasInfo Is Nothing OrElse ListReglasInfo.Count = 0 Then Exit Sub
+        GridViewReglas.ViewCaption = String.Format("Estacion: [{0}]", ClaveEstacion)
+        Dim ListReglasSeleccionada As New List(Of CLS_iCicloReglasInfo)
+        ' Only rules of the current station are shown; ConvertDatasetRegla's "Encabezado" table is
+        ' the grid source.
+        ListReglasSeleccionada = ListReglasInfo.FindAll(Function(x) x.ClaveEstacion = ClaveEstacion)
+        Dim DSOrigen = ReglaBAL.ConvertDatasetRegla(ListReglasSeleccionada)
+        GridViewReglas.ViewCaption = String.Format("Estacion: {0}", ClaveEstacion)
+        GridControlReglas.DataSource = DSOrigen.Tables("Encabezado")
+        GridViewReglas.ExpandAllGroups()
+        Seleccion = True
     End Sub
 
 #End Region
@@ -386,8 +494,153 @@ Partial Class AuthorizationCycleWizardForm2
         CheckEditRechazar.Checked = False
         ButtonEditProcesoRechazar.Text = ""
     End Sub
+
+    ''' <summary>
+    ''' Every check runs even after one fails, so the user can see several messages. Focus ends on
+    ''' the last field that failed. An exception returns False.
+    ''' </summary>
+    Private Function ValidateProcess() As Boolean
+        Try
+            Dim isValid As Boolean = True
+
+            ' EditValue is passed to IsNullOrEmpty as a string, so a blank edit counts as missing.
+            If String.IsNullOrEmpty(TextEditcveProceso.EditValue) = True Then
+                MessageBox.Show("El campo clave proceso es obligatorio.", "Validar", MessageBoxButtons.OK)
+                TextEditcveProceso.Focus()
+                isValid = False
+            End If
+
+            If String.IsNullOrEmpty(TextEditNombreProceso.EditValue) = True Then
+                MessageBox.Show("El campo nombre proceso es obligatorio.", "Validar", MessageBoxButtons.OK)
+                TextEditNombreProceso.Focus()
+                isValid = False
+            End If
+
+            If CheckEditAutorizar.Checked = True Then
+                If String.IsNullOrEmpty(ButtonEditProcesoAutorizar.EditValue) = True Then
+                    MessageBox.Show("No se ha seleccionado un proceso de autorizacion.", "Validar", MessageBoxButtons.OK)
+                    ButtonEditProcesoAutorizar.Focus()
+                    isValid = False
+                End If
+            End If
+
+            If CheckEditRechazar.Checked = True Then
+                If String.IsNullOrEmpty(ButtonEditProcesoRechazar.EditValue) = True Then
+                    MessageBox.Show("No se ha seleccionado un proceso de rechazo.", "Validar", MessageBoxButtons.OK)
+                    ButtonEditProcesoRechazar.Focus()
+                    isValid = False
+                End If
+            End If
+
+            Return isValid
+
+        Catch ex As Exception
+            MessageBox.Show(String.Format("ValidateProcess: {0}", ex.Message), "Error", MessageBoxButtons.OK)
+        End Try
+
+    End Function
+
+    ''' <summary>
+    ''' Fills the caller's object in place and returns it. Its Id is left untouched, so an existing
+    ''' record stays identified. On error it returns Nothing.
+    ''' </summary>
+    Private Function EndBindingCycleProcess2(ByRef NuevoProcesoInfo As CLS_iCicloProcesosInfo) As CLS_iCicloProcesosInfo
+        Try
+            With NuevoProcesoInfo
+                .ClaveCiclo = TextEditClaveCiclo.EditValue
+                .ClaveProceso = TextEditcveProceso.EditValue
+                .Nombre = TextEditNombreProceso.EditValue
+                .Autorizar = CheckEditAutorizar.Checked
+                If CheckEditAutorizar.Checked Then
+                    .ProcesoAutorizar() = ButtonEditProcesoAutorizar.Tag
+                    .ParametrosAutorizar = TextEditParametrosAutorizar.EditValue
+                End If
+                .Rechazar = CheckEditRechazar.Checked
+                ' When a box is unchecked, the object keeps whatever process and parameters it
+                ' already had. Only the flag changes.
+                If CheckEditRechazar.Checked Then
+                    .ProcesoRechazar() = ButtonEditProcesoRechazar.Tag
+                    .ParametrosRechazado = TextEditParametrosRechazar.EditValue
+                End If
+                .TipoProceso = ComboBoxEditTipo.SelectedIndex
+            End With
+            Return NuevoProcesoInfo
+        Catch ex As Exception
+            MessageBox.Show(String.Format("EndBindingGrupoFirmante: {0}", ex.Message), "Error", MessageBoxButtons.OK)
+            Return Nothing
+        End Try
+    End Function
+
+    Private Sub LoadCycleProcess(ByVal NuevoProcesoInfo As CLS_iCicloProcesosInfo)
+        Try
+            Dim ProcessBL As New CLS_CicloDeFirmasBAL
+            Dim ProcessTable As DataTable = ProcessBL.GetProcessHelpTable()
+            Dim filteredTable As DataRow()
+
+            With NuevoProcesoInfo
+                TextEditcveProceso.EditValue = .ClaveProceso
+                TextEditNombreProceso.EditValue = .Nombre
+                CheckEditAutorizar.Checked = .Autorizar
+                If .Autorizar = True Then
+                    ' The Id lookup must find a row. If it finds none, indexing row 0 throws, and
+                    ' the fields after this point keep their old values.
+                    filteredTable = ProcessTable.Select(String.Format("Id={0}", .ProcesoAutorizar))
+                    ButtonEditProcesoAutorizar.Tag = filteredTable(0)("Id")
+                    ButtonEditProcesoAutorizar.EditValue = filteredTable(0)("Nombre")
+                    TextEditParametrosAutorizar.EditValue = .ParametrosAutorizar
+                End If
+
+                CheckEditRechazar.Checked = .Rechazar
+                If .Rechazar = True Then
+                    filteredTable = ProcessTable.Select(String.Format("Id={0}", .ProcesoRechazar))
+                    ButtonEditProcesoRechazar.Tag = filteredTable(0)("Id")
+                    ButtonEditProcesoRechazar.EditValue = filteredTable(0)("Nombre")
+                    TextEditParametrosRechazar.EditValue = .ParametrosRechazado
+                End If
+
+                ' Mirrors the SelectedIndex read in EndBindingCycleProcess, so the combo order
+                ' must match on both sides.
+                ComboBoxEditTipo.SelectedIndex = .TipoProceso
+            End With
+
+        Catch ex As Exception
+            MessageBox.Show(String.Format("LoadCycleProcess: {0}", ex.Message), "Error", MessageBoxButtons.OK)
+        End Try
+    End Sub
+
+    Private Function ValidateProcessKey() As Boolean
+        Try
+            ' Always returns True.
+            Return True
+        Catch ex As Exception
+            MessageBox.Show(String.Format("ValidateProcess: {0}", ex.Message), "Error", MessageBoxButtons.OK)
+        End Try
+    End Function
 #End Region
 
 #End Region
+
+    Public Function GetProcess() As Core.EntityObjects.Procesos.CLS_LorvavexProcess_Info
+        Try
+            ' Each call builds a new descriptor with the same fixed values.
+            Dim process As New Core.EntityObjects.Procesos.CLS_LorvavexProcess_Info With {
+                .Id = 1,
+                .PROCESSID = "f3f4b60f-d98b-4697-9b32-9579acb8d9d1",
+                .MODULE = "CicloDeAutorizaciones",
+                .NAME = "Ciclo de Autorizaciones",
+                .DESCRIPTION = "Configuracion de ciclo de autorizacion",
+                .ISAUTO = True,
+                .SERVER0 = False,
+                .FORM = False,
+                .SERVER0IP = "localhost",
+                .SERVER0PORT = 3578
+            }
+            Return process
+
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+            Return Nothing
+        End Try
+    End Function
 
 End Class

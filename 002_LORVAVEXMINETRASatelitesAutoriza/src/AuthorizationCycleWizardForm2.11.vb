@@ -41,6 +41,28 @@ Partial Public Class AuthorizationCycleWizardForm2
 
     End Sub
 
+    Public Sub CreateGenericGroup(ByVal ClaveCiclo As String, ByVal ClaveEstacion As String, ByVal ClaveGrupo As String, ByVal Nombre As String)
+
+        Try
+
+            Dim Grupo = ListGruposFirmantesInfo.FindAll(Function(x) x.ClaveCiclo = ClaveCiclo And x.ClaveEstacion = ClaveEstacion And x.ClaveGrupo = ClaveGrupo)
+
+            ' As in CreateGenericUser, a group is saved only when no cached entry matches the three
+            ' keys, so repeat calls with the same keys add nothing.
+            If (Grupo Is Nothing Or Grupo.Count = 0) Then
+                Dim GrupoInfo As New CLS_iCicloConfigGruposFirmantesInfo With {.ClaveCiclo = ClaveCiclo, .ClaveEstacion = ClaveEstacion, .ClaveGrupo = ClaveGrupo, .Nombre = Nombre, .Descripcion = Nombre, .OrdenEntrega = 1}
+
+                GrupoInfo.Id = GruposFirmantesBAL.Save(GrupoInfo)
+
+                ListGruposFirmantesInfo.Add(GrupoInfo)
+            End If
+
+        Catch ex As System.Exception
+            Throw New System.Exception(String.Format("CreateGenericGroup: {0}", ex.Message))
+        End Try
+
+    End Sub
+
     Private Function estilo(ByVal num As Integer)
 
         ' Values 0 to 6 advance stilo by one and 7 sets it back to 1. Others leave it unchanged.

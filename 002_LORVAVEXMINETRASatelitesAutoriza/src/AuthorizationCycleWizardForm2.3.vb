@@ -62,7 +62,7 @@ Partial Public Class AuthorizationCycleWizardForm2
 
         ' In both edit modes the cycle key and book are fixed. The existing cycle is fetched by
         ' CicloEstacion, so the caller must set it and AccionPrincipal before the form loads.
-        If AccionPrincipal = CLS_EnumInfo.AccionesCiclo.CicloModelsLines Or AccionPrincipal = CLS_EnumInfo.AccionesCiclo.CicloAddProcess Then
+        If AccionPrincipal = CLS_EnumInfo.AccionesCiclo.Modificar Or AccionPrincipal = CLS_EnumInfo.AccionesCiclo.Visualizacion Then
             TextEditClaveCiclo.Enabled = False
             ButtonEditBook.Enabled = False
 
@@ -75,7 +75,7 @@ Partial Public Class AuthorizationCycleWizardForm2
 
         ' Controls are locked only after the existing cycle has been loaded, so the loaded values
         ' stay visible but cannot be edited.
-        If AccionPrincipal = CLS_EnumInfo.AccionesCiclo.CicloAddProcess Then
+        If AccionPrincipal = CLS_EnumInfo.AccionesCiclo.Visualizacion Then
             LockControls()
         End If
 
@@ -88,8 +88,8 @@ Partial Public Class AuthorizationCycleWizardForm2
 
     Private Sub ButtonEditBook_ButtonPressed(sender As Object, e As ButtonPressedEventArgs) Handles ButtonEditBook.ButtonPressed
         Try
-            ' In add-process mode the book button does nothing, even if it is enabled again.
-            If AccionPrincipal <> CLS_EnumInfo.AccionesCiclo.CicloAddProcess Then
+            ' In view mode the book button does nothing, even if it is enabled again.
+            If AccionPrincipal <> CLS_EnumInfo.AccionesCiclo.Visualizacion Then
                 BookHelp(sender)
 
             End If

@@ -85,7 +85,7 @@ Partial Public Class AuthorizationCycleWizardForm2
     Private Sub ButtonEditFiltro_ButtonPressed(sender As Object, e As ButtonPressedEventArgs) Handles ButtonEditFiltro.ButtonPressed
         Try
             ' In view mode the search button does nothing.
-            If AccionPrincipal <> CLS_EnumInfo.AccionesCiclo.Visualizar Then
+            If AccionPrincipal <> CLS_EnumInfo.AccionesCiclo.Visualizacion Then
                 GetHelp(sender, 1)
             End If
         Catch ex As Exception
@@ -130,7 +130,7 @@ Partial Public Class AuthorizationCycleWizardForm2
     Private Sub ButtonEditSupervisor_ButtonPressed(sender As Object, e As ButtonPressedEventArgs) Handles ButtonEditSupervisor.ButtonPressed
         Try
             ' In view mode the search button does nothing.
-            If AccionPrincipal <> CLS_EnumInfo.AccionesCiclo.Visualizar Then
+            If AccionPrincipal <> CLS_EnumInfo.AccionesCiclo.Visualizacion Then
                 GetHelp(sender, 2)
             End If
         Catch ex As Exception

@@ -26,7 +26,7 @@ Partial Public Class AuthorizationCycleWizardForm2
 
             ' When an existing cycle is being modified, nothing is created; the grid is only
             ' refreshed.
-            If AccionPrincipal <> CLS_EnumInfo.AccionesCiclo.ModificarCiclo Then
+            If AccionPrincipal <> CLS_EnumInfo.AccionesCiclo.Modificar Then
 
                 Dim necinfo As CLS_iCicloConfigEstacionesInfo
 
@@ -136,7 +136,7 @@ Partial Public Class AuthorizationCycleWizardForm2
             Dim ObjectX = New SignerGroupsForm
             ObjectX.BookId = ButtonEditBook.Tag
             ObjectX.ClaveCiclo = TextEditClaveCiclo.EditValue
-            ObjectX.AccionCiclo = CLS_EnumInfo.AccionesCiclo.AsignarCiclo
+            ObjectX.AccionCiclo = CLS_EnumInfo.AccionesCiclo.Nuevo
             ObjectX.BookName = ButtonEditBook.Text
             ' The form's lists are handed to the dialog. The returned lists are taken back only on
             ' OK.

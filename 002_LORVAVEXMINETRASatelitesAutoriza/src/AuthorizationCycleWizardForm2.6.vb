@@ -25,10 +25,10 @@ Partial Public Class AuthorizationCycleWizardForm2
             If (TempGridCheckMarkEstaciones.SelectedCount = 1) Then
                 Dim EstacionInfo As CLS_iCicloConfigEstacionesInfo = DirectCast(TempGridCheckMarkEstaciones.GetSelectedRow(0), CLS_iCicloConfigEstacionesInfo)
 
-                ' INICIO and FIN are refused here even in VerDetalles mode. Their details are
+                ' INICIO and FIN are refused here even in view mode. Their details are
                 ' never opened from this button.
                 If (EstacionInfo.EstacionInicio = True Or EstacionInfo.EstacionFinal = True) Then
-                    If (AccionPrincipal = CLS_EnumInfo.AccionesCiclo.VerDetalles) Then
+                    If (AccionPrincipal = CLS_EnumInfo.AccionesCiclo.Visualizacion) Then
                         MessageBox.Show("No se puede ver detalles la estacion inicio o fin", "Modificar", MessageBoxButtons.OK)
                     Else
                         MessageBox.Show("No se puede modificar la estacion inicio o fin", "Modificar", MessageBoxButtons.OK)
@@ -41,10 +41,10 @@ Partial Public Class AuthorizationCycleWizardForm2
                     Dim DialogResult As DialogResult = Nothing
                     Dim Form As New SignerGroupsForm
                     'obteniendo info del grupo firmante
-                    If (AccionPrincipal = CLS_EnumInfo.AccionesCiclo.VerDetalles) Then
-                        Form.AccionCiclo = CLS_EnumInfo.AccionesCiclo.VerDetalles
+                    If (AccionPrincipal = CLS_EnumInfo.AccionesCiclo.Visualizacion) Then
+                        Form.AccionCiclo = CLS_EnumInfo.AccionesCiclo.Ver
                     Else
-                        Form.AccionCiclo = CLS_EnumInfo.AccionesCiclo.Edicion
+                        Form.AccionCiclo = CLS_EnumInfo.AccionesCiclo.Editar
                     End If
 
                     Form.IdEstacion = EstacionInfo.Id
@@ -65,8 +65,8 @@ Partial Public Class AuthorizationCycleWizardForm2
                     ' The selection is cleared whatever the dialog returned.
                     TempGridCheckMarkEstaciones.ClearSelection()
 
-                    ' In VerDetalles mode the dialog result is ignored and no list is taken back.
-                    If (AccionPrincipal <> CLS_EnumInfo.AccionesCiclo.VerDetalles) Then
+                    ' In view mode the dialog result is ignored and no list is taken back.
+                    If (AccionPrincipal <> CLS_EnumInfo.AccionesCiclo.Visualizacion) Then
                         If (DialogResult = Windows.Forms.DialogResult.Cancel) Then
                             MessageBox.Show("Accion cancelada", "Modificar", MessageBoxButtons.OK)
                         ElseIf (DialogResult = Windows.Forms.DialogResult.OK) Then
@@ -142,14 +142,14 @@ Partial Public Class AuthorizationCycleWizardForm2
 
                             'Eliminacion de grupos firmantes-usuarios-procesos
                             If (ListEstacionesEliminadasInfo IsNot Nothing AndAlso ListEstacionesEliminadasInfo.Count > 0) Then
-                                For Each rGruposFirmantes As CLS_iCicloConfigGruposFirmantesInfo In ListGruposFirmantesInfo.FindAll(Function(x) x.Clave = rEstacions.Clave)
+                                For Each rGruposFirmantes As CLS_iCicloConfigGruposFirmantesInfo In ListGruposFirmantesInfo.FindAll(Function(x) x.ClaveEstacion = rEstacions.Clave)
                                     GruposFirmantesBAL.Delete(rGruposFirmantes.Id)
 
                                     'Eliminar usuarios del grupo firmante 
                                     If (ListUsuariosFirmantesInfo IsNot Nothing AndAlso ListUsuariosFirmantesInfo.Count > 0) Then
                                         ' Signer users are matched by the station Clave, not by
                                         ' the signer group being iterated.
-                                        For Each rUsuariosFirmantes As CLS_iCicloConfigUsuariosFirmantesInfo In ListUsuariosFirmantesInfo.FindAll(Function(x) x.Clave = rEstacions.Clave)
+                                        For Each rUsuariosFirmantes As CLS_iCicloConfigUsuariosFirmantesInfo In ListUsuariosFirmantesInfo.FindAll(Function(x) x.ClaveEstacion = rEstacions.Clave)
                                             UsuariosFirmantesBAL.Delete(rUsuariosFirmantes.Id)
                                         Next
                                     End If
@@ -158,7 +158,7 @@ Partial Public Class AuthorizationCycleWizardForm2
                                     If (ListBotonesProcesoInfo IsNot Nothing AndAlso ListBotonesProcesoInfo.Count > 0) Then
                                         ' Process buttons are matched by the station Clave, the
                                         ' same way as signer users.
-                                        For Each rBotonProceso As CLS_iCicloGrupoProcesoInfo In ListBotonesProcesoInfo.FindAll(Function(x) x.Clave = rEstacions.Clave)
+                                        For Each rBotonProceso As CLS_iCicloGrupoProcesoInfo In ListBotonesProcesoInfo.FindAll(Function(x) x.ClaveEstacion = rEstacions.Clave)
                                             BotonesProcesoBAL.Delete(rBotonProceso.Id)
                                         Next
                                     End If
@@ -167,9 +167,9 @@ Partial Public Class AuthorizationCycleWizardForm2
 
                             'Eliminacion de reglas de la o las estaciones
                             If (ListReglasInfo IsNot Nothing AndAlso ListReglasInfo.Count > 0) Then
-                                ' Rules link to a station through their Estacion field, which
+                                ' Rules link to a station through their ClaveEstacion field, which
                                 ' holds the station Clave.
-                                For Each rRegla As CLS_iCicloReglasInfo In ListReglasInfo.FindAll(Function(x) x.Estacion = rEstacions.Clave)
+                                For Each rRegla As CLS_iCicloReglasInfo In ListReglasInfo.FindAll(Function(x) x.ClaveEstacion = rEstacions.Clave)
                                     ReglaBAL.Delete(rRegla.Id)
                                 Next
                             End If

@@ -26,7 +26,7 @@ Partial Public Class AuthorizationCycleWizardForm2
                     frm.ClaveEstacion = ClaveEstacion
                     frm.OrdenEntrga = OrdenEntrega
                     frm.NuevaRegla = NuevaRegla
-                    frm.AccionCiclo = CLS_EnumInfo.AccionesCiclo.Modificar
+                    frm.AccionCiclo = CLS_EnumInfo.AccionesCiclo.Actualizar
                     frm.ListaEstacionesInfo = ListEstacionesInfo
                     frm.ListaReglasInfo = ListReglasInfo
                     frm.ClaveCiclo = TextEditClaveCiclo.EditValue

@@ -52,7 +52,7 @@ Partial Public Class AuthorizationCycleWizardForm2
             ' parameters.
             TempForm.Autorizar = True
             TempForm.Rechazar = False
-            TempForm.TipoProcesoCiclo = CLS_EnumInfo.TipoProcesoCiclo.PROCEDIMIENTOS_AND_CONSULTAS
+            TempForm.TipoProcesoCiclo = CLS_EnumInfo.TipoProcesoCiclo.Estaciones
             If TempForm.ShowDialog = DialogResult.OK Then
                 NuevoProcesoEstacionInfo.Detalle = TempForm.NuevosDetallesE
                 TextEditParametrosAutorizarE.Text = TempForm.CadenaParametros
@@ -93,7 +93,7 @@ Partial Public Class AuthorizationCycleWizardForm2
             ' parameters.
             TempForm.Rechazar = True
             TempForm.Autorizar = False
-            TempForm.TipoProcesoCiclo = CLS_EnumInfo.TipoProcesoCiclo.PROCEDIMIENTOS_AND_CONSULTAS
+            TempForm.TipoProcesoCiclo = CLS_EnumInfo.TipoProcesoCiclo.Estaciones
             If TempForm.ShowDialog = DialogResult.OK Then
                 NuevoProcesoEstacionInfo.Detalle = TempForm.NuevosDetallesE
                 TextEditParametrosRechazarE.Text = TempForm.CadenaParametros
@@ -177,7 +177,7 @@ Partial Public Class AuthorizationCycleWizardForm2
             ' again.
             WizardControl1.Pages(6).AllowNext = False
             WizardControl1.Pages(6).AllowBack = False
-            TextEditcveProcesoE.Enabled = True
+            TextEditcveProceso.Enabled = True
             NuevoProcesoInfo = New CLS_iCicloProcesosInfo
             ViewNewAndModifyProcess()
             ' New mode starts with a fresh CLS_iCicloProcesosInfo. This mode relaxes none of the

@@ -35,7 +35,7 @@ Partial Public Class AuthorizationCycleWizardForm2
             prmsformulario.BookId = ButtonEditBook.Tag
             prmsformulario.Autorizar = True
             prmsformulario.Rechazar = False
-            prmsformulario.TipoProcesoCiclo = Core.EntityObjects.CLS_EnumInfo.TipoProcesoCiclo.Logico
+            prmsformulario.TipoProcesoCiclo = Core.EntityObjects.CLS_EnumInfo.TipoProcesoCiclo.Procesos
 
 
             If prmsformulario.ShowDialog() = DialogResult.OK Then
@@ -72,7 +72,7 @@ Partial Public Class AuthorizationCycleWizardForm2
             prmsformulario.BookId = ButtonEditBook.Tag
             prmsformulario.Rechazar = True
             prmsformulario.Autorizar = False
-            prmsformulario.TipoProcesoCiclo = Core.EntityObjects.CLS_EnumInfo.TipoProcesoCiclo.Logico
+            prmsformulario.TipoProcesoCiclo = Core.EntityObjects.CLS_EnumInfo.TipoProcesoCiclo.Procesos
 
             If prmsformulario.ShowDialog() = DialogResult.OK Then
 

@@ -77,6 +77,19 @@ Public Class CycleDetailsForm
 
 #Region "Métodos"
 
+    ''' <summary>
+    ''' Expands every station row with its groups and users (RecursiveExpand on each data row).
+    ''' </summary>
+    Public Sub ExpandStations(ByVal stationsView As GridView)
+        Try
+            For i As Integer = 0 To stationsView.DataRowCount - 1
+                RecursiveExpand(stationsView, i)
+            Next
+        Catch ex As Exception
+            Throw New Exception(String.Format("ExpandStations: {0}", ex.Message))
+        End Try
+    End Sub
+
     Public Sub RecursiveExpand(ByVal masterView As GridView, ByVal masterRowHandle As Integer)
         Try
             ' Relations are expanded from last to first, so relation 0 is the last one expanded on

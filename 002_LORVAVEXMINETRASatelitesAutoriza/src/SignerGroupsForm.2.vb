@@ -1,10 +1,6 @@
 Partial Public Class SignerGroupsForm
     Inherits WinForms.eBookGeneralRibbonForm
 
-    ''' <summary>
-    ''' Before any assignment this reads as an empty list, not Nothing.
-    ''' </summary>
-    Public Property ListaEstacionesOrigenIno As New List(Of Core.EntityObjects.CLS_iCicloConfigEstacionesInfo)
     Dim EstacionBAL As New Core.BusinessLayer.CLS_iCicloConfigEstacionesBAL
     Dim GrupoFirmanteBAL As New Core.BusinessLayer.CLS_iCicloConfigGruposFirmantesBAL
     Dim UsuariosFirmantesBAL As New Core.BusinessLayer.CLS_iCicloConfigUsuariosFirmantesBAL

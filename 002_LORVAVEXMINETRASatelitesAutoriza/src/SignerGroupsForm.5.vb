@@ -127,7 +127,7 @@ Partial Public Class SignerGroupsForm
     Private Sub ButtonEditEstaciones_ButtonPressed(sender As Object, e As ButtonPressedEventArgs) Handles ButtonEditEstaciones.ButtonPressed
         Try
             ' The help lookup is skipped when the cycle is only being consulted.
-            If Not AccionCiclo = CLS_EnumInfo.AccionesCiclo.Consultar Then
+            If Not AccionCiclo = CLS_EnumInfo.AccionesCiclo.Ver Then
                 GetHelp(sender, 3)
             End If
         Catch ex As Exception
@@ -231,20 +231,20 @@ Partial Public Class SignerGroupsForm
                         ' process links, so no user or link points at a missing group.
                         GrupoFirmanteBAL.Delete(grupoAEliminar.Id)
 
-                        For Each UsuarioAEliminar As CLS_iCicloConfigUsuariosFirmantesInfo In ListUsuariosFirmantes.FindAll(Function(x) x.IdGrupoFirmante = grupoAEliminar.Id)
+                        For Each UsuarioAEliminar As CLS_iCicloConfigUsuariosFirmantesInfo In ListUsuariosFirmantes.FindAll(Function(x) x.ClaveCiclo = grupoAEliminar.ClaveCiclo And x.ClaveEstacion = grupoAEliminar.ClaveEstacion And x.ClaveGrupo = grupoAEliminar.ClaveGrupo)
                             UsuariosFirmantesBAL.Delete(UsuarioAEliminar.Id)
                         Next
 
                         ' The in-memory list is trimmed after the store deletes so it keeps
                         ' matching what was removed. The loop above walks a FindAll copy, so it is
                         ' not disturbed.
-                        ListUsuariosFirmantes.RemoveAll(Function(x) x.IdGrupoFirmante = grupoAEliminar.Id)
+                        ListUsuariosFirmantes.RemoveAll(Function(x) x.ClaveCiclo = grupoAEliminar.ClaveCiclo And x.ClaveEstacion = grupoAEliminar.ClaveEstacion And x.ClaveGrupo = grupoAEliminar.ClaveGrupo)
 
-                        For Each GrupoProcesoAEliminar As CLS_iCicloGrupoProcesoInfo In ListGruposProcesos.FindAll(Function(x) x.IdGrupoFirmante = grupoAEliminar.Id)
+                        For Each GrupoProcesoAEliminar As CLS_iCicloGrupoProcesoInfo In ListGruposProcesos.FindAll(Function(x) x.ClaveCiclo = grupoAEliminar.ClaveCiclo And x.ClaveEstacion = grupoAEliminar.ClaveEstacion And x.ClaveGrupo = grupoAEliminar.ClaveGrupo)
                             GruposProcesosBAL.Delete(GrupoProcesoAEliminar.Id)
                         Next
 
-                        ListGruposProcesos.RemoveAll(Function(x) x.IdGrupoFirmante = grupoAEliminar.Id)
+                        ListGruposProcesos.RemoveAll(Function(x) x.ClaveCiclo = grupoAEliminar.ClaveCiclo And x.ClaveEstacion = grupoAEliminar.ClaveEstacion And x.ClaveGrupo = grupoAEliminar.ClaveGrupo)
 
                     Next
 

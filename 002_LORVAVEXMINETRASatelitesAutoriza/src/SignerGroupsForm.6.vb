@@ -151,7 +151,7 @@ Partial Public Class SignerGroupsForm
     Private Sub CompletionWizardPageFinalizar_PageValidating(ByVal sender As Object, ByVal e As DevExpress.XtraWizard.WizardPageValidatingEventArgs) Handles CompletionWizardPageFinalizar.PageValidating
         Try
 
-            If Not EstacionBAL.ValidateStationKey(CodeTextEdit.EditValue, Me.ClaveCiclo, Me.EstacionInfo.Id) And Me.AccionCiclo = CLS_EnumInfo.AccionesCiclo.Agregar Then
+            If Not EstacionBAL.ValidateStationKey(CodeTextEdit.EditValue, Me.ClaveCiclo, Me.EstacionInfo.Id) And Me.AccionCiclo = CLS_EnumInfo.AccionesCiclo.Nuevo Then
                 Me.CodeTextEdit.Focus()
                 ' Puts the caret at the start of the code editor so the key can be corrected.
                 Me.CodeTextEdit.Select(0, 0)
@@ -410,6 +410,181 @@ Partial Public Class SignerGroupsForm
         End Try
 
     End Sub
+
+#End Region
+
+#Region "Estacion y grupos firmantes"
+
+    ''' <summary>
+    ''' Order proposed for a new station: one after the highest station other than EST-FIN, that is
+    ''' the place FIN holds. The cycle wizard moves FIN after the new station once it is added.
+    ''' </summary>
+    Private Function NuevoOrdenEstacion() As Integer
+        Try
+            Return ListaEstacionesOrigenIno.FindAll(Function(x) x.Clave <> "EST-FIN").Select(Function(x) x.OrdenEstacion).DefaultIfEmpty(0).Max() + 1
+        Catch ex As Exception
+            Throw New Exception($"NuevoOrdenEstacion: {ex.Message}")
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' False when another station of this cycle in ListaEstacionesOrigenIno already uses the key in
+    ''' CodeTextEdit. It covers the stations not saved yet, which ValidateStationKey cannot see.
+    ''' </summary>
+    Private Function ValidarClaveEstacion() As Boolean
+        Try
+            Return ListaEstacionesOrigenIno.FindAll(Function(x) x.ClaveCicloEstacion = ClaveCiclo And x.Clave = CodeTextEdit.EditValue And x.Id <> EstacionInfo.Id).Count = 0
+        Catch ex As Exception
+            Throw New Exception($"ValidarClaveEstacion: {ex.Message}")
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' False when the group key in TextEditClaveGrupo is already in ListGruposFirmantes for this
+    ''' cycle and station.
+    ''' </summary>
+    Private Function ValidateKeyGroup() As Boolean
+        Try
+            Return ListGruposFirmantes.FindAll(Function(x) x.ClaveCiclo = ClaveCiclo And x.ClaveEstacion = CodeTextEdit.EditValue And x.ClaveGrupo = TextEditClaveGrupo.EditValue).Count = 0
+        Catch ex As Exception
+            Throw New Exception($"ValidateKeyGroup: {ex.Message}")
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Every check shows its own message, as in the cycle wizard, and the result is True only when
+    ''' all pass.
+    ''' </summary>
+    Private Function ValidateSigningGroup() As Boolean
+        Try
+            Dim isValid As Boolean = True
+            If String.IsNullOrEmpty(TextEditClaveGrupo.EditValue) Then
+                MessageBox.Show("El campo clave grupo es obligatorio.", "Validar", MessageBoxButtons.OK)
+                TextEditClaveGrupo.Focus()
+                isValid = False
+            End If
+            If String.IsNullOrEmpty(TextEditNombreGrupo.EditValue) Then
+                MessageBox.Show("El campo nombre grupo es obligatorio.", "Validar", MessageBoxButtons.OK)
+                TextEditNombreGrupo.Focus()
+                isValid = False
+            End If
+            Return isValid
+        Catch ex As Exception
+            MessageBox.Show($"ValidateSigningGroup: {ex.Message}", "Error", MessageBoxButtons.OK)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Builds the new group from the editor and saves it. The Id returned by Save is set on the group,
+    ''' as the modify path does.
+    ''' </summary>
+    Private Function EndBindingGrupoFirmante() As CLS_iCicloConfigGruposFirmantesInfo
+        Try
+            Dim Grupo As New CLS_iCicloConfigGruposFirmantesInfo With {
+                .ClaveCiclo = ClaveCiclo,
+                .ClaveEstacion = CodeTextEdit.EditValue,
+                .ClaveGrupo = TextEditClaveGrupo.EditValue,
+                .Nombre = TextEditNombreGrupo.EditValue,
+                .Descripcion = MemoEditDescripcionGrupo.EditValue,
+                .OrdenEntrega = TextEditOrdenEntrega.EditValue
+            }
+            Grupo.Id = GrupoFirmanteBAL.Save(Grupo)
+            Return Grupo
+        Catch ex As Exception
+            Throw New Exception($"EndBindingGrupoFirmante: {ex.Message}")
+        End Try
+    End Function
+
+    Private Sub LoadSignerGroup(ByVal Grupo As CLS_iCicloConfigGruposFirmantesInfo)
+        Try
+            TextEditClaveGrupo.EditValue = Grupo.ClaveGrupo
+            TextEditNombreGrupo.EditValue = Grupo.Nombre
+            MemoEditDescripcionGrupo.EditValue = Grupo.Descripcion
+            TextEditOrdenEntrega.EditValue = Grupo.OrdenEntrega
+        Catch ex As Exception
+            MessageBox.Show($"LoadSignerGroup: {ex.Message}", "Error", MessageBoxButtons.OK)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Shows the group editor. Nuevo, Modificar and Eliminar stay off until Confirmar or Cancelar.
+    ''' </summary>
+    Private Sub ActivateButtons()
+        LayoutControlItemPanelGrupo.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
+        SimpleButtonNuevoGrupo.Enabled = False
+        SimpleButtonModificarGrupo.Enabled = False
+        SimpleButtonEliminarGrupo.Enabled = False
+        SimpleButtonConfirmarGrupo.Visible = True
+        SimpleButtonCancelarGrupo.Visible = True
+    End Sub
+
+    Private Sub DisableButtons()
+        LayoutControlItemPanelGrupo.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
+        SimpleButtonNuevoGrupo.Enabled = True
+        SimpleButtonModificarGrupo.Enabled = True
+        SimpleButtonEliminarGrupo.Enabled = True
+        SimpleButtonConfirmarGrupo.Visible = False
+        SimpleButtonCancelarGrupo.Visible = False
+    End Sub
+
+    Private Sub CleanGroup()
+        TextEditClaveGrupo.EditValue = ""
+        TextEditNombreGrupo.EditValue = ""
+        MemoEditDescripcionGrupo.EditValue = ""
+        TextEditOrdenEntrega.EditValue = 1
+        FiltroButtonEdit.EditValue = ""
+    End Sub
+
+    ''' <summary>
+    ''' Ver mode: the station, its groups, users and process buttons are shown but cannot be changed.
+    ''' </summary>
+    Private Sub LockControls()
+        For Each Editor As Control In New Control() {CodeTextEdit, NameTextEdit, DescriptionTextEdit, BookIdButtonEdit, ButtonEditClaveCiclo,
+            SpinEditOrdenEstacion, TextEditMinFirmas, TextEditTiempoLimite, CheckEditOrden, CheckEditCambiar, ButtonEditEstaciones, CheckEditEjectProcess,
+            SimpleButtonNuevoGrupo, SimpleButtonModificarGrupo, SimpleButtonEliminarGrupo, SimpleButtonNuevoUsuario, SimpleButtonModificarUsuario,
+            SimpleButtonEliminarUsuario, SimpleButtonAgregar, SimpleButtonModificar, SimpleButtonEliminar}
+            Editor.Enabled = False
+        Next
+    End Sub
+
+#End Region
+
+#Region "Botones de procesos"
+
+    ''' <summary>
+    ''' Opens the process button editor xCFC210010 for a button of the group. The editor saves the
+    ''' button itself; the result is the button on OK, or Nothing when it is cancelled.
+    ''' </summary>
+    Private Function OpenOptionProcesses(ByVal ClaveCiclo As String, ByVal ClaveEstacion As String, ByVal ClaveGrupo As String, ByVal Accion As CLS_EnumInfo.AccionesCiclo, ByVal ProcessInfo As CLS_iCicloGrupoProcesoInfo) As CLS_iCicloGrupoProcesoInfo
+        Try
+            Using Editor As New xCFC210010
+                Editor.ClaveCiclo = ClaveCiclo
+                Editor.ClaveEstacion = ClaveEstacion
+                Editor.ClaveGrupo = ClaveGrupo
+                Editor.Accion = Accion
+                Editor.ProcessInfo = ProcessInfo
+                Editor.ListGruposProcesos = ListGruposProcesos
+                If Editor.ShowDialog() = System.Windows.Forms.DialogResult.OK Then Return Editor.ProcessInfo
+            End Using
+            Return Nothing
+        Catch ex As Exception
+            MessageBox.Show($"OpenOptionProcesses: {ex.Message}", "Error", MessageBoxButtons.OK)
+            Return Nothing
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' False when the key is used by another button of the group in ListGruposProcesos. The edited
+    ''' row already holds the new key, so one match is the row itself.
+    ''' </summary>
+    Private Function ValidateProcessKey(ByVal ClaveGrupo As String, ByVal ClaveProceso As String) As Boolean
+        Try
+            Return ListGruposProcesos.FindAll(Function(x) x.ClaveCiclo = ClaveCiclo And x.ClaveEstacion = CodeTextEdit.EditValue And x.ClaveGrupo = ClaveGrupo And x.ClaveBotonProceso = ClaveProceso).Count <= 1
+        Catch ex As Exception
+            Throw New Exception($"ValidateProcessKey: {ex.Message}")
+        End Try
+    End Function
 
 #End Region
 

@@ -149,7 +149,7 @@ Partial Public Class SignerGroupsForm
 
             ' If this returns Nothing, nothing is saved, but the grid below is still
             ' refreshed.
-            Dim OpcionProceso = OpenOptionProcesses(ClaveCiclo, CodeTextEdit.EditValue, ClaveGrupoProcessTMP, CLS_EnumInfo.AccionesCiclo.Nuevo, Nothing)
+            Dim OpcionProceso = OpenOptionProcesses(ClaveCiclo, CodeTextEdit.EditValue, ClaveGrupoProcessTMP, CLS_EnumInfo.AccionesCiclo.Agregar, Nothing)
             If OpcionProceso IsNot Nothing Then
                 ' The id returned by Save is set on the object before it joins the list, so
                 ' the in-memory copy carries its stored id.
@@ -188,7 +188,7 @@ Partial Public Class SignerGroupsForm
                 Dim CicloTMP As CLS_iCicloGrupoProcesoInfo = CType(TempGridCheckMarkProcesosGrupos.GetSelectedRow(0), CLS_iCicloGrupoProcesoInfo)
 
                 If Not CicloTMP Is Nothing Then
-                    Dim OpcionProceso = OpenOptionProcesses(ClaveCiclo, CodeTextEdit.EditValue, ClaveGrupoProcessTMP, CLS_EnumInfo.AccionesCiclo.Modificar, CicloTMP)
+                    Dim OpcionProceso = OpenOptionProcesses(ClaveCiclo, CodeTextEdit.EditValue, ClaveGrupoProcessTMP, CLS_EnumInfo.AccionesCiclo.Editar, CicloTMP)
 
                     If Not OpcionProceso Is Nothing Then
                         ' The group key is read again from the focused process tree node, so

@@ -586,7 +586,7 @@ Public Class DocumentDetailsForm
     End Sub
 
     ''' <summary>
-    ''' Sets which actions are available. Only MiBuzon looks up the pending document; every other
+    ''' Sets which actions are available. Only DocumentosPendientes looks up the pending document; every other
     ''' section listed disables all actions and keeps Calendario and Historial on. A section not
     ''' listed leaves the buttons as they were. Transferir, Confirmar and EnteradoRechazo have
     ''' designer Visibility Never, and enabling them does not show them.
@@ -598,7 +598,7 @@ Public Class DocumentDetailsForm
             ' One pending-documents table per cycle: ClaveCiclo "X1" gives
             ' "iCicloDocumentosPendientes_X1", read by Folio.
             Dim TablaDocumentos As String = String.Format("{0}_{1}", "iCicloDocumentosPendientes", Me.ClaveCiclo)
-            If SeccionSeleccionada = Core.EntityObjects.CLS_EnumInfo.Seccion.MiBuzon Then
+            If SeccionSeleccionada = Core.EntityObjects.CLS_EnumInfo.Seccion.DocumentosPendientes Then
                 BarButtonItemFirmar.Enabled = True
                 BarButtonItemRechazar.Enabled = True
                 BarButtonItemTranferir.Enabled = True
@@ -661,7 +661,7 @@ Public Class DocumentDetailsForm
                         End If
                     End If
                 End If
-            ElseIf SeccionSeleccionada = Core.EntityObjects.CLS_EnumInfo.Seccion.Firmados Then
+            ElseIf SeccionSeleccionada = Core.EntityObjects.CLS_EnumInfo.Seccion.DocumentosFirmados Then
                 BarButtonItemFirmar.Enabled = False
                 BarButtonItemRechazar.Enabled = False
                 BarButtonItemTranferir.Enabled = False
@@ -669,7 +669,7 @@ Public Class DocumentDetailsForm
                 BarButtonItemEnteradoRechazo.Enabled = False
                 BarButtonItemCalendario.Enabled = True
                 BarButtonItemHistorial.Enabled = True
-            ElseIf SeccionSeleccionada = Core.EntityObjects.CLS_EnumInfo.Seccion.TranferidosPorMi Then
+            ElseIf SeccionSeleccionada = Core.EntityObjects.CLS_EnumInfo.Seccion.DocumentosTransferidos Then
                 BarButtonItemFirmar.Enabled = False
                 BarButtonItemRechazar.Enabled = False
                 BarButtonItemTranferir.Enabled = False
@@ -685,7 +685,7 @@ Public Class DocumentDetailsForm
                 BarButtonItemEnteradoRechazo.Enabled = False
                 BarButtonItemCalendario.Enabled = True
                 BarButtonItemHistorial.Enabled = True
-            ElseIf SeccionSeleccionada = Core.EntityObjects.CLS_EnumInfo.Seccion.Rechazados Then
+            ElseIf SeccionSeleccionada = Core.EntityObjects.CLS_EnumInfo.Seccion.DocumentosRechazados Then
                 BarButtonItemFirmar.Enabled = False
                 BarButtonItemRechazar.Enabled = False
                 BarButtonItemTranferir.Enabled = False

@@ -53,8 +53,8 @@ Namespace Buzon
 
                 ' The trimmed item name is compared with the upper-cased SufijosResumen name, so
                 ' nav items must be named in upper case to match.
-                If e.Link.ItemName.Trim() = EntityObjects.CLS_EnumInfo.SufijosResumen.PORFIRMAR.ToString().ToUpper Then
-                    seccion = EntityObjects.CLS_EnumInfo.Seccion.PORFIRMAR
+                If e.Link.ItemName.Trim() = EntityObjects.CLS_EnumInfo.SufijosResumen.DP.ToString().ToUpper Then
+                    seccion = EntityObjects.CLS_EnumInfo.Seccion.DocumentosPendientes
                     BarButtonItemVer.Enabled = True
                     BarButtonItemFirmar.Enabled = True
                     BarButtonItemRechazar.Enabled = True
@@ -64,8 +64,8 @@ Namespace Buzon
                     BarButtonItemCalendario.Enabled = True
                     BarButtonItemHistorialDoc.Enabled = True
 
-                ElseIf e.Link.ItemName.Trim() = EntityObjects.CLS_EnumInfo.SufijosResumen.FIRMADOS.ToString().ToUpper Then
-                    seccion = EntityObjects.CLS_EnumInfo.Seccion.FIRMADOS
+                ElseIf e.Link.ItemName.Trim() = EntityObjects.CLS_EnumInfo.SufijosResumen.DF.ToString().ToUpper Then
+                    seccion = EntityObjects.CLS_EnumInfo.Seccion.DocumentosFirmados
 
                     BarButtonItemVer.Enabled = True
                     BarButtonItemFirmar.Enabled = False
@@ -76,8 +76,8 @@ Namespace Buzon
                     BarButtonItemCalendario.Enabled = True
                     BarButtonItemHistorialDoc.Enabled = True
 
-                ElseIf e.Link.ItemName.Trim() = EntityObjects.CLS_EnumInfo.SufijosResumen.ENTERADO.ToString().ToUpper Then
-                    seccion = EntityObjects.CLS_EnumInfo.Seccion.ENTERADO
+                ElseIf e.Link.ItemName.Trim() = EntityObjects.CLS_EnumInfo.SufijosResumen.DFN.ToString().ToUpper Then
+                    seccion = EntityObjects.CLS_EnumInfo.Seccion.DocumentosFinalizados
 
                     BarButtonItemVer.Enabled = True
                     BarButtonItemFirmar.Enabled = False
@@ -88,8 +88,8 @@ Namespace Buzon
                     BarButtonItemCalendario.Enabled = True
                     BarButtonItemHistorialDoc.Enabled = True
 
-                ElseIf e.Link.ItemName.Trim() = EntityObjects.CLS_EnumInfo.SufijosResumen.TRANSFIRIO.ToString().ToUpper Then
-                    seccion = EntityObjects.CLS_EnumInfo.Seccion.TRANSFIRIO
+                ElseIf e.Link.ItemName.Trim() = EntityObjects.CLS_EnumInfo.SufijosResumen.DT.ToString().ToUpper Then
+                    seccion = EntityObjects.CLS_EnumInfo.Seccion.DocumentosTransferidos
 
                     BarButtonItemVer.Enabled = True
                     BarButtonItemFirmar.Enabled = False
@@ -100,8 +100,8 @@ Namespace Buzon
                     BarButtonItemCalendario.Enabled = True
                     BarButtonItemHistorialDoc.Enabled = True
 
-                ElseIf e.Link.ItemName.Trim() = EntityObjects.CLS_EnumInfo.SufijosResumen.NOAUTORIZADOS.ToString().ToUpper Then
-                    seccion = EntityObjects.CLS_EnumInfo.Seccion.NOAUTORIZADOS
+                ElseIf e.Link.ItemName.Trim() = EntityObjects.CLS_EnumInfo.SufijosResumen.DE.ToString().ToUpper Then
+                    seccion = EntityObjects.CLS_EnumInfo.Seccion.DocumentosEscalados
 
                     BarButtonItemVer.Enabled = True
                     BarButtonItemFirmar.Enabled = False
@@ -112,8 +112,8 @@ Namespace Buzon
                     BarButtonItemCalendario.Enabled = True
                     BarButtonItemHistorialDoc.Enabled = True
 
-                ElseIf e.Link.ItemName.Trim() = EntityObjects.CLS_EnumInfo.SufijosResumen.RECHAZOS.ToString().ToUpper Then
-                    seccion = EntityObjects.CLS_EnumInfo.Seccion.RECHAZOS
+                ElseIf e.Link.ItemName.Trim() = EntityObjects.CLS_EnumInfo.SufijosResumen.DR.ToString().ToUpper Then
+                    seccion = EntityObjects.CLS_EnumInfo.Seccion.DocumentosRechazados
 
                     BarButtonItemVer.Enabled = True
                     BarButtonItemFirmar.Enabled = False
@@ -125,7 +125,7 @@ Namespace Buzon
                     BarButtonItemHistorialDoc.Enabled = True
 
                 ElseIf e.Link.ItemName.Trim() = EntityObjects.CLS_EnumInfo.SufijosResumen.TODOS.ToString().ToUpper Then
-                    seccion = EntityObjects.CLS_EnumInfo.Seccion.TODOS
+                    seccion = EntityObjects.CLS_EnumInfo.Seccion.Todos
                 End If
 
                 ' If the item name matches no suffix, seccion keeps its default enum value of
@@ -133,7 +133,7 @@ Namespace Buzon
                 SeccionSeleccionada = seccion
 
                 ' On the first load or after a group click, the full Start runs and always opens
-                ' the PORFIRMAR section, whatever item was picked. Otherwise the cached dsSeccion
+                ' the DocumentosPendientes section, whatever item was picked. Otherwise the cached dsSeccion
                 ' is reloaded for the picked section.
                 If PrimerCarga Or PresionarGrupo Then
                     ' Every BuzonBAL call in this form is preceded by these same three settings.
@@ -144,7 +144,7 @@ Namespace Buzon
                     ' Group.Tag must hold a value CInt accepts, or the exception is shown through
                     ' the catch below. The title puts the group caption and the item caption on
                     ' two lines.
-                    BuzonBAL.Start(e.Link.Group.Name, EntityObjects.CLS_EnumInfo.Seccion.PORFIRMAR, CInt(e.Link.Group.Tag), $"CICLO: {e.Link.Group.Caption}{vbCrLf}{e.Link.Item.Caption}", Supervisor)
+                    BuzonBAL.Start(e.Link.Group.Name, EntityObjects.CLS_EnumInfo.Seccion.DocumentosPendientes, CInt(e.Link.Group.Tag), $"CICLO: {e.Link.Group.Caption}{vbCrLf}{e.Link.Item.Caption}", Supervisor)
 
                 ElseIf dsSeccion IsNot Nothing Then
                     BuzonBAL.SetIsAuto(False)
@@ -267,26 +267,26 @@ Namespace Buzon
                 Dim bFlagCurrentRechazado As Boolean = False
                 Dim ESenterado As Boolean = False
 
-                If SeccionSeleccionada = EntityObjects.CLS_EnumInfo.Seccion.PORFIRMAR Then
+                If SeccionSeleccionada = EntityObjects.CLS_EnumInfo.Seccion.DocumentosPendientes Then
                     nsFirmado = CBool(CurrentRowView("FIRMADO").ToString())
                     bFlagCurrentVisto = CBool(CurrentRowView("VISTO").ToString())
                     bFlagCurrentRechazado = CBool(CurrentRowView("RECHAZADO").ToString())
                 End If
-                ' ENTERADO rows always open as seen and acknowledged, with no column read.
-                If SeccionSeleccionada = EntityObjects.CLS_EnumInfo.Seccion.ENTERADO Then
+                ' DocumentosFinalizados rows always open as seen and acknowledged, with no column read.
+                If SeccionSeleccionada = EntityObjects.CLS_EnumInfo.Seccion.DocumentosFinalizados Then
 
                     ESenterado = True
                     bFlagCurrentVisto = True
 
                 End If
 
-                If SeccionSeleccionada = EntityObjects.CLS_EnumInfo.Seccion.FIRMADOS Then
+                If SeccionSeleccionada = EntityObjects.CLS_EnumInfo.Seccion.DocumentosFirmados Then
                     bFlagCurrentVisto = CBool(CurrentRowView("VISTO").ToString())
                     nsFirmado = True
                 End If
 
-                ' TRANSFIRIO rows always open as rejected. Only VISTO is read.
-                If SeccionSeleccionada = EntityObjects.CLS_EnumInfo.Seccion.TRANSFIRIO Then
+                ' DocumentosTransferidos rows always open as rejected. Only VISTO is read.
+                If SeccionSeleccionada = EntityObjects.CLS_EnumInfo.Seccion.DocumentosTransferidos Then
                     bFlagCurrentVisto = CBool(CurrentRowView("VISTO").ToString())
                     bFlagCurrentRechazado = True
                 End If
@@ -323,24 +323,24 @@ Namespace Buzon
                     Dim bFlagCurrentRechazado As Boolean = False
                     Dim ESenterado As Boolean = False
 
-                    If SeccionSeleccionada = EntityObjects.CLS_EnumInfo.Seccion.PORFIRMAR Then
+                    If SeccionSeleccionada = EntityObjects.CLS_EnumInfo.Seccion.DocumentosPendientes Then
                         nsFirmado = CBool((TryCast(TempGridCheckMarksSelection.GetSelectedRow(0), DataRowView))("FIRMADO"))
                         bFlagCurrentVisto = CBool((TryCast(TempGridCheckMarksSelection.GetSelectedRow(0), DataRowView))("VISTO"))
                         bFlagCurrentRechazado = CBool((TryCast(TempGridCheckMarksSelection.GetSelectedRow(0), DataRowView))("RECHAZADO"))
                     End If
 
-                    If SeccionSeleccionada = EntityObjects.CLS_EnumInfo.Seccion.ENTERADO Then
+                    If SeccionSeleccionada = EntityObjects.CLS_EnumInfo.Seccion.DocumentosFinalizados Then
                         ESenterado = True
                         bFlagCurrentVisto = True
 
                     End If
 
-                    If SeccionSeleccionada = EntityObjects.CLS_EnumInfo.Seccion.FIRMADOS Then
+                    If SeccionSeleccionada = EntityObjects.CLS_EnumInfo.Seccion.DocumentosFirmados Then
                         bFlagCurrentVisto = CBool((TryCast(TempGridCheckMarksSelection.GetSelectedRow(0), DataRowView))("VISTO"))
                         nsFirmado = True
                     End If
 
-                    If SeccionSeleccionada = EntityObjects.CLS_EnumInfo.Seccion.TRANSFIRIO Then
+                    If SeccionSeleccionada = EntityObjects.CLS_EnumInfo.Seccion.DocumentosTransferidos Then
                         bFlagCurrentVisto = CBool((TryCast(TempGridCheckMarksSelection.GetSelectedRow(0), DataRowView))("VISTO"))
                         bFlagCurrentRechazado = True
                     End If

@@ -301,7 +301,7 @@ Partial Public Class DocumentInboxForm
 
     ''' <summary>
     ''' Sets which group buttons are visible and which action buttons are enabled for the focused
-    ''' document. Only the Entrada section is handled. In other sections, and with no focused row,
+    ''' document. Only the DocumentosPendientes section is handled. In other sections, and with no focused row,
     ''' every button keeps its previous state.
     ''' </summary>
     Private Sub GridControlDocumentos_Click(sender As Object, e As EventArgs) Handles GridControlDocumentos.Click
@@ -311,7 +311,7 @@ Partial Public Class DocumentInboxForm
             Dim FocusedRow As DataRow = GridViewDocumentos.GetFocusedDataRow()
             If FocusedRow IsNot Nothing Then
 
-                If SeccionSeleccionada = CLS_EnumInfo.Seccion.Entrada Then
+                If SeccionSeleccionada = CLS_EnumInfo.Seccion.DocumentosPendientes Then
                     Dim i As Integer = 0
                     ' Every item in RibbonPageGroupGrupal must be a BarButtonItem tagged with a
                     ' CLS_iCicloGrupoProcesoInfo, or the casts below throw and the error is shown.

@@ -24,13 +24,6 @@ Namespace Buzon
 Partial Public Class DocumentInboxForm
     Inherits LORVAVEX.MINETRA.WinForms.eBookGeneralRibbonForm
 
-#Region "PROPIEDADES PUBLICAS"
-    ''' <summary>
-    ''' When True, a transfer uses the FIRMANTE initials from the row instead of the current user's
-    ''' initials.
-    ''' </summary>
-    Public Property Supervisor As Boolean
-#End Region
 
 #Region "EVENTOS ITEM BARBUTTON"
     ''' <summary>
@@ -285,9 +278,9 @@ Partial Public Class DocumentInboxForm
                         ' The station type given to the transfer form follows SeguirOrden in the
                         ' origin station's config.
                         If ConfigBookOrigen.SeguirOrden Then
-                            .TipoEstacion = CLS_EnumInfo.TiposEstacion.EstacionOrden
+                            .TipoEstacion = CLS_EnumInfo.TiposEstacion.PorOrdenEntrega
                         Else
-                            .TipoEstacion = CLS_EnumInfo.TiposEstacion.Estacion
+                            .TipoEstacion = CLS_EnumInfo.TiposEstacion.LibreAcceso
                         End If
 
                         If .ShowDialog = Windows.Forms.DialogResult.OK Then

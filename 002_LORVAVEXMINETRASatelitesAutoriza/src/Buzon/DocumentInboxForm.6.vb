@@ -14,10 +14,6 @@ Partial Public Class DocumentInboxForm
 #End Region
 
 
-#Region "Propiedades"
-    Public Property Supervisor As Boolean
-
-#End Region
 
 #Region "Procedimientos"
 

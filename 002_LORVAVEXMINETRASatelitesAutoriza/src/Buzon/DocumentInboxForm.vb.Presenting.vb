@@ -406,7 +406,7 @@ Partial Public Class DocumentInboxForm
             Dim IntegradorConfigInfo As LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.InternalBooks.CLS_IntegratorConfig_Info = intBAL.GetIntegratorConfig(SistemaSufijo)
 
             If IntegradorConfigInfo IsNot Nothing AndAlso IntegradorConfigInfo.Id > 0 Then
-                Dim X As New xCFC200010
+                Dim X As New DocumentDetailsForm
                 X.IntegratorId = IntegradorConfigInfo.Id
                 X.SelectedId = ClientId
                 X.ClaveCiclo = ClaveCiclo

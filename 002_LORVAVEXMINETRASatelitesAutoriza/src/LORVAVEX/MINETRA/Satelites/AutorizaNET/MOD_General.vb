@@ -428,5 +428,25 @@ Module MOD_General
 
     End Sub
 
+    ''' <summary>
+    ''' This uses the same Tag and Text convention as GetHelp: the id goes in Tag and the name
+    ''' in Text.
+    ''' </summary>
+    Public Sub BookHelp(ByRef Sender As Object)
+        Try
+            Using GB As New SelectBookForm
+                If GB.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                    ' An id of 0 or less leaves the sender unchanged.
+                    If GB.SelectedBookId > 0 Then
+                        Sender.Tag = GB.SelectedBookId
+                        Sender.Text = GB.SelectedBookName
+                    End If
+                End If
+            End Using
+        Catch ex As Exception
+            MessageBox.Show($"BookHelp: {ex.Message}", "Error", MessageBoxButtons.OK)
+        End Try
+    End Sub
+
 End Module
 End Namespace

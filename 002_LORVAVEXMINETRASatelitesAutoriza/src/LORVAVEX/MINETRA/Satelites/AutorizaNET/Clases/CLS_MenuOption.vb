@@ -227,7 +227,7 @@ Public Class CLS_MenuOption
             End If
             Dim mydiagram As DevExpress.XtraDiagram.DiagramControl = New DevExpress.XtraDiagram.DiagramControl
             mydiagram = MOD_General.GetDiagram(lcicloEO.Clave, lcicloEO.Nombre)
-            Dim frm As New xCFC160010
+            Dim frm As New DiagramForm
             frm.DiagramControl = mydiagram
             frm.ClaveCiclo = lcicloEO.Clave
             frm.NombreCiclo = lcicloEO.Nombre
