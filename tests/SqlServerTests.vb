@@ -25,3 +25,19 @@ Public Class SqlServerTests
         Assert.Contains("usp_NoExiste", ex.Message)
     End Sub
 End Class
+
+<Collection("Database")>
+Public Class ScriptTests
+
+    <Fact>
+    Public Sub GeneratedReportProcedureRunsWithItsCursorsAndReturnsRows()
+        Dim Demo As New CicloDemo("SCRIPT1")
+        Assert.Equal("0|true|OK|||||||", Demo.Guardar(Importar:=True))
+        Call New LORVAVEX.MINETRA.Satelites.AutorizaNET.Core.BusinessLayer.CLS_iCicloIntemedioBAL().ValidateCycleDocument()
+        Dim Resultado As Boolean
+        Dim Buzon As New LORVAVEX.MINETRA.Satelites.AutorizaNET.Core.BusinessLayer.Procesos.CLS_Buzon()
+        Dim Documentos As DataSet = Buzon.LoadDigitalDocuments(Resultado, "SCRIPT1", Demo.BookId, True)
+        Assert.True(Resultado)
+        Assert.Equal(5, Documentos.Tables("DP").Rows.Count)
+    End Sub
+End Class

@@ -311,6 +311,18 @@ Namespace DevExpress.XtraEditors.Repository
                 _value = If(value, "") : OnChanged()
             End Set
         End Property
+        ''' <summary>DisplayMember of the row whose ValueMember equals value (Nothing when there is none).</summary>
+        Friend Function DisplayTextOf(value As Object) As String
+            If value Is Nothing OrElse _value = "" OrElse _display = "" Then Return Nothing
+            Dim list = TryCast(ListBindingHelper.GetList(BindableSource()), IList)
+            If list Is Nothing Then Return Nothing
+            For Each item In list
+                Dim props = TypeDescriptor.GetProperties(item)
+                Dim v = props.Find(_value, True)?.GetValue(item)
+                If Object.Equals(v, value) OrElse (v IsNot Nothing AndAlso Convert.ToString(v) = Convert.ToString(value)) Then Return Convert.ToString(props.Find(_display, True)?.GetValue(item))
+            Next
+            Return Nothing
+        End Function
         ''' <summary>The data source as a list a ComboBox can bind (IEnumerable results are copied).</summary>
         Friend Function BindableSource() As Object
             If _ds Is Nothing OrElse TypeOf _ds Is IList OrElse TypeOf _ds Is IListSource Then Return _ds

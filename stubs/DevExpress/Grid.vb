@@ -193,6 +193,8 @@ Namespace DevExpress.XtraGrid
             Dim props = ItemProperties()
             Dim editable = v.OptionsBehavior.Editable AndAlso Not v.OptionsBehavior.ReadOnly
             AutoSizeColumnsMode = If(v.OptionsView.ColumnAutoWidth, DataGridViewAutoSizeColumnsMode.Fill, DataGridViewAutoSizeColumnsMode.None)
+            ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing
+            ColumnHeadersHeight = HeaderHeight + CaptionHeight(v)
             For Each gc In shown
                 Dim col As DataGridViewColumn
                 Dim pd = props.Find(gc.FieldName, True)
@@ -207,8 +209,8 @@ Namespace DevExpress.XtraGrid
                 ElseIf TypeOf ri Is RepositoryItemLookUpEdit Then
                     Dim lk = DirectCast(ri, RepositoryItemLookUpEdit)
                     Dim cb As New DataGridViewComboBoxColumn With {.FlatStyle = FlatStyle.Flat, .DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing}
-                    cb.DataSource = lk.BindableSource()
                     cb.DisplayMember = lk.DisplayMember : cb.ValueMember = lk.ValueMember
+                    cb.DataSource = lk.BindableSource()
                     col = cb
                 Else
                     col = New DataGridViewTextBoxColumn()
@@ -258,6 +260,38 @@ Namespace DevExpress.XtraGrid
         End Sub
 #End Region
 
+#Region "View caption (a band above the column headers)"
+        Private ReadOnly Property HeaderHeight As Integer
+            Get
+                Return Font.Height + 9
+            End Get
+        End Property
+        Private Function CaptionHeight(v As GridView) As Integer
+            Return If(v IsNot Nothing AndAlso v.OptionsView.ShowViewCaption, Font.Height + 8, 0)
+        End Function
+        Protected Overrides Sub OnCellPainting(e As DataGridViewCellPaintingEventArgs)
+            MyBase.OnCellPainting(e)
+            Dim h = CaptionHeight(View)
+            If e.RowIndex <> -1 OrElse h = 0 OrElse e.Handled Then Return
+            Dim r = e.CellBounds
+            Dim lower As New Rectangle(r.X, r.Y + h, r.Width, r.Height - h)
+            e.Graphics.FillRectangle(SystemBrushes.Control, r)
+            Dim glyph = If(e.ColumnIndex >= 0, Columns(e.ColumnIndex).HeaderCell.SortGlyphDirection, SortOrder.None)
+            Dim text = Convert.ToString(e.Value) & If(glyph = SortOrder.Ascending, " ▲", If(glyph = SortOrder.Descending, " ▼", ""))
+            TextRenderer.DrawText(e.Graphics, text, ColumnHeadersDefaultCellStyle.Font, New Rectangle(lower.X + 3, lower.Y, lower.Width - 4, lower.Height), ForeColor, TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis)
+            e.Graphics.DrawRectangle(SystemPens.ControlDark, lower.X, lower.Y, lower.Width - 1, lower.Height - 1)
+            e.Handled = True
+        End Sub
+        Protected Overrides Sub OnPaint(e As PaintEventArgs)
+            MyBase.OnPaint(e)
+            Dim h = CaptionHeight(View)
+            If h = 0 OrElse Not ColumnHeadersVisible Then Return
+            Dim band As New Rectangle(0, 0, ClientSize.Width, h)
+            e.Graphics.FillRectangle(SystemBrushes.ControlLight, band)
+            TextRenderer.DrawText(e.Graphics, View.ViewCaption, New Font(Font, FontStyle.Bold), band, ForeColor, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis)
+        End Sub
+#End Region
+
 #Region "Events of the grid raised as view events"
         Protected Overrides Sub OnCellFormatting(e As DataGridViewCellFormattingEventArgs)
             MyBase.OnCellFormatting(e)
@@ -269,6 +303,11 @@ Namespace DevExpress.XtraGrid
             If img IsNot Nothing Then
                 Dim it = img.Items.FirstOrDefault(Function(x) Object.Equals(x.Value, e.Value) OrElse Convert.ToString(x.Value) = Convert.ToString(e.Value))
                 If it IsNot Nothing Then e.Value = it.Description : e.FormattingApplied = True
+            End If
+            Dim lk = TryCast(gc.ColumnEdit, RepositoryItemLookUpEdit)
+            If lk IsNot Nothing Then
+                Dim text = lk.DisplayTextOf(e.Value)
+                If text IsNot Nothing Then e.Value = text : e.FormattingApplied = True
             End If
             If v.HasCustomColumnDisplayText AndAlso TypeOf Columns(e.ColumnIndex) Is DataGridViewTextBoxColumn Then
                 Dim raw = v.GetRowCellValue(e.RowIndex, gc)
@@ -313,15 +352,28 @@ Namespace DevExpress.XtraGrid
             AddHandler combo.SelectionChangeCommitted, AddressOf EditorSelectionCommitted
         End Sub
 
+        ''' <summary>A value picked in a cell's list is written to the row (the key, for lookups), then the column
+        ''' editor's EditValueChanged is raised with the value and text picked, and CellValueChanged.</summary>
         Private Sub EditorSelectionCommitted(sender As Object, e As EventArgs)
             Dim combo = DirectCast(sender, ComboBox)
-            Dim gc = If(CurrentCell Is Nothing, Nothing, TryCast(Columns(CurrentCell.ColumnIndex).Tag, GridColumn))
+            If CurrentCell Is Nothing OrElse View Is Nothing Then Return
+            Dim gc = TryCast(Columns(CurrentCell.ColumnIndex).Tag, GridColumn)
             If gc Is Nothing OrElse gc.ColumnEdit Is Nothing Then Return
+            Dim rowHandle = CurrentCell.RowIndex
             Dim editor As New InplaceEditor(If(String.IsNullOrEmpty(combo.ValueMember), combo.SelectedItem, combo.SelectedValue), combo.Text)
-            Dim ri = gc.ColumnEdit
             BeginInvoke(New Action(Sub()
-                                       If IsCurrentCellInEditMode Then EndEdit()
-                                       ri.RaiseEditValueChanged(editor, EventArgs.Empty)
+                                       If IsCurrentCellInEditMode Then CancelEdit() : EndEdit()
+                                       Dim item = View.GetRow(rowHandle)
+                                       Dim pd = If(item Is Nothing, Nothing, TypeDescriptor.GetProperties(item).Find(gc.FieldName, True))
+                                       If pd IsNot Nothing AndAlso Not pd.IsReadOnly Then
+                                           Try
+                                               pd.SetValue(item, If(editor.EditValue Is Nothing OrElse pd.PropertyType Is GetType(Object), editor.EditValue, Convert.ChangeType(editor.EditValue, If(Nullable.GetUnderlyingType(pd.PropertyType), pd.PropertyType))))
+                                           Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is FormatException
+                                           End Try
+                                           If rowHandle < Rows.Count Then InvalidateRow(rowHandle)
+                                       End If
+                                       gc.ColumnEdit.RaiseEditValueChanged(editor, EventArgs.Empty)
+                                       View.RaiseCellValueChanged(New CellValueChangedEventArgs(rowHandle, gc, editor.EditValue))
                                    End Sub))
         End Sub
 
@@ -723,7 +775,15 @@ Namespace DevExpress.XtraGrid.Views.Grid
         Public Property RowAutoHeight As Boolean
         Public Property ShowFooter As Boolean
         Public Property ShowGroupPanel As Boolean = True
+        Private _caption As Boolean
         Public Property ShowViewCaption As Boolean
+            Get
+                Return _caption
+            End Get
+            Set(value As Boolean)
+                _caption = value : Changed?.Invoke()
+            End Set
+        End Property
         Public Property ColumnAutoWidth As Boolean
             Get
                 Return _autoWidth
@@ -782,7 +842,15 @@ Namespace DevExpress.XtraGrid.Views.Grid
         Public ReadOnly Property SortInfo As SortInfoCollection
         Public Property GroupCount As Integer
         Public Property GroupPanelText As String = ""
-        Public Property ViewCaption As String = ""
+        Private _viewCaption As String = ""
+        Public Property ViewCaption As String
+            Get
+                Return _viewCaption
+            End Get
+            Set(value As String)
+                _viewCaption = If(value, "") : _grid?.Invalidate()
+            End Set
+        End Property
         Public Property BorderStyle As BorderStyles
         Public Property FocusRectStyle As DrawFocusRectStyle
 

@@ -33,7 +33,7 @@ Namespace LORVAVEX.MINETRA.WinForms.Common.Classes
             Return If(String.IsNullOrEmpty(GridName), FormName, FormName & "_" & GridName)
         End Function
 
-        Public Shared Function GetLayoutFile(LayoutName As String) As String
+        Private Shared Function GetLayoutFile(LayoutName As String) As String
             Return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "MINETRA", "Layouts", LayoutName & ".xml")
         End Function
 

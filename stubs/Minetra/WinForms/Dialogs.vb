@@ -17,6 +17,7 @@ Namespace LORVAVEX.MINETRA.WinForms.eBOOK.Forms
         Protected ReadOnly AcceptButtonControl As New Button() With {.Text = "Aceptar", .Width = 80}
         Protected ReadOnly CancelButtonControl As New Button() With {.Text = "Cancelar", .Width = 80, .DialogResult = DialogResult.Cancel}
         Private ReadOnly Captions As New Dictionary(Of Control, Label)
+        Private ReadOnly RowOf As New Dictionary(Of Control, Integer)
 
         Public Sub New()
             StartPosition = FormStartPosition.CenterParent
@@ -45,6 +46,7 @@ Namespace LORVAVEX.MINETRA.WinForms.eBOOK.Forms
             Dim captionLabel As New Label() With {.Text = Caption, .AutoSize = True, .Anchor = AnchorStyles.Left Or AnchorStyles.Top, .Margin = New Padding(3, 6, 3, 3)}
             Body.Controls.Add(captionLabel)
             Captions(Ctrl) = captionLabel
+            RowOf(Ctrl) = Body.RowStyles.Count - 1
             Ctrl.Dock = DockStyle.Fill
             Body.Controls.Add(Ctrl)
             Return Ctrl
@@ -54,6 +56,7 @@ Namespace LORVAVEX.MINETRA.WinForms.eBOOK.Forms
         Protected Sub ShowRow(Ctrl As Control, Visible As Boolean)
             Ctrl.Visible = Visible
             Captions(Ctrl).Visible = Visible
+            If Not Visible Then Body.RowStyles(RowOf(Ctrl)) = New RowStyle(SizeType.Absolute, 0)
         End Sub
 
         Protected Overridable Function ValidateAccept() As Boolean
@@ -257,7 +260,7 @@ Namespace LORVAVEX.MINETRA.WinForms.eBOOK.Controls
             Controls.Add(TitleLabel)
         End Sub
 
-        Public Sub LoadData()
+        Friend Sub LoadData()
             Try
                 Dim config As CLS_eSchedulesConfig_Info = New CLS_eSchedulesConfig_BAL().GetEntityObject(ScheduleId)
                 If config Is Nothing Then Throw New Exception(String.Format("No existe el calendario [{0}].", ScheduleId))
@@ -288,10 +291,6 @@ Namespace LORVAVEX.MINETRA.WinForms.eBOOK.Controls
             Return Row(Name)
         End Function
     End Class
-
-End Namespace
-
-Namespace LORVAVEX.MINETRA.WinForms.eBOOK.Controls
 
     ''' <summary>
     ''' Capture view of one document of a book through its integrator: the header fields of document SelectedId

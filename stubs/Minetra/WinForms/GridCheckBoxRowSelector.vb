@@ -51,11 +51,11 @@ Namespace LORVAVEX.MINETRA.WinForms.Common
             Grid?.Invalidate()
         End Sub
 
-        Public Function IsRowSelected(RowHandle As Integer) As Boolean
+        Private Function IsRowSelected(RowHandle As Integer) As Boolean
             Return IndexOf(View.GetRow(RowHandle)) >= 0
         End Function
 
-        Public Sub SelectRow(RowHandle As Integer, Mark As Boolean)
+        Private Sub SelectRow(RowHandle As Integer, Mark As Boolean)
             Dim row As Object = View.GetRow(RowHandle)
             If row Is Nothing Then Return
             Dim i As Integer = IndexOf(row)
