@@ -42,7 +42,7 @@ Public Class SqlServerFixture
         Return String.Format("Data Source=127.0.0.1,{0};Initial Catalog={1};User ID=sa;Password=sa", Port, Database)
     End Function
 
-    Private Shared Function Configuration() As String
+    Public Shared Function Configuration() As String
         Return If(AppDomain.CurrentDomain.BaseDirectory.Contains(Path.DirectorySeparatorChar & "Release" & Path.DirectorySeparatorChar), "Release", "Debug")
     End Function
 

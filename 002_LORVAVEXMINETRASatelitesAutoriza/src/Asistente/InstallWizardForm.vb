@@ -35,6 +35,7 @@ Public Class InstallWizardForm
             ' Gral_Callback uses Splash without a Nothing check, so it must be created here before
             ' any SHOWSPLASH, ERROR or FINISHED step arrives.
             Splash = New CTRL_LoadingSplash(Me, CTRL_LoadingSplash.eLoadingType.Default, DevExpress.Utils.HorzAlignment.Default)
+            AddHandler Callback.GralCallBack, AddressOf Gral_Callback
             ' The path starts as the application folder, so validation fails only if the user
             ' clears it.
             Me.ButtonEditRuta.Text = Application.StartupPath

@@ -251,7 +251,18 @@ Namespace LORVAVEX.PROCNASA.BackgroundTask
 
         Public Event GralCallBack(sender As Object, e As CLS_BackgroundResponse)
 
+        ''' <summary>Starts the worker; a failure it does not catch comes back as the step "ERROR" with MssgError.</summary>
         Public Sub RunMethod(Worker As Thread)
+            Dim Work = TryCast(GetType(Thread).GetField("m_Delegate", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(Worker), ThreadStart)
+            If Work IsNot Nothing Then
+                Worker = New Thread(Sub()
+                                        Try
+                                            Work()
+                                        Catch ex As Exception
+                                            FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "ERROR", .MssgError = ex.Message})
+                                        End Try
+                                    End Sub)
+            End If
             Worker.IsBackground = True
             Worker.Start()
         End Sub
