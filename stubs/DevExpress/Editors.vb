@@ -333,7 +333,7 @@ Namespace DevExpress.XtraEditors.Repository
 
     Public Class RepositoryItemSpinEdit
         Inherits RepositoryItemButtonEdit
-        Private _min, _max As Decimal, _float As Boolean = True
+        Private _min, _max As Decimal
         Public Property MinValue As Decimal
             Get
                 Return _min
@@ -350,14 +350,8 @@ Namespace DevExpress.XtraEditors.Repository
                 _max = value : OnChanged()
             End Set
         End Property
-        Public Property IsFloatValue As Boolean
-            Get
-                Return _float
-            End Get
-            Set(value As Boolean)
-                _float = value : OnChanged()
-            End Set
-        End Property
+        ''' <summary>The spin editors of the program hold whole numbers: values are shown without decimals.</summary>
+        Public Property IsFloatValue As Boolean = True
     End Class
 
     Public Class RepositoryItemTimeEdit
@@ -621,7 +615,6 @@ Namespace DevExpress.XtraEditors
         End Property
         Private Sub ApplyProperties()
             DropDownStyle = If(_props.TextEditStyle = TextEditStyles.Standard, ComboBoxStyle.DropDown, ComboBoxStyle.DropDownList)
-            Enabled = Enabled
             If Not Items.Cast(Of Object).SequenceEqual(_props.Items) Then
                 Dim keep = EditValue
                 Items.Clear()
@@ -629,14 +622,6 @@ Namespace DevExpress.XtraEditors
                 If keep IsNot Nothing Then EditValue = keep
             End If
         End Sub
-        Public Property [ReadOnly] As Boolean
-            Get
-                Return _props.ReadOnly
-            End Get
-            Set(value As Boolean)
-                _props.ReadOnly = value
-            End Set
-        End Property
         Public Property EditValue As Object
             Get
                 If SelectedIndex >= 0 Then Return SelectedItem
@@ -653,10 +638,6 @@ Namespace DevExpress.XtraEditors
                 If i < 0 AndAlso DropDownStyle = ComboBoxStyle.DropDown Then Text = Convert.ToString(value)
             End Set
         End Property
-        Protected Overrides Sub OnDropDown(e As EventArgs)
-            If _props.ReadOnly Then Return
-            MyBase.OnDropDown(e)
-        End Sub
     End Class
 
     ''' <summary>Lookup: a drop-down list bound to Properties.DataSource; EditValue is the ValueMember of the chosen row.</summary>
@@ -821,7 +802,6 @@ Namespace DevExpress.XtraEditors
                                  Dim unlimited = _props.MinValue = 0 AndAlso _props.MaxValue = 0
                                  Minimum = If(unlimited, -999999999D, _props.MinValue)
                                  Maximum = If(unlimited, 999999999D, Math.Max(_props.MinValue, _props.MaxValue))
-                                 DecimalPlaces = If(_props.IsFloatValue AndAlso _props.Mask.EditMask <> "d" AndAlso _props.Mask.EditMask <> "n0", 2, 0)
                                  MyBase.ReadOnly = _props.ReadOnly
                                  InterceptArrowKeys = Not _props.ReadOnly
                              End Sub

@@ -18,6 +18,8 @@ Namespace DevExpress.XtraGrid
         Implements ISupportInitialize
         Public Const InvalidRowHandle As Integer = -2147483648
         Private _mainView As BaseView, _source As Object, _bound As Object, _init As Integer, _binding As Boolean
+        ''' <summary>The focused row, kept even while the grid is hidden (then it has no current cell).</summary>
+        Friend FocusedRow As Integer = -1
         Public ReadOnly Property ViewCollection As New ItemCollection(Of BaseView)
         Public ReadOnly Property LevelTree As New GridLevelNode()
         Public ReadOnly Property RepositoryItems As New RepositoryItemCollection()
@@ -83,7 +85,7 @@ Namespace DevExpress.XtraGrid
         Friend Sub Rebind()
             If _init > 0 OrElse _binding Then Return
             Dim v = View
-            Dim focused = If(CurrentCell IsNot Nothing, CurrentCell.RowIndex, -1)
+            Dim focused = FocusedRow
             _binding = True
             Try
                 If IsCurrentCellInEditMode Then CancelEdit()
@@ -100,6 +102,7 @@ Namespace DevExpress.XtraGrid
             If v IsNot Nothing Then
                 ApplyCellEditors(v)
                 If v.HasColumnErrors Then v.ShowErrors()
+                FocusedRow = -1
                 If Rows.Count > 0 Then v.FocusedRowHandle = Math.Max(0, Math.Min(focused, Rows.Count - 1))
             End If
         End Sub
@@ -113,16 +116,27 @@ Namespace DevExpress.XtraGrid
             Try
                 If IsCurrentCellInEditMode Then CancelEdit()
                 SyncColumns(v)
+                ' Inside the guard: a CustomRowCellEdit handler that changes an editor relays out again.
+                ApplyCellEditors(v)
             Finally
                 _binding = False
             End Try
-            ApplyCellEditors(v)
             If v.HasColumnErrors Then v.ShowErrors()
         End Sub
 
         Friend Function ColumnOf(gc As GridColumn) As DataGridViewColumn
             Return Columns.Cast(Of DataGridViewColumn)().FirstOrDefault(Function(c) c.Tag Is gc)
         End Function
+
+        ''' <summary>A plain list that gained or lost items since it was bound is bound again.</summary>
+        Friend Sub EnsureCurrent()
+            If _init > 0 OrElse _binding OrElse Not TypeOf _source Is IList OrElse TypeOf _source Is IBindingList Then Return
+            If DirectCast(_source, IList).Count <> Rows.Count Then Rebind()
+        End Sub
+        Protected Overrides Sub OnVisibleChanged(e As EventArgs)
+            MyBase.OnVisibleChanged(e)
+            If Visible Then EnsureCurrent()
+        End Sub
 
         ''' <summary>Item properties of the bound list (the fields the columns can show).</summary>
         Friend Function ItemProperties() As PropertyDescriptorCollection
@@ -228,6 +242,12 @@ Namespace DevExpress.XtraGrid
                 Columns.Add(col)
                 If gc.SortOrder <> DevExpress.Data.ColumnSortOrder.None Then col.HeaderCell.SortGlyphDirection = If(gc.SortOrder = DevExpress.Data.ColumnSortOrder.Ascending, SortOrder.Ascending, SortOrder.Descending)
             Next
+            ' Columns added to the grid by others (a row selector) stay in front, the view's columns follow in order.
+            Dim order = Columns.Cast(Of DataGridViewColumn)().Where(Function(c) Not TypeOf c.Tag Is GridColumn).OrderBy(Function(c) c.DisplayIndex).
+                Concat(shown.Select(Function(gc) ColumnOf(gc))).ToList()
+            For i As Integer = 0 To order.Count - 1
+                order(i).DisplayIndex = i
+            Next
         End Sub
 
         ''' <summary>Per-cell editors chosen by the view's CustomRowCellEdit handlers (combo lists, text).</summary>
@@ -328,6 +348,24 @@ Namespace DevExpress.XtraGrid
                     e.CellStyle.Font = New Font(If(e.CellStyle.Font, Font), FontStyle.Bold)
                 End If
             Next
+        End Sub
+
+        Protected Overrides Sub OnCurrentCellChanged(e As EventArgs)
+            MyBase.OnCurrentCellChanged(e)
+            If Not _binding AndAlso CurrentCell IsNot Nothing Then FocusedRow = CurrentCell.RowIndex
+        End Sub
+
+        ''' <summary>A click on an editable cell opens its editor, as a click does in the grid's in-place editors.</summary>
+        Protected Overrides Sub OnCellClick(e As DataGridViewCellEventArgs)
+            MyBase.OnCellClick(e)
+            If e.RowIndex < 0 OrElse e.ColumnIndex < 0 OrElse CurrentCell Is Nothing OrElse CurrentCell.ReadOnly OrElse IsCurrentCellInEditMode Then Return
+            If TypeOf Columns(e.ColumnIndex).Tag Is GridColumn AndAlso Not TypeOf CurrentCell Is DataGridViewCheckBoxCell Then BeginEdit(True)
+        End Sub
+
+        ''' <summary>A column added by others (a row selector) goes in front of the view's columns.</summary>
+        Protected Overrides Sub OnColumnAdded(e As DataGridViewColumnEventArgs)
+            MyBase.OnColumnAdded(e)
+            If Not _binding AndAlso Not TypeOf e.Column.Tag Is GridColumn Then Relayout()
         End Sub
 
         Protected Overrides Sub OnCurrentCellDirtyStateChanged(e As EventArgs)
@@ -914,6 +952,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
 #Region "Rows"
         Public ReadOnly Property RowCount As Integer
             Get
+                _grid?.EnsureCurrent()
                 Return If(_grid Is Nothing, 0, _grid.Rows.Count)
             End Get
         End Property
@@ -927,13 +966,18 @@ Namespace DevExpress.XtraGrid.Views.Grid
         End Function
         Public Property FocusedRowHandle As Integer
             Get
-                If _grid Is Nothing OrElse _grid.CurrentCell Is Nothing Then Return GridControl.InvalidRowHandle
-                Return _grid.CurrentCell.RowIndex
+                If _grid Is Nothing OrElse Not IsValidRowHandle(_grid.FocusedRow) Then Return GridControl.InvalidRowHandle
+                Return _grid.FocusedRow
             End Get
             Set(value As Integer)
                 If Not IsValidRowHandle(value) Then Return
+                _grid.FocusedRow = value
                 Dim cell = _grid.Rows(value).Cells.Cast(Of DataGridViewCell)().FirstOrDefault(Function(c) c.Visible)
-                If cell IsNot Nothing Then _grid.CurrentCell = cell
+                Try
+                    If cell IsNot Nothing Then _grid.CurrentCell = cell
+                Catch ex As InvalidOperationException
+                End Try
+                _grid.FocusedRow = value
                 _grid.Rows(value).Selected = True
             End Set
         End Property

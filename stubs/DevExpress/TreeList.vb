@@ -77,11 +77,13 @@ Namespace DevExpress.XtraTreeList.Nodes
         End Sub
         Public ReadOnly Property Count As Integer
             Get
+                _owner.EnsureCurrent()
                 Return _owner.Rows.Count
             End Get
         End Property
         Default Public ReadOnly Property Item(index As Integer) As TreeListNode
             Get
+                _owner.EnsureCurrent()
                 Return New TreeListNode(_owner, index)
             End Get
         End Property
@@ -102,7 +104,7 @@ Namespace DevExpress.XtraTreeList
     Public Class TreeList
         Inherits DataGridView
         Implements ISupportInitialize
-        Private _source As Object, _init As Integer, _binding As Boolean
+        Private _source As Object, _init As Integer, _binding As Boolean, _focused As Integer = -1
         Public Shadows ReadOnly Property Columns As New ItemCollection(Of TreeListColumn)
         Public ReadOnly Property Nodes As TreeListNodes
         Public Property MenuManager As Object
@@ -152,7 +154,7 @@ Namespace DevExpress.XtraTreeList
         ''' <summary>Shows the items of the DataSource (lists are copied, so RefreshDataSource shows later changes).</summary>
         Friend Sub Rebind()
             If _init > 0 OrElse _binding Then Return
-            Dim focused = If(CurrentCell Is Nothing, -1, CurrentCell.RowIndex)
+            Dim focused = _focused
             _binding = True
             Try
                 MyBase.DataSource = Nothing
@@ -176,20 +178,39 @@ Namespace DevExpress.XtraTreeList
             Finally
                 _binding = False
             End Try
-            If focused >= 0 AndAlso Rows.Count > 0 Then FocusedNode = Nodes(Math.Min(focused, Rows.Count - 1))
+            _focused = -1
+            If Rows.Count > 0 Then FocusedNode = Nodes(Math.Max(0, Math.Min(focused, Rows.Count - 1)))
         End Sub
 
+        ''' <summary>A plain list that gained or lost items since it was bound is bound again.</summary>
+        Friend Sub EnsureCurrent()
+            If _init > 0 OrElse _binding OrElse Not TypeOf _source Is IList OrElse TypeOf _source Is IBindingList Then Return
+            If DirectCast(_source, IList).Count <> Rows.Count Then Rebind()
+        End Sub
+        Protected Overrides Sub OnVisibleChanged(e As EventArgs)
+            MyBase.OnVisibleChanged(e)
+            If Visible Then EnsureCurrent()
+        End Sub
         Public Property FocusedNode As TreeListNode
             Get
-                Return If(CurrentCell Is Nothing OrElse CurrentCell.RowIndex < 0, Nothing, New TreeListNode(Me, CurrentCell.RowIndex))
+                EnsureCurrent()
+                Return If(_focused < 0 OrElse _focused >= Rows.Count, Nothing, New TreeListNode(Me, _focused))
             End Get
             Set(value As TreeListNode)
                 If value Is Nothing OrElse value.Id >= Rows.Count Then Return
                 Dim cell = Rows(value.Id).Cells.Cast(Of DataGridViewCell)().FirstOrDefault(Function(c) c.Visible)
-                If cell IsNot Nothing Then CurrentCell = cell
+                Try
+                    If cell IsNot Nothing Then CurrentCell = cell
+                Catch ex As InvalidOperationException
+                End Try
+                _focused = value.Id
                 Rows(value.Id).Selected = True
             End Set
         End Property
+        Protected Overrides Sub OnCurrentCellChanged(e As EventArgs)
+            MyBase.OnCurrentCellChanged(e)
+            If Not _binding AndAlso CurrentCell IsNot Nothing Then _focused = CurrentCell.RowIndex
+        End Sub
 
         Protected Overrides Sub OnCellMouseClick(e As DataGridViewCellMouseEventArgs)
             MyBase.OnCellMouseClick(e)
