@@ -90,6 +90,7 @@ Namespace BusinessLayer
                                                     Dim CiclosConfigUsuariosFirmantes As CLS_iCicloConfigUsuariosFirmantesInfo = cls_iCicloConfigUsuariosFirmantesBAL.SigningUsersListbyGroup(itmCicloConfigFirmantes).FirstOrDefault
                                                     SignTransferGroup(CiclosConfigUsuariosFirmantes, itmCicloConfigFirmantes, itmDocPendTransf, tablePending, tableSigned, tableBitacora, objInfo)
                                                 Next
+                                            End If
 
                                                 ' The target group's first user becomes the assignee
                                                 ' of the new pending entry. A group with no users
@@ -133,7 +134,6 @@ Namespace BusinessLayer
                                                 If objInfo IsNot Nothing Then
                                                     cls_iCicloBitacoraBAL.Save(objInfo, tableBitacora)
                                                 End If
-                                            End If
                                         Else
                                             Dim cls_iCicloDocumentosTransferidosBAL As New CLS_iCicloDocumentosTransferidosBAL
 

@@ -49,8 +49,8 @@ Namespace BusinessLayer
 
         ''' <summary>
         ''' Pasa cada documento del book intermedio a la estación de inicio de su ciclo (pendientes y
-        ''' bitácora del ciclo) y lo quita del intermedio. Los ciclos pausados o sin terminar de
-        ''' configurar esperan.
+        ''' bitácora del ciclo), ya en proceso de firma, y lo quita del intermedio. Los ciclos pausados
+        ''' o sin terminar de configurar esperan.
         ''' </summary>
         Public Sub ValidateCycleDocument()
             Try
@@ -76,6 +76,9 @@ Namespace BusinessLayer
                         Dim Nuevos As New List(Of CLS_iCicloDocumentosPendientesInfo)
                         PendientesBAL.AssignNewPending(Ciclo, Inicio, Origen, Nuevos)
                         For Each Pendiente As CLS_iCicloDocumentosPendientesInfo In Nuevos
+                            ' La estación de inicio la firma su usuario genérico: el paso de firmado la lleva a la siguiente.
+                            Pendiente.Firmado = True
+                            Pendiente.Estatus = CLS_EnumInfo.EstatusDocumentoDigital.EnProceso
                             Pendiente.Id = PendientesBAL.Save(Pendiente, NombrePendientes)
                             Dim Bitacora As CLS_iCicloBitacoraInfo = PendientesBAL.ConvertPendingToBitacora(Pendiente)
                             Bitacora.FechaAccion = Pendiente.FechaEntrega

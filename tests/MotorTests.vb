@@ -1,0 +1,146 @@
+Imports Xunit
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.DataLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
+Imports LORVAVEX.MINETRA.Satelites.AutorizaNET.Core.BusinessLayer
+Imports LORVAVEX.MINETRA.Satelites.AutorizaNET.Core.DataLayer.Funciones
+Imports LORVAVEX.MINETRA.Satelites.AutorizaNET.Core.EntityObjects
+
+''' <summary>
+''' The background engine (CLS_MonitorBAL): documents enter a cycle and move through its stations. Each test runs the
+''' passes the monitor runs (the BAL methods its jobs call) and records users' decisions through the procedures the inbox
+''' calls (usp_AUTORIZACION/RECHAZO/TRANSFERENCIA_TELLME_KEY).
+''' </summary>
+<Collection("Database")>
+Public Class MotorTests
+    Private ReadOnly Pendientes As New CLS_iCicloDocumentosPendientesBAL()
+
+    Private Shared Function Filas(Book As String, Optional Donde As String = "1=1") As DataTable
+        Return New CLS_FuncionesDAL().ExecuteDatatable(String.Format("SELECT * FROM {0} WHERE {1} ORDER BY NUM_DOC", New CLS_MAESTRA().GetHeaderTableName(Book), Donde), {}, {})
+    End Function
+
+    ''' <summary>Saves the cycle with the book's documents and runs the passes that take them to the first station.</summary>
+    Private Shared Sub Ciclo(Clave As String, Optional Preparar As Action(Of CicloDemo) = Nothing)
+        Dim Demo As New CicloDemo(Clave)
+        If Preparar IsNot Nothing Then Preparar(Demo)
+        Assert.Equal("0|true|OK|||||||", Demo.Guardar(Importar:=True))
+        Call New CLS_iCicloIntemedioBAL().ValidateCycleDocument()
+        Call New CLS_iCicloDocumentosPendientesBAL().SignDocument()
+    End Sub
+
+    ''' <summary>The pending row of a document in the cycle (the only one it has).</summary>
+    Private Shared Function Pendiente(Clave As String, DocumentoId As Integer) As DataRow
+        Dim Tabla As DataTable = Filas("iCicloDocumentosPendientes_" & Clave, "DocumentoId=" & DocumentoId)
+        Assert.Equal(1, Tabla.Rows.Count)
+        Return Tabla.Rows(0)
+    End Function
+
+    Private Shared Function Bitacora(Clave As String, DocumentoId As Integer, Estatus As CLS_EnumInfo.EstatusDocumentoDigital) As DataTable
+        Return Filas("iCicloBitacora_" & Clave, String.Format("DocumentoId={0} AND Estatus={1}", DocumentoId, CInt(Estatus)))
+    End Function
+
+    Private Sub Firmar(Clave As String, DocumentoId As Integer, Iniciales As String)
+        Dim Respuesta As DataTable = Pendientes.ExecuteSignDocument(CStr(Pendiente(Clave, DocumentoId)("NUM_DOC")), Iniciales, "Visto bueno", Clave)
+        Assert.True(Respuesta.Columns.Contains("OK"))
+        Pendientes.SignDocument()
+    End Sub
+
+    <Fact>
+    Public Sub DocumentsOfTheBookAndNewOnesReachTheFirstStationSigners()
+        Ciclo("MOTOR1")
+        Dim Nuevo As Integer = Functions.InsertinBook("OrdenesCompra", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Proveedor", "Aceros del Norte")})
+        Try
+            Call New CLS_iCicloIntemedioBAL().ValidateCycleDocument()
+            Pendientes.SignDocument()
+            Dim Tabla As DataTable = Filas("iCicloDocumentosPendientes_MOTOR1")
+            Assert.Equal(Filas("OrdenesCompra").Rows.Count, Tabla.Rows.Count)
+            For Each Fila As DataRow In Tabla.Rows
+                Assert.Equal("E1", Fila("ClaveEstacion"))
+                Assert.Equal("JP", Fila("Iniciales"))
+                Assert.Equal(CInt(CLS_EnumInfo.EstatusDocumentoDigital.Pendiente), CInt(Fila("Estatus")))
+            Next
+            Assert.Equal(1, Filas("iCicloDocumentosPendientes_MOTOR1", "DocumentoId=" & Nuevo).Rows.Count)
+            Assert.Equal(0, Filas("iCicloIntermedio", "ClaveCiclo='MOTOR1'").Rows.Count)
+            Assert.Equal(1, Bitacora("MOTOR1", Nuevo, CLS_EnumInfo.EstatusDocumentoDigital.Firmado).Select("Iniciales='U000_INICIO'").Length)
+            Assert.Equal(1, Bitacora("MOTOR1", Nuevo, CLS_EnumInfo.EstatusDocumentoDigital.Pendiente).Select("Iniciales='JP'").Length)
+        Finally
+            ' The book keeps its five demo documents for the tests that import them.
+            Call New CLS_FuncionesDAL().ExecuteDatatable(String.Format("DELETE FROM {0} WHERE NUM_DOC = @Folio", New CLS_MAESTRA().GetHeaderTableName("OrdenesCompra")), {"@Folio"}, {Nuevo})
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AuthorizedDocumentMovesToTheNextStationAndAfterTheLastIsFinished()
+        Ciclo("MOTOR2")
+        Firmar("MOTOR2", 1, "JP")
+        Dim Fila As DataRow = Pendiente("MOTOR2", 1)
+        Assert.Equal("E2", Fila("ClaveEstacion"))
+        Assert.Equal("RG", Fila("Iniciales"))
+        Firmar("MOTOR2", 1, "RG")
+        Assert.Equal(0, Filas("iCicloDocumentosPendientes_MOTOR2", "DocumentoId=1").Rows.Count)
+        Assert.Equal(1, Filas("iCicloDocumentosFinalizados_MOTOR2", "DocumentoId=1 AND Iniciales='RG'").Rows.Count)
+        Assert.Equal({"U000_INICIO", "JP", "RG"}, Bitacora("MOTOR2", 1, CLS_EnumInfo.EstatusDocumentoDigital.Firmado).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Iniciales"))).ToArray())
+        Assert.Equal(1, Bitacora("MOTOR2", 1, CLS_EnumInfo.EstatusDocumentoDigital.Finalizado).Rows.Count)
+        Call New CLS_iCicloBitacoraBAL().UpdateInfoDocumentBitacora()
+        Assert.Equal(0, Filas("iCicloBitacora_MOTOR2", "ISNULL(InfoDocumento,'')=''").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub RejectedDocumentLeavesTheCycleRejectedOnceItsEarlierSignerIsInformed()
+        Ciclo("MOTOR3")
+        Firmar("MOTOR3", 2, "JP")
+        Dim Respuesta As DataTable = New CLS_iCicloDocumentosRechazadosBAL().ExecuteDocumentRejection(CStr(Pendiente("MOTOR3", 2)("NUM_DOC")), "RG", "No procede", "MOTOR3")
+        Assert.True(Respuesta.Columns.Contains("OK"))
+        Pendientes.RejectPendingDocument()
+        Dim Aviso As DataRow = Pendiente("MOTOR3", 2)
+        Assert.Equal("JP", Aviso("Iniciales"))
+        Assert.Equal("RG", Aviso("InicialesRechazo"))
+        Assert.Equal(CInt(CLS_EnumInfo.EstatusDocumentoDigital.RevisarRechazo), CInt(Aviso("Estatus")))
+        Dim Vista As New DataTable()
+        Vista.Columns.Add("Folio", GetType(Integer))
+        Vista.Columns.Add("Estatus")
+        Vista.Rows.Add(Aviso("NUM_DOC"), "")
+        Dim Correcto As Boolean
+        Call New Procesos.CLS_Buzon().ConfirmRejectionDocument(Correcto, 0, CStr(Aviso("NUM_DOC")), "MOTOR3", Vista)
+        Assert.True(Correcto)
+        Pendientes.ConfirmRejectCyclesDocument()
+        Assert.Equal(0, Filas("iCicloDocumentosPendientes_MOTOR3", "DocumentoId=2").Rows.Count)
+        Assert.Equal(1, Filas("iCicloDocumentosRechazados_MOTOR3", "DocumentoId=2 AND Iniciales='JP' AND Estatus=10").Rows.Count)
+        Assert.Equal(1, Bitacora("MOTOR3", 2, CLS_EnumInfo.EstatusDocumentoDigital.Rechazado).Rows.Count)
+        Assert.Equal(1, Bitacora("MOTOR3", 2, CLS_EnumInfo.EstatusDocumentoDigital.EnteradoRechazo).Rows.Count)
+    End Sub
+
+    ''' <summary>E1 gets a second group (order 2, ADM) after JP's group, and a time limit of two days.</summary>
+    Private Shared Sub SegundoGrupo(Demo As CicloDemo)
+        Demo.Grupos.Add(New CLS_iCicloConfigGruposFirmantesInfo With {.ClaveGrupo = "GE1B", .ClaveCiclo = Demo.Clave, .ClaveEstacion = "E1", .Nombre = "Grupo E1 B", .OrdenEntrega = 2})
+        Demo.Usuarios.Add(New CLS_iCicloConfigUsuariosFirmantesInfo With {.ClaveGrupo = "GE1B", .ClaveCiclo = Demo.Clave, .ClaveEstacion = "E1", .Iniciales = "ADM", .UsuarioGrupo = "ADM", .OrdenEntregaInterno = 1})
+        Demo.Estaciones(1).TiempoLimite = 2
+    End Sub
+
+    <Fact>
+    Public Sub TransferredDocumentReachesTheUserItWasSentTo()
+        Ciclo("MOTOR4", AddressOf SegundoGrupo)
+        Dim Respuesta As DataTable = New CLS_iCicloDocumentosTransferidosBAL().ExecuteTransferDocument(CStr(Pendiente("MOTOR4", 3)("NUM_DOC")), "JP", "Para su revisión", "E1", "GE1B", "ADM", "MOTOR4")
+        Assert.True(Respuesta.Columns.Contains("OK"), String.Join("|", Respuesta.Rows(0).ItemArray))
+        Pendientes.TransferPendingDocuments()
+        Dim Fila As DataRow = Pendiente("MOTOR4", 3)
+        Assert.Equal("ADM", Fila("Iniciales"))
+        Assert.Equal("GE1B", Fila("ClaveGrupo"))
+        Assert.Equal(CInt(CLS_EnumInfo.EstatusDocumentoDigital.Pendiente), CInt(Fila("Estatus")))
+        Assert.Equal(1, Filas("iCicloDocumentosTransferidos_MOTOR4", "DocumentoId=3 AND Iniciales='JP'").Rows.Count)
+        Assert.Equal(1, Bitacora("MOTOR4", 3, CLS_EnumInfo.EstatusDocumentoDigital.Transfiriendo).Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub DocumentLeftPastItsStationTimeIsEscalatedToTheNextGroup()
+        Ciclo("MOTOR5", AddressOf SegundoGrupo)
+        Dim Tabla As String = New CLS_MAESTRA().GetHeaderTableName("iCicloDocumentosPendientes_MOTOR5")
+        Call New CLS_FuncionesDAL().ExecuteDatatable(String.Format("UPDATE {0} SET FechaEntrega = @Fecha WHERE DocumentoId = 4", Tabla), {"@Fecha"}, {Date.Now.AddDays(-10)})
+        Pendientes.ScaleSignDocument()
+        Dim Fila As DataRow = Pendiente("MOTOR5", 4)
+        Assert.Equal("ADM", Fila("Iniciales"))
+        Assert.Equal("GE1B", Fila("ClaveGrupo"))
+        Assert.Equal("JP", Pendiente("MOTOR5", 5)("Iniciales"))
+        Assert.Equal(1, Filas("iCicloDocumentosEscalados_MOTOR5", "DocumentoId=4").Rows.Count)
+        Assert.Equal(1, Bitacora("MOTOR5", 4, CLS_EnumInfo.EstatusDocumentoDigital.Escalado).Rows.Count)
+    End Sub
+End Class
