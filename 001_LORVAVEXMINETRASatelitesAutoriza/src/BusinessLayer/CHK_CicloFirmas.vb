@@ -77,6 +77,11 @@ Namespace BusinessLayer
                 Next
                 Call New CLS_EstatusDocumentosDigitalesBAL().DefaultStatus()
                 Call New CLS_CalendarioLaboralBAL().CreateCalendar()
+                ' Los reportes generales del módulo: el resumen del buzón y los historiales de documento y de ciclo.
+                Dim ReportesBAL As New Reportes.CLS_ReportesBAL
+                ReportesBAL.GetOrCreateResumeTotalDDGeneral()
+                ReportesBAL.GetOrCreateDocumentHistory()
+                ReportesBAL.GetOrCreateCycleHistory()
                 RaiseEvent ProgressPercent(100)
                 Return Verificados
             Catch ex As Exception

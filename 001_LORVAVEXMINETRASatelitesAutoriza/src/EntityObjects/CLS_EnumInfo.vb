@@ -10,6 +10,8 @@ Namespace EntityObjects
         ''' <summary>
         ''' Estatus de un documento digital dentro del ciclo; el número es el que guardan los books
         ''' y comparan los scripts (CLS_FuncionesDAL.StringEstatus da su texto).
+        ''' Autorizando y SinFirma son otros nombres de Pendiente, FirmadoPorRevisar y Firma_RevisionGeneral de RevisarFirma y
+        ''' RechazadoPorRevisar de RevisarRechazo (el buzón compara su texto con el de la fila; Autorizando es 0).
         ''' </summary>
         Public Enum EstatusDocumentoDigital
             Pendiente = 0
@@ -29,12 +31,12 @@ Namespace EntityObjects
             Finalizado = 14
             Escalado = 15
             Autorizado = 16
-            Autorizando = 17
-            Firma_RevisionGeneral = 18
-            FirmadoPorRevisar = 19
-            RechazadoPorRevisar = 20
+            Autorizando = 0
+            Firma_RevisionGeneral = 4
+            FirmadoPorRevisar = 4
+            RechazadoPorRevisar = 11
             Revisado = 21
-            SinFirma = 22
+            SinFirma = 0
             Tranferido = 23
         End Enum
 
@@ -149,8 +151,8 @@ Namespace EntityObjects
 
         ''' <summary>Si el historial del ciclo trae la estructura con elementos.</summary>
         Public Enum CargarEstructura
-            Sin_Elementos = 0
-            Con_Elementos = 1
+            Sin_Elementos = 1
+            Con_Elementos = 0
         End Enum
 
         ''' <summary>Sección del buzón en la que aparece un botón de proceso.</summary>

@@ -370,7 +370,7 @@ Partial Public Class DocumentInboxForm
                             BarButtonItemEnteradoRechazo.Enabled = False
                         End If
                         ' A rejected document allows only the "enterado" acknowledgement, and only
-                        ' while its status is Rechazado. Any other status leaves every button
+                        ' while its status is RechazadoPorRevisar. Any other status leaves every button
                         ' disabled.
                         If FocusedRow("RECHAZADO").ToString.ToUpper = "TRUE" Then
                             BarButtonItemFirmar.Enabled = False
@@ -378,7 +378,7 @@ Partial Public Class DocumentInboxForm
                             BarButtonItemTranferir.Enabled = False
                             BarButtonItemConfirmar.Enabled = False
                             BarButtonItemEnteradoRechazo.Enabled = True
-                            If FocusedRow("ESTATUS").ToString.ToUpper = FuncionesBAL.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.Rechazado).ToUpper() Then
+                            If FocusedRow("ESTATUS").ToString.ToUpper = FuncionesBAL.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.RechazadoPorRevisar).ToUpper() Then
                                 BarButtonItemConfirmar.Enabled = False
                                 BarButtonItemEnteradoRechazo.Enabled = True
                             Else

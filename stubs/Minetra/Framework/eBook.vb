@@ -72,7 +72,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.DataLayer
             Dim book As DataRow = Registry.FindBook(BookName, cs)
             If book Is Nothing Then Throw New Exception(String.Format("El book {0} no existe.", BookName))
             Dim enc As String = Db.Str(book("TAB_ENC")), det As String = Db.Str(book("TAB_DET"))
-            Dim sql As New System.Text.StringBuilder, prm As New List(Of Object) From {"@cve", CInt(book("CVE_BLOQ")), "@usr", If(PROCNASA.GLOBAL.gUsuario Is Nothing, "", PROCNASA.GLOBAL.gUsuario.Iniciales)}
+            Dim sql As New System.Text.StringBuilder, prm As New List(Of Object) From {"@cve", CInt(book("CVE_BLOQ")), "@usr", If(PROCNASA.GLOBAL.gUsuario Is Nothing, "", PROCNASA.GLOBAL.gUsuario.Login)}
             sql.AppendLine("DECLARE @n INT;")
             If Id = 0 Then
                 sql.AppendLine("SELECT @n = FOL_ACT FROM DBCONF_BLOQ WHERE CVE_BLOQ = @cve AND ESTATUS = 'A';")
