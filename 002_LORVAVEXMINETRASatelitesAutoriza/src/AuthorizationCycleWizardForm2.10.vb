@@ -165,6 +165,8 @@ Partial Class AuthorizationCycleWizardForm2
             ListEstacionesInfo.OrderBy(Function(x) x.OrdenEstacion)
             GridControlEstaciones.DataSource = ListEstacionesInfo
             GridControlEstaciones.RefreshDataSource()
+            ' The rules tree shows the same list as the grid, as Load binds it.
+            TreeListEstaciones.DataSource = ListEstacionesInfo
             ' Rules are loaded only when the cycle has at least one station. Otherwise
             ' ListReglasInfo keeps whatever it held before.
             If ListEstacionesInfo IsNot Nothing AndAlso ListEstacionesInfo.Count > 0 Then

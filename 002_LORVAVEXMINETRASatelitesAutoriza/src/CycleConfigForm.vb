@@ -254,7 +254,8 @@ Public Class CycleConfigForm
             ' paths where Pausado was never set. With more than one row selected, ClaveCiclo is
             ' still "" at this point.
             Dim CicloConfigEstacionID = iCicloBAL.GetEntityObjectByClaveCiclo(ClaveCiclo)
-            If CicloConfigEstacionID IsNot Nothing Then
+            ' An unknown key comes back as an empty object (Id 0), which Save would insert as a new cycle.
+            If CicloConfigEstacionID IsNot Nothing AndAlso CicloConfigEstacionID.Id > 0 Then
                 With CicloConfigEstacionID
                     .Pausado = False
                 End With

@@ -368,13 +368,12 @@ Public Class xCFC210010
 
     Private Sub BarButtonItemAceptar_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles BarButtonItemAceptar.ItemClick
         Try
-            ' Aceptar is set before the form actually closes. On a modal dialog, setting
-            ' DialogResult closes the form after this handler returns. By then FormClosing sees
-            ' Aceptar as True and keeps OK.
+            ' Aceptar is set before DialogResult, so FormClosing sees it True and keeps OK even
+            ' where setting DialogResult raises FormClosing at once (Mono).
             If DataIsValid() Then
                 Me.EndCurrentEdit()
-                Me.DialogResult = DialogResult.OK
                 Aceptar = True
+                Me.DialogResult = DialogResult.OK
                 Me.Close()
             End If
         Catch ex As Exception

@@ -96,11 +96,11 @@ Namespace DevExpress.XtraGrid
                     SyncColumns(v)
                 End If
                 MyBase.DataSource = _bound
+                If v IsNot Nothing Then ApplyCellEditors(v)
             Finally
                 _binding = False
             End Try
             If v IsNot Nothing Then
-                ApplyCellEditors(v)
                 If v.HasColumnErrors Then v.ShowErrors()
                 FocusedRow = -1
                 If Rows.Count > 0 Then v.FocusedRowHandle = Math.Max(0, Math.Min(focused, Rows.Count - 1))
@@ -116,7 +116,7 @@ Namespace DevExpress.XtraGrid
             Try
                 If IsCurrentCellInEditMode Then CancelEdit()
                 SyncColumns(v)
-                ' Inside the guard: a CustomRowCellEdit handler that changes an editor relays out again.
+                ' Inside the guard (here and in Rebind): a CustomRowCellEdit handler that changes an editor relays out again.
                 ApplyCellEditors(v)
             Finally
                 _binding = False

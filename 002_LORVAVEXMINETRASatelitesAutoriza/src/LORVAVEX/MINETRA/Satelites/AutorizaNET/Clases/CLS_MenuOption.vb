@@ -221,7 +221,7 @@ Public Class CLS_MenuOption
                 Exit Sub
             End If
             Dim lcicloEO As CLS_iCicloAutorizacionesInfo = New CLS_iCicloAutorizacionesBAL().GetEntityObjectByClaveCiclo(ClaveCiclo)
-            If lcicloEO Is Nothing Then
+            If lcicloEO Is Nothing OrElse lcicloEO.Id = 0 Then
                 MessageBox.Show(String.Format("No se encontró información del ciclo con clave [{0}].", ClaveCiclo), "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
