@@ -1,4 +1,5 @@
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
+Imports LORVAVEX.PROCNASA.Classes
 Imports LORVAVEX.MINETRA.Satelites.AutorizaNET.Core.BusinessLayer
 Imports LORVAVEX.MINETRA.Satelites.AutorizaNET.Core.BusinessLayer.Procesos
 Imports LORVAVEX.MINETRA.Satelites.AutorizaNET.Core.EntityObjects
@@ -36,8 +37,11 @@ Public Class CicloDemo
         Dim Grupo As String = "G" & ClaveEstacion
         Grupos.Add(New CLS_iCicloConfigGruposFirmantesInfo With {.ClaveGrupo = Grupo, .ClaveCiclo = Clave, .ClaveEstacion = ClaveEstacion, .Nombre = "Grupo " & ClaveEstacion, .OrdenEntrega = 1})
         For i As Integer = 0 To Firmantes.Length - 1
+            ' As the wizard keeps them: the ERP user's login in UsuarioGrupo (the generic users of INICIO and FIN have none).
+            Dim Usuario As CLS_USUARIO = CLS_USUARIO.GetUsuaurioByIniciales_(Firmantes(i))
             Usuarios.Add(New CLS_iCicloConfigUsuariosFirmantesInfo With {.ClaveGrupo = Grupo, .ClaveCiclo = Clave, .ClaveEstacion = ClaveEstacion, .Iniciales = Firmantes(i),
-                                                                         .UsuarioGrupo = Firmantes(i), .OrdenEntregaInterno = i + 1})
+                                                                         .IdUsuario = If(Usuario Is Nothing, 999, Usuario.Id), .UsuarioGrupo = If(Usuario Is Nothing, Firmantes(i), Usuario.Login),
+                                                                         .OrdenEntregaInterno = i + 1})
         Next
         Return Info
     End Function
