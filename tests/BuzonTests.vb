@@ -14,13 +14,9 @@ Public Class BuzonTests
     Private ReadOnly Pendientes As New CLS_iCicloDocumentosPendientesBAL()
 
     ''' <summary>The demo cycle with the book's documents at its first station (E1: JP then ML; E2: RG then ADM).</summary>
-    Private Shared Function Ciclo(Clave As String) As CicloDemo
+    Private Shared Function Ciclo(Clave As String, Optional Ajuste As Action(Of CicloDemo) = Nothing) As CicloDemo
         Dim Demo As New CicloDemo(Clave)
-        ' The wizard keeps the signer's login in UsuarioGrupo (NewSignerUserForm); the history by user reads it.
-        Dim Logins As New Dictionary(Of String, String) From {{"JP", "JPEREZ"}, {"ML", "MLOPEZ"}, {"RG", "RGARCIA"}, {"ADM", "ADMIN"}}
-        For Each Usuario In Demo.Usuarios.Where(Function(u) Logins.ContainsKey(u.Iniciales))
-            Usuario.UsuarioGrupo = Logins(Usuario.Iniciales)
-        Next
+        If Ajuste IsNot Nothing Then Ajuste(Demo)
         Assert.Equal("0|true|OK|||||||", Demo.Guardar(Importar:=True))
         Call New CLS_iCicloIntemedioBAL().ValidateCycleDocument()
         Call New CLS_iCicloDocumentosPendientesBAL().SignDocument()
@@ -176,5 +172,29 @@ Public Class BuzonTests
                           Assert.NotEmpty(New CLS_iCicloAutorizacionesBAL().GetResumenTotalGeneral(True).Select("CLAVE_CICLO='BUZ6'"))
                       End Sub)
         Como("MLOPEZ", Sub() Assert.Empty(New CLS_iCicloAutorizacionesBAL().GetResumenTotalGeneral(True).Select("CLAVE_CICLO='BUZ6'")))
+    End Sub
+
+    <Fact>
+    Public Sub JointSignatureIsAcknowledgedByTheOtherGroupsSigner()
+        ' E1 without order: JP's group and ML's own group both receive the documents, one signature closes the station.
+        Dim Demo As CicloDemo = Ciclo("BUZ7", Sub(d)
+                                                 d.Estaciones.First(Function(e) e.Clave = "E1").SeguirOrden = False
+                                                 d.Grupos.Add(New CLS_iCicloConfigGruposFirmantesInfo With {.ClaveGrupo = "GE1B", .ClaveCiclo = "BUZ7", .ClaveEstacion = "E1", .Nombre = "Grupo E1 B", .OrdenEntrega = 1})
+                                                 d.Usuarios.First(Function(u) u.Iniciales = "ML").ClaveGrupo = "GE1B"
+                                             End Sub)
+        Dim Correcto As Boolean
+        Como("JPEREZ", Sub()
+                           Dim Documentos As DataSet = Buzon("BUZ7", Demo.BookId)
+                           Call New CLS_Buzon().SignDocument(Correcto, Folio(Documentos, 1), "BUZ7", Documentos.Tables("DP"), "Conforme")
+                       End Sub)
+        Pendientes.SignDocument()
+        Como("MLOPEZ", Sub()
+                           Dim Documentos As DataSet = Buzon("BUZ7", Demo.BookId)
+                           Dim Fila As DataRow = Documentos.Tables("DP").Select("DocumentoId=1")(0)
+                           Assert.Equal(New LORVAVEX.MINETRA.Satelites.AutorizaNET.Core.BusinessLayer.Funciones.CLS_FuncionesBAL().StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.RevisarFirma), CStr(Fila("Estatus")))
+                           Assert.True(CBool(Fila("FirmaMancomunada")))
+                           Call New CLS_Buzon().ConfirmSignDocument(Correcto, Demo.BookId, CStr(Fila("Folio")), "BUZ7", Documentos.Tables("DP"))
+                           Assert.True(Correcto)
+                       End Sub)
     End Sub
 End Class
