@@ -2,6 +2,7 @@ Imports Xunit
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.DataLayer
 Imports LORVAVEX.MINETRA.Satelites.AutorizaNET.Core.BusinessLayer
 Imports LORVAVEX.MINETRA.Satelites.AutorizaNET.Core.BusinessLayer.Procesos
+Imports LORVAVEX.MINETRA.Satelites.AutorizaNET.Core.BusinessLayer.Funciones
 Imports LORVAVEX.MINETRA.Satelites.AutorizaNET.Core.DataLayer.Funciones
 Imports LORVAVEX.MINETRA.Satelites.AutorizaNET.Core.EntityObjects
 Imports LORVAVEX.MINETRA.Satelites.AutorizaNET.Forms
@@ -135,5 +136,20 @@ Public Class CicloConfigTests
         Assert.False(New CLS_iCicloReglasBAL().ValidateRuleKey("RIMPORTE", "E1", "CONF7"))
         Assert.True(New CLS_iCicloReglasBAL().ValidateRuleKey("ROTRA1", "E1", "CONF7"))
         Assert.False(New CLS_iCicloProcesosBAL().ValidateProcessKey("CONF7", "PFINAL"))
+    End Sub
+
+    <Fact>
+    Public Sub AProcessSendsEachParameterWithTheDocumentField()
+        ' The ERP's process "Cerrar orden de compra" (usp_CerrarOrden @Folio) at the end of the cycle, as the engine runs it.
+        Dim Dal As New CLS_FuncionesDAL()
+        Dim Tabla As String = New CLS_MAESTRA().GetHeaderTableName("OrdenesCompra")
+        Dim Leer = Function(Columna As String) Dal.ExecuteDatatable(String.Format("SELECT {0} FROM {1} WHERE Folio = @f", Columna, Tabla), {"@f"}, {"OC-0004"}).Rows(0)(0)
+        Dim Proceso As New CLS_iCicloProcesosInfo With {.Autorizar = True, .ProcesoAutorizar = New CLS_FuncionesBAL().GetProcessByCode("CERRAROC").Id, .ParametrosAutorizar = "@Folio&Folio|"}
+        Try
+            Assert.True(New CLS_FuncionesBAL().ExecuteStoredProcedure(New CLS_iCicloAutorizacionesInfo With {.DocumentoDigital = "OrdenesCompra"}, Proceso, CInt(Leer("NUM_DOC")), True, False))
+            Assert.Equal("Autorizada", CStr(Leer("Estatus")))
+        Finally
+            Dal.ExecuteDatatable(String.Format("UPDATE {0} SET Estatus = @e WHERE Folio = @f", Tabla), {"@e", "@f"}, {"Pendiente", "OC-0004"})
+        End Try
     End Sub
 End Class

@@ -304,10 +304,11 @@ Public Class NewSignerUserForm
                                         Orden = O2
                                     End If
 
-                                    ' Entries added from a group get ClaveGrupo only; ClaveCiclo
-                                    ' and ClaveEstacion keep whatever a new object holds.
+                                    ' Entries added from a group get the group, cycle and station
+                                    ' keys, as the ones added by user.
                                     Dim NewUser As New CLS_iCicloConfigUsuariosFirmantesInfo
                                     NewUser.ClaveGrupo = ClaveGrupo
+                                    NewUser.ClaveCiclo = ClaveCiclo : NewUser.ClaveEstacion = ClaveEstacion
                                     NewUser.IdUsuario = CInt(drU(dtUsuarios.Columns(0).ColumnName).ToString)
                                     NewUser.Iniciales = drU(dtUsuarios.Columns(1).ColumnName).ToString
                                     NewUser.UsuarioGrupo = drU(dtUsuarios.Columns(2).ColumnName).ToString
@@ -378,6 +379,7 @@ Public Class NewSignerUserForm
 
                                     Dim NewUser As New CLS_iCicloConfigUsuariosFirmantesInfo
                                     NewUser.ClaveGrupo = ClaveGrupo
+                                    NewUser.ClaveCiclo = ClaveCiclo : NewUser.ClaveEstacion = ClaveEstacion
                                     NewUser.IdUsuario = CInt(drU(dtUsuarios.Columns(0).ColumnName).ToString)
                                     NewUser.Iniciales = drU(dtUsuarios.Columns(1).ColumnName).ToString
                                     NewUser.UsuarioGrupo = drU(dtUsuarios.Columns(2).ColumnName).ToString

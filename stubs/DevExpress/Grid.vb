@@ -273,6 +273,8 @@ Namespace DevExpress.XtraGrid
                             Continue For
                         End If
                         row.Cells(col.Index) = cell
+                        ' Mono's cell collection inserts on set: the cell it pushed aside goes, so each cell stays under its column.
+                        If row.Cells.Count > Columns.Count Then row.Cells.RemoveAt(col.Index + 1)
                     Catch ex As InvalidOperationException
                     End Try
                 Next

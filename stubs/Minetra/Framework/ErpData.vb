@@ -1,12 +1,15 @@
 ' Stand-in for the data an ERP database holds that AutorizaNET reads but does not create: the users, positions
-' and groups of the security database and one book of documents (purchase orders) to set cycles up on. The
-' framework stand-in seeds them where it prepares a database on first use, each only when it is missing.
+' and groups of the security database, one book of documents (purchase orders) to set cycles up on and two
+' processes over it. The framework stand-in seeds them where it prepares a database on first use, each only when
+' it is missing.
 Imports System.Data
 Imports LORVAVEX.PROCNASA.DataAccess
 Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.DataLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.InternalBooks
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.InternalBooks
 
 Namespace LORVAVEX.MINETRA.CoreFoundation
 
@@ -74,6 +77,24 @@ Namespace LORVAVEX.MINETRA.CoreFoundation
                 Next
                 Dim n As Integer = Functions.InsertinBook(DemoBook, values, Nothing, c)
                 Db.Execute(String.Format("UPDATE [{0}] SET USUARIO = @u WHERE NUM_DOC = @n", book.HeaderTableName), c, "@u", d(5), "@n", n)
+            Next
+        End Sub
+        ''' <summary>Registers the ERP's processes on the demo book (buttons of book iProcess with their procedure in
+        ''' ProceduresDb, parameter @Folio in ProgramParameters and procedure usp_Name), each when its code is missing.</summary>
+        Public Sub SeedProcesses()
+            Dim tbl As String = Functions.GetHeaderTableName(DemoBook)
+            Dim procs As String(,) = {
+                {"NOTIFPROV", "Notificar proveedor", "NotificarProveedor", "SELECT Folio, Proveedor, Importe, 'Notificado' AS Resultado FROM [{0}] WHERE Folio = @Folio AND NUM_DOC > 0"},
+                {"CERRAROC", "Cerrar orden de compra", "CerrarOrden", "UPDATE [{0}] SET Estatus = 'Autorizada' WHERE Folio = @Folio AND NUM_DOC > 0"}}
+            For i As Integer = 0 To procs.GetLength(0) - 1
+                If CLS_Button.Exists(procs(i, 0)) Then Continue For
+                Dim id As Integer = New CLS_Button().Save(New CLS_ButtonInfo With {.Code = procs(i, 0), .Prompt = procs(i, 1),
+                    .Description = procs(i, 1), .Enabled = True, .ProcessType = CLS_ButtonInfo.eType.Proceso, .StoredProcedure = "usp_" & procs(i, 2)})
+                Call New CLS_ProceduresDbBAL().Save(New CLS_ProceduresDbInfo With {.Name = procs(i, 2), .Code = procs(i, 0),
+                    .Description = procs(i, 1), .StoredProcedure = String.Format(procs(i, 3), tbl)})
+                Call New CLS_ProgramParametersBAL().Save(New CLS_ProgramParametersInfo With {.ProcedureId = id, .Name = "@Folio",
+                    .Description = "Folio de la orden", .FieldType = "Texto"})
+                Procedures.Create("usp_" & procs(i, 2), {New KeyValuePair(Of String, String)("@Folio", "Texto")}, String.Format(procs(i, 3), tbl))
             Next
         End Sub
     End Module

@@ -127,7 +127,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.DataLayer
             Return If(String.IsNullOrEmpty(ConnectionString), PROCNASA.GLOBAL.CONFIG.SystemConnectionString, ConnectionString)
         End Function
 
-        ''' <summary>Creates the registry tables, the internal books and the ERP's demo book (ErpData) when the database lacks them.</summary>
+        ''' <summary>Creates the registry tables, the internal books and the ERP's demo book and processes (ErpData) when the database lacks them.</summary>
         Public Sub Ensure(ConnectionString As String)
             SyncLock Ready
                 If Ready.Contains(ConnectionString) Then Return
@@ -138,7 +138,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.DataLayer
                     "IF OBJECT_ID('DBARCHIVOS') IS NULL CREATE TABLE DBARCHIVOS (CVE_BLOQ INT NOT NULL, NUM_DOC INT NOT NULL, SECCION NVARCHAR(1) NULL, CAMPO NVARCHAR(128) NULL, USUARIO NVARCHAR(50) NULL, FHA_ALTA DATETIME NULL, NOMBRE NVARCHAR(500) NULL, DATOS VARBINARY(MAX) NULL);", ConnectionString)
                 Ready.Add(ConnectionString)
                 BusinessLayer.InternalBooks.InternalBookList.EnsureAll()
-                ErpData.SeedBooks()
+                ErpData.SeedBooks() : ErpData.SeedProcesses()
             End SyncLock
         End Sub
 
