@@ -13,16 +13,6 @@ Imports LORVAVEX.MINETRA.Satelites.AutorizaNET.Core.EntityObjects
 Public Class BuzonTests
     Private ReadOnly Pendientes As New CLS_iCicloDocumentosPendientesBAL()
 
-    ''' <summary>The demo cycle with the book's documents at its first station (E1: JP then ML; E2: RG then ADM).</summary>
-    Private Shared Function Ciclo(Clave As String, Optional Ajuste As Action(Of CicloDemo) = Nothing) As CicloDemo
-        Dim Demo As New CicloDemo(Clave)
-        If Ajuste IsNot Nothing Then Ajuste(Demo)
-        Assert.Equal("0|true|OK|||||||", Demo.Guardar(Importar:=True))
-        Call New CLS_iCicloIntemedioBAL().ValidateCycleDocument()
-        Call New CLS_iCicloDocumentosPendientesBAL().SignDocument()
-        Return Demo
-    End Function
-
     ''' <summary>Runs Accion as the ERP user Login, as the program does when its settings name that login.</summary>
     Private Shared Sub Como(Login As String, Accion As Action)
         Dim Anterior As CLS_USUARIO = [GLOBAL].gUsuario
@@ -55,7 +45,7 @@ Public Class BuzonTests
 
     <Fact>
     Public Sub InboxShowsTheUsersCyclesSectionsAndCounts()
-        Dim Demo As CicloDemo = Ciclo("BUZ1")
+        Dim Demo As CicloDemo = CicloDemo.EnPrimeraEstacion("BUZ1")
         Como("JPEREZ", Sub()
                            Dim Resumen As DataTable = New CLS_iCicloAutorizacionesBAL().GetResumenTotalGeneral(False)
                            Assert.Equal(1, Resumen.Select("CLAVE_CICLO='BUZ1' AND TIPO='C'").Length)
@@ -71,7 +61,7 @@ Public Class BuzonTests
 
     <Fact>
     Public Sub AuthorizeRejectAndAcknowledgeTheRejectionAreRecordedWithTheirComments()
-        Dim Demo As CicloDemo = Ciclo("BUZ2")
+        Dim Demo As CicloDemo = CicloDemo.EnPrimeraEstacion("BUZ2")
         Dim Correcto As Boolean
         Como("JPEREZ", Sub()
                            Dim Documentos As DataSet = Buzon("BUZ2", Demo.BookId)
@@ -106,7 +96,7 @@ Public Class BuzonTests
 
     <Fact>
     Public Sub TransferredDocumentIsAuthorizedByItsReceiver()
-        Dim Demo As CicloDemo = Ciclo("BUZ3")
+        Dim Demo As CicloDemo = CicloDemo.EnPrimeraEstacion("BUZ3")
         Dim Correcto As Boolean
         Como("JPEREZ", Sub()
                            Dim Documentos As DataSet = Buzon("BUZ3", Demo.BookId)
@@ -134,7 +124,7 @@ Public Class BuzonTests
 
     <Fact>
     Public Sub ViewingMarksTheDocumentSeenAndOnlyItsHolderMaySignIt()
-        Dim Demo As CicloDemo = Ciclo("BUZ4")
+        Dim Demo As CicloDemo = CicloDemo.EnPrimeraEstacion("BUZ4")
         Dim Correcto As Boolean
         Como("JPEREZ", Sub()
                            Dim Documentos As DataSet = Buzon("BUZ4", Demo.BookId)
@@ -148,7 +138,7 @@ Public Class BuzonTests
 
     <Fact>
     Public Sub AttachedFileIsListedReadAndDeleted()
-        Dim Demo As CicloDemo = Ciclo("BUZ5")
+        Dim Demo As CicloDemo = CicloDemo.EnPrimeraEstacion("BUZ5")
         Dim Archivo As String = IO.Path.Combine(IO.Path.GetTempPath(), "cotizacion_buz5.txt")
         IO.File.WriteAllText(Archivo, "Cotización 123")
         Dim Adjuntos As New CLS_iCicloDocumentosAdjuntosBAL()
@@ -166,7 +156,7 @@ Public Class BuzonTests
 
     <Fact>
     Public Sub SupervisorSeesEveryUsersDocumentsOfItsCycle()
-        Dim Demo As CicloDemo = Ciclo("BUZ6")
+        Dim Demo As CicloDemo = CicloDemo.EnPrimeraEstacion("BUZ6")
         Como("ADMIN", Sub()
                           Assert.Equal(5, Buzon("BUZ6", Demo.BookId, Supervisor:=True).Tables("DP").Rows.Count)
                           Assert.NotEmpty(New CLS_iCicloAutorizacionesBAL().GetResumenTotalGeneral(True).Select("CLAVE_CICLO='BUZ6'"))
@@ -177,7 +167,7 @@ Public Class BuzonTests
     <Fact>
     Public Sub JointSignatureIsAcknowledgedByTheOtherGroupsSigner()
         ' E1 without order: JP's group and ML's own group both receive the documents, one signature closes the station.
-        Dim Demo As CicloDemo = Ciclo("BUZ7", Sub(d)
+        Dim Demo As CicloDemo = CicloDemo.EnPrimeraEstacion("BUZ7", Sub(d)
                                                  d.Estaciones.First(Function(e) e.Clave = "E1").SeguirOrden = False
                                                  d.Grupos.Add(New CLS_iCicloConfigGruposFirmantesInfo With {.ClaveGrupo = "GE1B", .ClaveCiclo = "BUZ7", .ClaveEstacion = "E1", .Nombre = "Grupo E1 B", .OrdenEntrega = 1})
                                                  d.Usuarios.First(Function(u) u.Iniciales = "ML").ClaveGrupo = "GE1B"

@@ -54,4 +54,14 @@ Public Class CicloDemo
                       Importar)
         Return Proceso.strResult
     End Function
+
+    ''' <summary>Saves the cycle with the book's documents and runs the engine's passes that take them to the first station.</summary>
+    Public Shared Function EnPrimeraEstacion(Clave As String, Optional Ajuste As Action(Of CicloDemo) = Nothing) As CicloDemo
+        Dim Demo As New CicloDemo(Clave)
+        If Ajuste IsNot Nothing Then Ajuste(Demo)
+        Xunit.Assert.Equal("0|true|OK|||||||", Demo.Guardar(Importar:=True))
+        Call New CLS_iCicloIntemedioBAL().ValidateCycleDocument()
+        Call New CLS_iCicloDocumentosPendientesBAL().SignDocument()
+        Return Demo
+    End Function
 End Class

@@ -18,15 +18,6 @@ Public Class MotorTests
         Return New CLS_FuncionesDAL().ExecuteDatatable(String.Format("SELECT * FROM {0} WHERE {1} ORDER BY NUM_DOC", New CLS_MAESTRA().GetHeaderTableName(Book), Donde), {}, {})
     End Function
 
-    ''' <summary>Saves the cycle with the book's documents and runs the passes that take them to the first station.</summary>
-    Private Shared Sub Ciclo(Clave As String, Optional Preparar As Action(Of CicloDemo) = Nothing)
-        Dim Demo As New CicloDemo(Clave)
-        If Preparar IsNot Nothing Then Preparar(Demo)
-        Assert.Equal("0|true|OK|||||||", Demo.Guardar(Importar:=True))
-        Call New CLS_iCicloIntemedioBAL().ValidateCycleDocument()
-        Call New CLS_iCicloDocumentosPendientesBAL().SignDocument()
-    End Sub
-
     ''' <summary>The pending row of a document in the cycle (the only one it has).</summary>
     Private Shared Function Pendiente(Clave As String, DocumentoId As Integer) As DataRow
         Dim Tabla As DataTable = Filas("iCicloDocumentosPendientes_" & Clave, "DocumentoId=" & DocumentoId)
@@ -46,7 +37,7 @@ Public Class MotorTests
 
     <Fact>
     Public Sub DocumentsOfTheBookAndNewOnesReachTheFirstStationSigners()
-        Ciclo("MOTOR1")
+        CicloDemo.EnPrimeraEstacion("MOTOR1")
         Dim Nuevo As Integer = Functions.InsertinBook("OrdenesCompra", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Proveedor", "Aceros del Norte")})
         Try
             Call New CLS_iCicloIntemedioBAL().ValidateCycleDocument()
@@ -70,7 +61,7 @@ Public Class MotorTests
 
     <Fact>
     Public Sub AuthorizedDocumentMovesToTheNextStationAndAfterTheLastIsFinished()
-        Ciclo("MOTOR2")
+        CicloDemo.EnPrimeraEstacion("MOTOR2")
         Firmar("MOTOR2", 1, "JP")
         Dim Fila As DataRow = Pendiente("MOTOR2", 1)
         Assert.Equal("E2", Fila("ClaveEstacion"))
@@ -86,7 +77,7 @@ Public Class MotorTests
 
     <Fact>
     Public Sub RejectedDocumentLeavesTheCycleRejectedOnceItsEarlierSignerIsInformed()
-        Ciclo("MOTOR3")
+        CicloDemo.EnPrimeraEstacion("MOTOR3")
         Firmar("MOTOR3", 2, "JP")
         Dim Respuesta As DataTable = New CLS_iCicloDocumentosRechazadosBAL().ExecuteDocumentRejection(CStr(Pendiente("MOTOR3", 2)("NUM_DOC")), "RG", "No procede", "MOTOR3")
         Assert.True(Respuesta.Columns.Contains("OK"))
@@ -118,7 +109,7 @@ Public Class MotorTests
 
     <Fact>
     Public Sub TransferredDocumentReachesTheUserItWasSentTo()
-        Ciclo("MOTOR4", AddressOf SegundoGrupo)
+        CicloDemo.EnPrimeraEstacion("MOTOR4", AddressOf SegundoGrupo)
         Dim Respuesta As DataTable = New CLS_iCicloDocumentosTransferidosBAL().ExecuteTransferDocument(CStr(Pendiente("MOTOR4", 3)("NUM_DOC")), "JP", "Para su revisión", "E1", "GE1B", "ADM", "MOTOR4")
         Assert.True(Respuesta.Columns.Contains("OK"), String.Join("|", Respuesta.Rows(0).ItemArray))
         Pendientes.TransferPendingDocuments()
@@ -132,7 +123,7 @@ Public Class MotorTests
 
     <Fact>
     Public Sub DocumentLeftPastItsStationTimeIsEscalatedToTheNextGroup()
-        Ciclo("MOTOR5", AddressOf SegundoGrupo)
+        CicloDemo.EnPrimeraEstacion("MOTOR5", AddressOf SegundoGrupo)
         Dim Tabla As String = New CLS_MAESTRA().GetHeaderTableName("iCicloDocumentosPendientes_MOTOR5")
         Call New CLS_FuncionesDAL().ExecuteDatatable(String.Format("UPDATE {0} SET FechaEntrega = @Fecha WHERE DocumentoId = 4", Tabla), {"@Fecha"}, {Date.Now.AddDays(-10)})
         Pendientes.ScaleSignDocument()
