@@ -125,7 +125,7 @@ Namespace Buzon
                     BarButtonItemHistorialDoc.Enabled = True
 
                 ElseIf e.Link.ItemName.Trim() = EntityObjects.CLS_EnumInfo.SufijosResumen.TODOS.ToString().ToUpper Then
-                    seccion = EntityObjects.CLS_EnumInfo.Seccion.Todos
+                    seccion = EntityObjects.CLS_EnumInfo.Seccion.TODOS
                 End If
 
                 ' If the item name matches no suffix, seccion keeps its default enum value of
