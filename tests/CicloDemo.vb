@@ -6,7 +6,7 @@ Imports LORVAVEX.MINETRA.Satelites.AutorizaNET.Core.EntityObjects
 
 ''' <summary>
 ''' A cycle on the ERP's book "OrdenesCompra" saved as the cycle wizard saves it (CLS_CicloAutorizacion.Start):
-''' EST-INICIO, E1 (JP, ML), E2 (RG, ADM), EST-FIN, each station leading to the next one.
+''' EST-INICIO, E1 (JP, ML), E2 (RG, ADM), EST-FIN, none chained to another (the wizard's default): each leads to the next by its order.
 ''' </summary>
 Public Class CicloDemo
     Public ReadOnly Clave As String
@@ -24,15 +24,15 @@ Public Class CicloDemo
         BookId = New CLS_Book().GetBook("OrdenesCompra").Id
         Ciclo = New CLS_iCicloAutorizacionesInfo With {.Clave = Clave, .Nombre = "Compras " & Clave, .Descripcion = "Autorización de órdenes de compra",
                                                        .DocumentoDigital = "OrdenesCompra", .BookId = BookId, .Supervisor = "ADM", .ActualizarCada = 5}
-        Estacion("EST-INICIO", 1, "E1", "U000_INICIO").EstacionInicio = True
-        Estacion("E1", 2, "E2", "JP", "ML")
-        Estacion("E2", 3, "EST-FIN", "RG", "ADM")
-        Estacion("EST-FIN", 4, Nothing, "U000_FIN").EstacionFinal = True
+        Estacion("EST-INICIO", 1, "U000_INICIO").EstacionInicio = True
+        Estacion("E1", 2, "JP", "ML")
+        Estacion("E2", 3, "RG", "ADM")
+        Estacion("EST-FIN", 4, "U000_FIN").EstacionFinal = True
     End Sub
 
-    Private Function Estacion(ClaveEstacion As String, Orden As Integer, Siguiente As String, ParamArray Firmantes As String()) As CLS_iCicloConfigEstacionesInfo
+    Private Function Estacion(ClaveEstacion As String, Orden As Integer, ParamArray Firmantes As String()) As CLS_iCicloConfigEstacionesInfo
         Dim Info As New CLS_iCicloConfigEstacionesInfo With {.Clave = ClaveEstacion, .ClaveCicloEstacion = Clave, .Nombre = "Estación " & ClaveEstacion, .Descripcion = ClaveEstacion,
-            .BookId = BookId, .OrdenEstacion = Orden, .SeguirOrden = True, .FirmasMinimas = 1, .CambiarOrden = Siguiente IsNot Nothing, .SiguienteEstacion = Siguiente}
+            .BookId = BookId, .OrdenEstacion = Orden, .SeguirOrden = True, .FirmasMinimas = 1}
         Estaciones.Add(Info)
         Dim Grupo As String = "G" & ClaveEstacion
         Grupos.Add(New CLS_iCicloConfigGruposFirmantesInfo With {.ClaveGrupo = Grupo, .ClaveCiclo = Clave, .ClaveEstacion = ClaveEstacion, .Nombre = "Grupo " & ClaveEstacion, .OrdenEntrega = 1})

@@ -76,6 +76,20 @@ Public Class MotorTests
     End Sub
 
     <Fact>
+    Public Sub ChainedStationSendsTheDocumentWhereItsChainPoints()
+        ' "Cambiar siguiente estación": EST-INICIO leads to E2, so E1 is skipped.
+        CicloDemo.EnPrimeraEstacion("MOTOR6", Sub(Demo)
+                                                  Demo.Estaciones(0).CambiarOrden = True
+                                                  Demo.Estaciones(0).SiguienteEstacion = "E2"
+                                              End Sub)
+        Dim Fila As DataRow = Pendiente("MOTOR6", 1)
+        Assert.Equal("E2", Fila("ClaveEstacion"))
+        Assert.Equal("RG", Fila("Iniciales"))
+        Firmar("MOTOR6", 1, "RG")
+        Assert.Equal(1, Filas("iCicloDocumentosFinalizados_MOTOR6", "DocumentoId=1 AND Iniciales='RG'").Rows.Count)
+    End Sub
+
+    <Fact>
     Public Sub RejectedDocumentLeavesTheCycleRejectedOnceItsEarlierSignerIsInformed()
         CicloDemo.EnPrimeraEstacion("MOTOR3")
         Firmar("MOTOR3", 2, "JP")

@@ -207,6 +207,8 @@ Partial Public Class CLS_iCicloDocumentosPendientesBAL
                                                     If stationF.CambiarOrden Then
                                                         NextCycleStation = lstoListStationsEnabled.FindAll(Function(x) x.Clave = stationF.SiguienteEstacion).FirstOrDefault()
                                                     End If
+                                                    'sin estacion encadenada, la siguiente estacion del ciclo por su orden
+                                                    If NextCycleStation Is Nothing Then NextCycleStation = lstoListStationsEnabled.FindAll(Function(x) x.OrdenEstacion > stationF.OrdenEstacion).OrderBy(Function(x) x.OrdenEstacion).FirstOrDefault()
 
                                                     'validamos reglas en la estacion actual
                                                     oListOfStationsEnabled = New List(Of CLS_iCicloConfigEstacionesInfo)
@@ -808,13 +810,13 @@ Partial Public Class CLS_iCicloDocumentosPendientesBAL
 
                                                         ' Because of the filter above, any station found has
                                                         ' CambiarOrden True. The lookup by this station's
-                                                        ' SiguienteEstacion therefore always
-                                                        ' runs, and the station it finds is the one used
-                                                        ' below.
-                                                        If NextCycleStation.CambiarOrden Then
+                                                        ' SiguienteEstacion therefore always runs; without a
+                                                        ' chain the station that follows by OrdenEstacion is used.
+                                                        If NextCycleStation Is Nothing OrElse NextCycleStation.CambiarOrden Then
                                                             ' se hace nuevamente la busqueda de la siguiente estacion en base a la clave del proceso de orden de cambio
                                                             NextCycleStation = lstoListStationsEnabled.FindAll(Function(x) x.Clave = stationF.SiguienteEstacion).FirstOrDefault()
                                                         End If
+                                                        If NextCycleStation Is Nothing Then NextCycleStation = lstoListStationsEnabled.FindAll(Function(x) x.OrdenEstacion > stationF.OrdenEstacion).OrderBy(Function(x) x.OrdenEstacion).FirstOrDefault()
 
                                                         'inicio de envio a la siguiente estacion
 
