@@ -4,6 +4,7 @@ Imports LORVAVEX.PROCNASA.Classes
 Imports LORVAVEX.MINETRA.Satelites.AutorizaNET.Core.BusinessLayer
 Imports LORVAVEX.MINETRA.Satelites.AutorizaNET.Core.BusinessLayer.Procesos
 Imports LORVAVEX.MINETRA.Satelites.AutorizaNET.Core.EntityObjects
+Imports LORVAVEX.MINETRA.Satelites.AutorizaNET.Forms.Buzon
 
 ''' <summary>
 ''' The inbox (CAAC, CAAH) and the history (CAAE) through the classes their forms call: CLS_Buzon and the Documentos*
@@ -186,5 +187,20 @@ Public Class BuzonTests
                            Call New CLS_Buzon().ConfirmSignDocument(Correcto, Demo.BookId, CStr(Fila("Folio")), "BUZ7", Documentos.Tables("DP"))
                            Assert.True(Correcto)
                        End Sub)
+    End Sub
+    <Fact>
+    Public Sub CommentDialogsShowTheirButtonsInsideAtTheirSizeAndResized()
+        For Each Dialogo As Firmar.SignDocumentForm In {New Firmar.SignDocumentForm(), New Rechazar.RejectDocumentForm()}
+            Using Dialogo
+                Dialogo.Show()
+                For Each Crecer As Integer In {0, 200}
+                    Dialogo.Size = New Drawing.Size(Dialogo.Width + Crecer, Dialogo.Height + Crecer \ 2)
+                    Application.DoEvents()
+                    For Each Boton As Control In {Dialogo.SimpleButtonAceptar, Dialogo.SimpleButtonCancelar}
+                        Assert.True(Dialogo.ClientPanel.ClientRectangle.Contains(Boton.Bounds), Dialogo.Name & " " & Boton.Text & " " & Boton.Bounds.ToString())
+                    Next
+                Next
+            End Using
+        Next
     End Sub
 End Class

@@ -47,6 +47,15 @@ Public Class DiagramForm
         End Try
     End Sub
 
+    Private Sub DiagramForm_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+        Try
+            ' El diagrama se arma fuera del visor: se ajusta al tamaño con el que éste se muestra.
+            If _DiagramControl IsNot Nothing Then _DiagramControl.FitToDrawing()
+        Catch ex As Exception
+            MessageBox.Show(String.Format("DiagramForm_Shown: {0}", ex.Message), "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
     Private Sub DiagramForm_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         Try
             If _DiagramControl IsNot Nothing AndAlso ContenedorOrigen IsNot Nothing Then

@@ -94,15 +94,28 @@ Namespace LORVAVEX.MINETRA.WinForms.Common
             Grid.Invalidate()
         End Sub
 
-        ''' <summary>Marked rows that the new data no longer holds are dropped.</summary>
+        ''' <summary>Marked rows that the new data no longer holds are dropped. Data read anew holds new row objects: a
+        ''' marked row stays marked as the new row that has the same values.</summary>
         Private Sub Grid_DataBindingComplete(sender As Object, e As DataGridViewBindingCompleteEventArgs)
             If Selected.Count = 0 OrElse Grid.DataSource Is Nothing Then Return
-            Dim present As New HashSet(Of Object)
+            Dim rows As New List(Of Object)
             For h As Integer = 0 To Grid.Rows.Count - 1
-                present.Add(Key(View.GetRow(h)))
+                rows.Add(View.GetRow(h))
             Next
-            Selected.RemoveAll(Function(s) Not present.Contains(Key(s)))
+            Dim marked As New List(Of Object)(Selected)
+            Selected.Clear()
+            For Each s As Object In marked
+                Dim same As Object = rows.FirstOrDefault(Function(r) SameRow(s, r))
+                If same IsNot Nothing Then Selected.Add(same)
+            Next
         End Sub
+
+        Private Shared Function SameRow(A As Object, B As Object) As Boolean
+            If Object.Equals(Key(A), Key(B)) Then Return True
+            Dim ra As DataRow = TryCast(Key(A), DataRow), rb As DataRow = TryCast(Key(B), DataRow)
+            If ra Is Nothing OrElse rb Is Nothing OrElse ra.RowState = DataRowState.Deleted OrElse rb.RowState = DataRowState.Deleted Then Return False
+            Return ra.ItemArray.SequenceEqual(rb.ItemArray)
+        End Function
     End Class
 
 End Namespace

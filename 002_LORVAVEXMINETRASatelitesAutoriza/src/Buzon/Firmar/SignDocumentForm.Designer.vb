@@ -37,6 +37,8 @@ Partial Class SignDocumentForm
         Me.ClientPanel.Controls.Add(Me.MemoEditComentario)
         Me.ClientPanel.Controls.Add(Me.SimpleButtonAceptar)
         Me.ClientPanel.Controls.Add(Me.SimpleButtonCancelar)
+        Me.ClientPanel.Location = New System.Drawing.Point(0, 0)
+        Me.ClientPanel.Size = New System.Drawing.Size(384, 159)
         '
         'MemoEditComentario
         '
@@ -73,7 +75,7 @@ Partial Class SignDocumentForm
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(384, 220)
+        Me.ClientSize = New System.Drawing.Size(384, 180)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.IconOptions.Image = Global.LORVAVEX.MINETRA.Satelites.AutorizaNET.Forms.My.Resources.Resources.Estuder32x32
         Me.MaximizeBox = False
