@@ -36,6 +36,8 @@ Public Class SqlServerFixture
         LORVAVEX.MINETRA.Satelites.AutorizaNET.Forms.My.MySettings.Default("ConnectionString") = ConnectionString("ERP")
         LORVAVEX.MINETRA.Satelites.AutorizaNET.Forms.My.MySettings.Default("ConnectionStringPass") = ConnectionString("ERP_PASS")
         LORVAVEX.MINETRA.Satelites.AutorizaNET.MOD_Main.Configure(ConnectionString("ERP"), ConnectionString("ERP_PASS"), "ADMIN")
+        ' As at the start, whose menu asks MOD_General whether the service is installed before the tables are checked.
+        LORVAVEX.MINETRA.Satelites.AutorizaNET.MOD_General.IsServiceInstalled(LORVAVEX.MINETRA.Satelites.AutorizaNET.MOD_General.ServiceName)
     End Sub
 
     Public Function ConnectionString(Database As String) As String

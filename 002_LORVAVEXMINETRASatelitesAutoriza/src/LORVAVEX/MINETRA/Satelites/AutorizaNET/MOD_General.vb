@@ -95,12 +95,12 @@ Module MOD_General
             ArrowCount = 1
             RectangleCount = 1
 
-            ListEstacionesInfo = EstacionBAL.GetStationsList(ClaveCiclo)
+            ListEstacionesInfo = New CLS_iCicloConfigEstacionesBAL().GetStationsList(ClaveCiclo)
 
             ' Rules are loaded only when stations exist. With an empty list, ListReglasInfo keeps
             ' whatever the previous call loaded.
             If ListEstacionesInfo IsNot Nothing AndAlso ListEstacionesInfo.Count > 0 Then
-                ListReglasInfo = ReglaBAL.ListRulesStation(ListEstacionesInfo)
+                ListReglasInfo = New CLS_iCicloReglasBAL().ListRulesStation(ListEstacionesInfo)
             End If
 
             'Create Estaciones "Rectangulos"
