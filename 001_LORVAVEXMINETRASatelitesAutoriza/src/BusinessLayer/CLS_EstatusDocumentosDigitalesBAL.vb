@@ -203,6 +203,7 @@ Namespace BusinessLayer
                     pTFC.UseColor = False
                 End If
                 pFieldList.Add(pTFC)
+                pTabIndex += 1
             Next
 
             Return pFieldList
