@@ -170,6 +170,7 @@ Namespace BusinessLayer
                 TemplateField.FieldName = P(2)
                 TemplateField.Description = P(3)
                 TemplateField.TabIndex = CInt(TabIndex)
+                TabIndex += 1
                 TemplateField.Documentation = P(16)
                 ' A type not listed here leaves FieldType unset. The letter is only copied for
                 ' Numero fields, such as A, B and C above.
