@@ -323,7 +323,7 @@ Namespace BusinessLayer
                 Template_Field.Coord_Y = CInt(templateAttributes(1))
                 Template_Field.FieldName = templateAttributes(2)
                 Template_Field.Description = templateAttributes(3)
-                ' The variable a is never changed, so every field gets TabIndex 0.
+                ' The variable a rises by one per field, so TabIndex follows the list order.
                 Template_Field.TabIndex = CInt(a)
                 ' A type not listed leaves FieldType unset. Only Numero reads the letter at
                 ' position 5.
@@ -367,6 +367,7 @@ Namespace BusinessLayer
                     Template_Field.ActualizaChecka = True
                 End If
                 collection.Add(Template_Field)
+                a += 1
             Next
 
             Return collection
