@@ -341,6 +341,33 @@ Public Class CLS_iCicloAutorizacionesBAL
                 _callback.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "SHOWLOADING", .MssgDet = String.Format("Eliminando book {0}.", BookNameiCicloBitacora), .MssgGral = "Por favor espere..."})
                 ocbook.DeleteLogic(osBookEntity.Id)
             End If
+
+            '//BOOK DOCUMENTOS ESCALADOS
+            '//CHECAR QUE EXISTA EL BOOK
+            Dim BookNameiCicloDocumentosEscalados As String = String.Format("{0}_{1}", "iCicloDocumentosEscalados", ClaveCiclo)
+            osBookEntity = ocbook.GetBook(BookNameiCicloDocumentosEscalados)
+            If Not osBookEntity Is Nothing Then
+                _callback.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "SHOWLOADING", .MssgDet = String.Format("Eliminando book {0}.", BookNameiCicloDocumentosEscalados), .MssgGral = "Por favor espere..."})
+                ocbook.DeleteLogic(osBookEntity.Id)
+            End If
+
+            '//BOOK DOCUMENTOS TRANSFERIDOS
+            '//CHECAR QUE EXISTA EL BOOK
+            Dim BookNameiCicloDocumentosTransferidos As String = String.Format("{0}_{1}", "iCicloDocumentosTransferidos", ClaveCiclo)
+            osBookEntity = ocbook.GetBook(BookNameiCicloDocumentosTransferidos)
+            If Not osBookEntity Is Nothing Then
+                _callback.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "SHOWLOADING", .MssgDet = String.Format("Eliminando book {0}.", BookNameiCicloDocumentosTransferidos), .MssgGral = "Por favor espere..."})
+                ocbook.DeleteLogic(osBookEntity.Id)
+            End If
+
+            '//BOOK DOCUMENTOS ADJUNTOS
+            '//CHECAR QUE EXISTA EL BOOK
+            Dim BookNameiCicloDocumentosAdjuntos As String = String.Format("{0}{1}", "iCicloDocumentosAdjuntos_", ClaveCiclo)
+            osBookEntity = ocbook.GetBook(BookNameiCicloDocumentosAdjuntos)
+            If Not osBookEntity Is Nothing Then
+                _callback.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "SHOWLOADING", .MssgDet = String.Format("Eliminando book {0}.", BookNameiCicloDocumentosAdjuntos), .MssgGral = "Por favor espere..."})
+                ocbook.DeleteLogic(osBookEntity.Id)
+            End If
         Catch ex As Exception
             Throw New Exception(String.Format("CLS_iCicloAutorizacionesBAL.DeleteBookCycle: {0}", ex.Message))
         End Try
@@ -569,7 +596,6 @@ Public Class CLS_iCicloAutorizacionesBAL
             nTemplateField.Coord_Y = CInt(ArrCampoInfo(1))                      'Coordenada Y
             nTemplateField.FieldName = CStr(ArrCampoInfo(2))                'Field Name
             nTemplateField.Description = CStr(ArrCampoInfo(3))                  'Caption
-            ' TabIndex is never changed inside the loop, so every field receives 0.
             nTemplateField.TabIndex = CInt(TabIndex)
             nTemplateField.Documentation = CStr(ArrCampoInfo(16))
             Select Case CStr(ArrCampoInfo(4))         'Datatype
@@ -612,6 +638,7 @@ Public Class CLS_iCicloAutorizacionesBAL
             End Select
 
             CollectionResponse.Add(nTemplateField)
+            TabIndex += 1
         Next
         Return CollectionResponse
     End Function
