@@ -254,10 +254,10 @@ Public Class CLS_iCicloBitacoraBAL
         Dim intTabIndex As Double = 0
         For Each sCampoTemplate In TemplateFieldList
             Dim TempFields As New CLS_Template_Fields
-            ' Each entry must hold exactly 17 comma-separated positions; Split cuts at every
-            ' comma, so a comma inside a value shifts later positions and drops any text after a
-            ' comma in the last position.
-            Dim aCampoTemplate() As String = sCampoTemplate.Split(",")
+            ' Each entry must hold 17 comma-separated positions; Split cuts at the first 16
+            ' commas, so a comma inside an earlier value shifts later positions, while commas in
+            ' the last position stay part of its text.
+            Dim aCampoTemplate() As String = sCampoTemplate.Split(New Char() {","c}, 17)
             TempFields.Coord_X = CInt(aCampoTemplate(0))
             TempFields.Coord_Y = CInt(aCampoTemplate(1))
             TempFields.FieldName = aCampoTemplate(2)
@@ -307,6 +307,7 @@ Public Class CLS_iCicloBitacoraBAL
                 TempFields.ActualizaChecka = True
             End If
             TemplateFields_Coll.Add(TempFields)
+            intTabIndex += 1
         Next
         Return TemplateFields_Coll
     End Function
