@@ -197,6 +197,7 @@ Public Class CLS_iCicloConfigGruposFirmantesBAL
             TField.FieldName = vcampos(2)
             TField.Description = vcampos(3)
             TField.TabIndex = I
+            I += 1
             TField.Documentation = vcampos(16)
             ' A type not listed here leaves FieldType as the new object set it. Only NUMERO reads
             ' the letter at index 5, which is "A" for OrdenEntrega.
