@@ -175,6 +175,7 @@ Public Class CLS_iCicloConfigUsuariosFirmantesBAL
             ItemDefinition.Description = itemFieldDefinition(3)
 
             ItemDefinition.TabIndex = CInt(Order)
+            Order += 1
 
             ItemDefinition.Documentation = itemFieldDefinition(16)
 
