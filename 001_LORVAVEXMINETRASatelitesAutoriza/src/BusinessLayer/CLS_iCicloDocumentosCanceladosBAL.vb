@@ -142,6 +142,7 @@ Public Class CLS_iCicloDocumentosCanceladosBAL
             ItemDefinition.Description = itemFieldDefinition(3)
 
             ItemDefinition.TabIndex = CInt(Order)
+            Order += 1
 
             ItemDefinition.Documentation = itemFieldDefinition(16)
 
