@@ -137,6 +137,7 @@ Namespace BusinessLayer
                 tmpField.FieldName = splitField(2)
                 tmpField.Description = splitField(3)
                 tmpField.TabIndex = CInt(tabIndex)
+                tabIndex += 1
                 tmpField.Documentation = splitField(16)
                 ' A type not listed here leaves FieldType unset without raising an error.
                 Select Case splitField(4)
