@@ -139,6 +139,7 @@ Namespace BusinessLayer
                 tmpField.FieldName = splitField(2)
                 tmpField.Description = splitField(3)
                 tmpField.TabIndex = CInt(tabIndex)
+                tabIndex += 1
                 tmpField.Documentation = splitField(16)
                 ' An unlisted type string silently leaves FieldType at its default.
                 Select Case splitField(4)
