@@ -161,7 +161,7 @@ Public Class CLS_iCicloDocumentosEscaladosBAL
 
             Return BitacoraEntity
         Catch ex As Exception
-            Throw New Exception("CLS_iCicloDocumentosEscaladosBAL.ConvertSignToBitacora")
+            Throw New Exception(String.Format("CLS_iCicloDocumentosEscaladosBAL.ConvertEscalationToBitacora: {0}", ex.Message))
         End Try
     End Function
 
@@ -229,6 +229,7 @@ Public Class CLS_iCicloDocumentosEscaladosBAL
             tf.FieldName = FieldValues(2)
             tf.Description = FieldValues(3)
             tf.TabIndex = index
+            index += 1
 
             'Obtenemos la documentación de la propiedad
             tf.Documentation = FieldValues(16)
