@@ -153,7 +153,7 @@ Public Class CLS_iCicloDocumentosFinalizadosBAL
             End With
             Return iCicloBitacoraInfo
         Catch ex As Exception
-            Throw New Exception("CLS_iCicloDocumentosFinalizadosBAL.ConvertSignToBitacora")
+            Throw New Exception(String.Format("CLS_iCicloDocumentosFinalizadosBAL.ConvertToBitacora: {0}", ex.Message))
         End Try
     End Function
 
@@ -188,6 +188,7 @@ Public Class CLS_iCicloDocumentosFinalizadosBAL
             Template_Field.FieldName = TemplateItems(2)
             Template_Field.Description = TemplateItems(3)
             Template_Field.TabIndex = CInt(TabIndex)
+            TabIndex += 1
             Template_Field.Documentation = TemplateItems(16)
 
             ' A type outside this list leaves FieldType unset. Only numeric fields read the letter
