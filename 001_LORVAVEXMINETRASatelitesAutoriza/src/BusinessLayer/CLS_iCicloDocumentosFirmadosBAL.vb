@@ -184,7 +184,7 @@ Namespace BusinessLayer
     Public Function ConvertSignToBitacora(ByVal FirmaInfo As CLS_iCicloDocumentosFirmadosInfo) As CLS_iCicloBitacoraInfo
       Try
         ' The audit record copies the signature one to one and takes FechaAccion from FechaFirma.
-        ' A null FirmaInfo ends in the catch with only the method name as the message.
+        ' A null FirmaInfo ends in the catch, which names the method and the error.
         Return New CLS_iCicloBitacoraInfo With {
         .Iniciales = FirmaInfo.Iniciales,
         .ClaveCicloEstacion = FirmaInfo.ClaveCicloEstacion,
@@ -207,7 +207,7 @@ Namespace BusinessLayer
         .FechaAccion = FirmaInfo.FechaFirma
         }
       Catch ex As Exception
-        Throw New Exception("CLS_iCicloDocumentosFirmadosBAL.ConvertSignToBitacora")
+        Throw New Exception(String.Format("CLS_iCicloDocumentosFirmadosBAL.ConvertSignToBitacora: {0}", ex.Message))
       End Try
     End Function
 
@@ -282,6 +282,7 @@ Namespace BusinessLayer
         oTemplateField.FieldName = ArregoAtributos(2)
         oTemplateField.Description = ArregoAtributos(3)
         oTemplateField.TabIndex = TabIndex
+        TabIndex += 1
         oTemplateField.Documentation = ArregoAtributos(16)
         ' A type not listed here leaves FieldType unset.
         Select Case ArregoAtributos(4)
