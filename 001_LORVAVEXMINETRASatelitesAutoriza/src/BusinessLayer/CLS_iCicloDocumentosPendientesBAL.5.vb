@@ -415,7 +415,7 @@ Namespace BusinessLayer
                                     ' This runs for every processed document, whichever branch was
                                     ' taken. Id is never reassigned above, so it still names the
                                     ' row as loaded.
-                                    cls_iCicloDocumentosPendientesBAL.Delete2(itmDocPendTransf.Id, "")
+                                    cls_iCicloDocumentosPendientesBAL.Delete2(itmDocPendTransf.Id, tablePending)
                                 Next
                             End If
                         End If
