@@ -123,6 +123,7 @@ Namespace BusinessLayer
                     _field.ActualizaChecka = True
                 End If
                 _tmp_collection.Add(_field)
+                _id += 1
             Next
             Return _tmp_collection
         End Function
