@@ -142,7 +142,7 @@ Namespace BusinessLayer
                 .Finalizado = RechazoInfo.Finalizado
                         }
             Catch ex As Exception
-                Throw New Exception("CLS_iCicloDocumentosRechazadosBAL.ConvertSignToBitacora")
+                Throw New Exception(String.Format("CLS_iCicloDocumentosRechazadosBAL.ConvertToBitacora: {0}", ex.Message))
             End Try
         End Function
 
@@ -226,6 +226,7 @@ Namespace BusinessLayer
                 templateField.Description = dataRow(3)
 
                 templateField.TabIndex = CInt(consecutivo)
+                consecutivo += 1
                 templateField.Documentation = dataRow(16)
                 ' A type not listed here leaves FieldType unset. Only "Numero" reads the letter
                 ' column.
