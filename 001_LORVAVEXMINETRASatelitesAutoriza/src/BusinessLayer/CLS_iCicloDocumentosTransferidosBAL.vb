@@ -166,8 +166,7 @@ Namespace BusinessLayer
                 .Finalizado = TransferenciaInfo.Finalizado
             }
             Catch ex As Exception
-                ' The message here carries no detail of the original error.
-                Throw New Exception("CLS_iCicloDocumentosTransferidosDAL.ConvertSignToBitacora")
+                Throw New Exception(String.Format("CLS_iCicloDocumentosTransferidosBAL.ConvertToBitacora: {0}", ex.Message))
             End Try
         End Function
         ''' <summary>
@@ -250,6 +249,7 @@ Namespace BusinessLayer
                 mField.FieldName = aAtributos(2)
                 mField.Description = aAtributos(3)
                 mField.TabIndex = CInt(lTabIndex)
+                lTabIndex += 1
                 mField.Documentation = aAtributos(16)
                 ' The letter in position 5 is read only for "Numero" fields. An unlisted type
                 ' string leaves FieldType unset without raising an error.
