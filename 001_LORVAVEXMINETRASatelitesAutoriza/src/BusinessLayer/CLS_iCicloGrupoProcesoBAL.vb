@@ -172,7 +172,7 @@ Public Class CLS_iCicloGrupoProcesoBAL
 
         Dim Collection As New CLS_Template_Field_Collection
 
-        ' TabIndex stays 0 here, so every field gets the same tab index.
+        ' TabIndex counts up from 0, so each field gets the next tab index in list order.
         Dim TabIndex As Double = 0
 
         For Each FieldDefinition As String In FieldDefinitionList
@@ -183,6 +183,7 @@ Public Class CLS_iCicloGrupoProcesoBAL
             Field.FieldName = FieldDefinitionParts(2)
             Field.Description = FieldDefinitionParts(3)
             Field.TabIndex = CInt(TabIndex)
+            TabIndex += 1
             Field.Documentation = FieldDefinitionParts(16)
             ' A type not listed leaves FieldType unset, so adding a new type string needs a Case
             ' here.
