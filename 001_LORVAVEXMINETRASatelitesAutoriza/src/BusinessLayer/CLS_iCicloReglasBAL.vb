@@ -930,6 +930,7 @@ Public Class CLS_iCicloReglasBAL
             TemplateFields.Description = nTemplateArray(3)
 
             TemplateFields.TabIndex = _RowCounter
+            _RowCounter += 1
             TemplateFields.Documentation = nTemplateArray(16)
 
             ' Type names match exactly and case-sensitively: Texto, Clave, Numero, Fecha, Archivo
