@@ -253,7 +253,11 @@ Namespace BusinessLayer.Funciones
                 ' icon.
                 If System.IO.File.Exists(FilePath) Then System.IO.File.Delete(FilePath)
 
-                imagen.Save(FilePath)
+                Try
+                    imagen.Save(FilePath)
+                Finally
+                    If Array.IndexOf(New String() {"BtnClose", "BtnHelp", "BtnTransfer", "BtnConfirmedSignature", "BtnRejectionConfirmed"}, btnIcon) >= 0 Then imagen.Dispose()
+                End Try
 
             Catch ex As Exception
                 Throw New Exception(ex.Message)
@@ -445,12 +449,13 @@ Namespace BusinessLayer.Funciones
                     EventLog.CreateEventSource(My.Resources.EventSource, My.Resources.EventRegisterName)
                 End If
 
-                Dim eventCtrl As EventLog = New EventLog(My.Resources.EventRegisterName)
+                Using eventCtrl As EventLog = New EventLog(My.Resources.EventRegisterName)
 
-                eventCtrl.Source = My.Resources.EventSource
-                eventCtrl.Log = My.Resources.EventRegisterName
+                    eventCtrl.Source = My.Resources.EventSource
+                    eventCtrl.Log = My.Resources.EventRegisterName
 
-                eventCtrl.WriteEntry(msg, EntryType, EventId)
+                    eventCtrl.WriteEntry(msg, EntryType, EventId)
+                End Using
 
                 Return True
 
