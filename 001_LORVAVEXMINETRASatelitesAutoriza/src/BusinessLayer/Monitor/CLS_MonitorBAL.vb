@@ -19,17 +19,19 @@ Public Class CLS_MonitorBAL
     Private UpdateInfoBitacora As Boolean
 
     Public Sub StartMonitor()
-        ' The loop in Monitoring reads this field on every pass, so a loop that is already running
-        ' follows whichever source is current.
+        ' The loop in Monitoring keeps the token it started with, so a loop that is already running
+        ' is cancelled here and ends at its next check.
         If MonitoringTokenSource IsNot Nothing Then
+            MonitoringTokenSource.Cancel()
             MonitoringTokenSource.Dispose()
         End If
 
         MonitoringTokenSource = New System.Threading.CancellationTokenSource()
+        Dim token As System.Threading.CancellationToken = MonitoringTokenSource.Token
         ' LongRunning gives the loop its own thread, because it blocks in Thread.Sleep for most of
         ' each second.
-        Threading.Tasks.Task.Factory.StartNew(Sub() Monitoring(),
-                                              MonitoringTokenSource.Token,
+        Threading.Tasks.Task.Factory.StartNew(Sub() Monitoring(token),
+                                              token,
                                               System.Threading.Tasks.TaskCreationOptions.LongRunning,
                                               System.Threading.Tasks.TaskScheduler.Default)
     End Sub
@@ -46,19 +48,20 @@ Public Class CLS_MonitorBAL
         End If
     End Sub
 
-    Private Sub Monitoring()
-        While Not MonitoringTokenSource.IsCancellationRequested
+    Private Sub Monitoring(token As System.Threading.CancellationToken)
+        While Not token.IsCancellationRequested
             Dim dtStart As Date = Date.Now
 
             Try
                 If Not CheckNewDigitalDocument Then
                     ' The flag is set before the task is queued, so the next pass does not start a
-                    ' second copy. The job's Finally block clears it when the run ends.
+                    ' second copy. The job's Finally block clears it when the run ends, or the continuation
+                    ' when the job is cancelled before it starts.
                     CheckNewDigitalDocument = True
 
                     Threading.Tasks.Task.Factory.StartNew(Sub()
                                                               CheckAuthorizationCycles()
-                                                          End Sub, MonitoringTokenSource.Token)
+                                                          End Sub, token).ContinueWith(Sub(t) CheckNewDigitalDocument = False, Threading.Tasks.TaskContinuationOptions.OnlyOnCanceled)
                 End If
 
                 If Not SignDocument Then
@@ -66,7 +69,7 @@ Public Class CLS_MonitorBAL
 
                     Threading.Tasks.Task.Factory.StartNew(Sub()
                                                               SignCycleDocument()
-                                                          End Sub, MonitoringTokenSource.Token)
+                                                          End Sub, token).ContinueWith(Sub(t) SignDocument = False, Threading.Tasks.TaskContinuationOptions.OnlyOnCanceled)
                 End If
 
                 If Not ConfirmSignDocument Then
@@ -74,7 +77,7 @@ Public Class CLS_MonitorBAL
 
                     Threading.Tasks.Task.Factory.StartNew(Sub()
                                                               ConfirmSignCycleDocument()
-                                                          End Sub, MonitoringTokenSource.Token)
+                                                          End Sub, token).ContinueWith(Sub(t) ConfirmSignDocument = False, Threading.Tasks.TaskContinuationOptions.OnlyOnCanceled)
                 End If
 
 
@@ -83,7 +86,7 @@ Public Class CLS_MonitorBAL
 
                     Threading.Tasks.Task.Factory.StartNew(Sub()
                                                               TransferPendingDocuments()
-                                                          End Sub, MonitoringTokenSource.Token)
+                                                          End Sub, token).ContinueWith(Sub(t) TransferDocument = False, Threading.Tasks.TaskContinuationOptions.OnlyOnCanceled)
                 End If
 
 
@@ -92,7 +95,7 @@ Public Class CLS_MonitorBAL
 
                     Threading.Tasks.Task.Factory.StartNew(Sub()
                                                               RejectPendingDocument()
-                                                          End Sub, MonitoringTokenSource.Token)
+                                                          End Sub, token).ContinueWith(Sub(t) RejectDocument = False, Threading.Tasks.TaskContinuationOptions.OnlyOnCanceled)
                 End If
 
                 If Not ConfirmRejectDocument Then
@@ -100,7 +103,7 @@ Public Class CLS_MonitorBAL
 
                     Threading.Tasks.Task.Factory.StartNew(Sub()
                                                               ConfirmRejectCyclesDocument()
-                                                          End Sub, MonitoringTokenSource.Token)
+                                                          End Sub, token).ContinueWith(Sub(t) ConfirmRejectDocument = False, Threading.Tasks.TaskContinuationOptions.OnlyOnCanceled)
                 End If
 
                 If Not ScaleDocument Then
@@ -108,7 +111,7 @@ Public Class CLS_MonitorBAL
 
                     Threading.Tasks.Task.Factory.StartNew(Sub()
                                                               ScaleSignDocument()
-                                                          End Sub, MonitoringTokenSource.Token)
+                                                          End Sub, token).ContinueWith(Sub(t) ScaleDocument = False, Threading.Tasks.TaskContinuationOptions.OnlyOnCanceled)
                 End If
 
                 If Not UpdateInfoBitacora Then
@@ -116,7 +119,7 @@ Public Class CLS_MonitorBAL
 
                     Threading.Tasks.Task.Factory.StartNew(Sub()
                                                               UpdateInfoDocumentBitacora()
-                                                          End Sub, MonitoringTokenSource.Token)
+                                                          End Sub, token).ContinueWith(Sub(t) UpdateInfoBitacora = False, Threading.Tasks.TaskContinuationOptions.OnlyOnCanceled)
                 End If
 
             Catch ex As Exception
