@@ -520,6 +520,7 @@ Namespace BusinessLayer.Procedimientos
                 ' If several match, the value from the last row read is kept.
                 sb.AppendLine($"	SELECT @INICIALES_SUPERVISOR= SUPERVISOR FROM {nombreTablaAutorizaciones} WHERE NUM_DOC >0  AND CLAVE =@CLAVECICLO")
                 sb.AppendLine("	SET @FECHATRANSFERENCIA = GETDATE()")
+                sb.AppendLine($"	SET @CVE_BLOQ = (SELECT TOP 1 CVE_BLOQ FROM DBCONF_BLOQ WHERE DES_BLOQ='{("iCicloBitacora_" & ClaveCiclo).Replace("'", "''")}' AND ESTATUS='A')")
                 sb.AppendLine("	/*BOOK ESTACIONES*/")
                 ' A SELECT that finds no row leaves its variables untouched. If @AESTACION is not
                 ' configured for the cycle, @ORDENESTACIONA stays 0.
