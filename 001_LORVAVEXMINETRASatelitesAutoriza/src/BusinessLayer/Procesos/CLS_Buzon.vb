@@ -189,7 +189,7 @@ Public Class CLS_Buzon
 
 #Region "Funciones personalizadas"
     ''' <summary>
-    ''' HasError stays True once set. Only LoadDigitalDocumentsGrid resets it, and every worker's
+    ''' HasError stays True once set, until a worker that resets it starts, and every worker's
     ''' Finally calls StopByError while it is True.
     ''' </summary>
     Public Overridable Sub AddError(_error As String)
@@ -255,6 +255,8 @@ Public Class CLS_Buzon
     'Cargar los documentos Digitales de un libro
     Public Overridable Sub LoadDigitalDocuments(ClaveCiclo As String, Seccion As EntityObjects.CLS_EnumInfo.Seccion, BookId As Integer, TituloGrid As String, Supervisor As Boolean)
         Try
+            HasError = False
+            ErrorList?.Clear()
             Dim dsDocumentos As New DataSet
             Dim dtDocumentosPorSection As DataTable
             Dim Imp As Boolean
@@ -286,8 +288,9 @@ Public Class CLS_Buzon
             _callback.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "LOADONGRIDDEFAULT", .TableValue = dtDocumentosPorSection, .StrValue = TituloGrid, .Obj = dsDocumentos})
             _callback.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "HIDELOADING"})
         Catch ex As Exception
-            ' Only HasError is set here. The text shown is whatever the inner functions put in
-            ' ErrorList, not the message of this exception.
+            ' When the inner functions already put their message in ErrorList, only HasError is
+            ' set here. Otherwise the message of this exception is added.
+            If Not HasError Then AddError($"CLS_Buzon.LoadDigitalDocuments: {ex.Message}")
             HasError = True
         Finally
             If HasError Then StopByError()
@@ -358,6 +361,7 @@ Public Class CLS_Buzon
             ' Reset first, so errors left by an earlier call on this instance do not stop this
             ' run.
             HasError = False
+            ErrorList?.Clear()
             Dim dtDocumentosPorSection As DataTable
             Dim Imp As Boolean
             Dim dsNewDocumentos As New DataSet
@@ -410,6 +414,7 @@ Public Class CLS_Buzon
 
             _callback.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "HIDELOADING"})
         Catch ex As Exception
+            If Not HasError Then AddError($"CLS_Buzon.LoadDigitalDocumentsGrid: {ex.Message}")
             HasError = True
         Finally
             If HasError Then StopByError()
@@ -486,6 +491,8 @@ Public Class CLS_Buzon
     End Sub
     Public Overridable Sub SignDocument(BookId As Integer, ListFolio As String, ClaveCiclo As String, dsDocumentos As DataSet, Seccion As EntityObjects.CLS_EnumInfo.Seccion, TituloGrid As String, Comentario As String)
         Try
+            HasError = False
+            ErrorList?.Clear()
             Dim dsNewDocumentos As New DataSet
             Dim dtDocumentosPorSection As DataTable
             Dim Imp As Boolean
@@ -517,6 +524,7 @@ Public Class CLS_Buzon
             End If
             _callback.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "HIDELOADING"})
         Catch ex As Exception
+            If Not HasError Then AddError($"CLS_Buzon.SignDocument: {ex.Message}")
             HasError = True
         Finally
             If HasError Then StopByError()
@@ -602,6 +610,8 @@ Public Class CLS_Buzon
     ''' </summary>
     Public Overridable Sub ViewDocument(BookId As Integer, Folio As Integer, ClaveCiclo As String, dsDocumentos As DataSet, Seccion As EntityObjects.CLS_EnumInfo.Seccion, TituloGrid As String)
         Try
+            HasError = False
+            ErrorList?.Clear()
             Dim dsNewDocumentos As New DataSet
             Dim dt As DataTable
             Dim Imp As Boolean
@@ -626,6 +636,7 @@ Public Class CLS_Buzon
             End If
             _callback.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "HIDELOADING"})
         Catch ex As Exception
+            If Not HasError Then AddError($"CLS_Buzon.ViewDocument: {ex.Message}")
             HasError = True
         Finally
             If HasError Then StopByError()
@@ -689,6 +700,8 @@ Public Class CLS_Buzon
     End Sub
     Public Overridable Sub ConfirmSignDocument(BookId As Integer, ListFolio As String, ClaveCiclo As String, dsDocumentos As DataSet, Seccion As EntityObjects.CLS_EnumInfo.Seccion, TituloGrid As String)
         Try
+            HasError = False
+            ErrorList?.Clear()
             Dim dsNewDocumentos As New DataSet
             Dim dtDocumentosPorSection As DataTable
             Dim Imp As Boolean
@@ -717,6 +730,7 @@ Public Class CLS_Buzon
             End If
             _callback.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "HIDELOADING"})
         Catch ex As Exception
+            If Not HasError Then AddError($"CLS_Buzon.ConfirmSignDocument: {ex.Message}")
             HasError = True
         Finally
             If HasError Then StopByError()
@@ -779,6 +793,8 @@ Public Class CLS_Buzon
     End Sub
     Public Overridable Sub TransferDocumentTo(ClaveCiclo As String, ClaveEstacion As String, CLaveGrupo As String, De_Usuario As String, A_Usuario As String, A_Iniciales As String, A_Grupo As String, ListaFolios As String, dsDocumentos As DataSet, Seccion As EntityObjects.CLS_EnumInfo.Seccion, TituloGrid As String, Comentario As String, A_Estacion As String)
         Try
+            HasError = False
+            ErrorList?.Clear()
             Dim dsNewDocumentos As New DataSet
             Dim dtDocumentosPorSection As DataTable
             Dim Imp As Boolean
@@ -804,6 +820,7 @@ Public Class CLS_Buzon
             End If
             _callback.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "HIDELOADING"})
         Catch ex As Exception
+            If Not HasError Then AddError($"CLS_Buzon.TransferDocumentTo: {ex.Message}")
             HasError = True
         Finally
             If HasError Then StopByError()
@@ -871,6 +888,8 @@ Public Class CLS_Buzon
     End Sub
     Public Overridable Sub DocumentHistory(ClaveCiclo As String, ListaDocumentos As String, BookId As Integer)
         Try
+            HasError = False
+            ErrorList?.Clear()
             Dim dtHistorialDocumentos As DataTable
             Dim Imp As Boolean
             Imp = True
@@ -889,6 +908,7 @@ Public Class CLS_Buzon
 
             _callback.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "HIDELOADING"})
         Catch ex As Exception
+            If Not HasError Then AddError($"CLS_Buzon.DocumentHistory: {ex.Message}")
             HasError = True
         Finally
             If HasError Then StopByError()
@@ -931,6 +951,8 @@ Public Class CLS_Buzon
     End Sub
     Public Overridable Sub CycleHistory(Anio As Integer, Mes As Integer, TipoFecha As EntityObjects.CLS_EnumInfo.TipoFecha, ClaveCiclo As String, ClaveEstacion As String, ClaveGrupo As String, CargarEstructura As EntityObjects.CLS_EnumInfo.CargarEstructura)
         Try
+            HasError = False
+            ErrorList?.Clear()
             Dim dtCycleHistory As DataTable
             Dim Imp As Boolean
             Imp = True
@@ -942,6 +964,7 @@ Public Class CLS_Buzon
             _callback.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "LOADONGRID", .TableValue = dtCycleHistory})
             _callback.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "HIDELOADING"})
         Catch ex As Exception
+            If Not HasError Then AddError($"CLS_Buzon.CycleHistory: {ex.Message}")
             HasError = True
         Finally
             If HasError Then StopByError()
@@ -974,6 +997,8 @@ Public Class CLS_Buzon
     End Sub
     Public Overridable Sub RejectedDocument(BookId As Integer, ListFolio As String, ClaveCiclo As String, dsDocumentos As DataSet, Seccion As EntityObjects.CLS_EnumInfo.Seccion, TituloGrid As String, Comentario As String)
         Try
+            HasError = False
+            ErrorList?.Clear()
             Dim dsNewDocumentos As New DataSet
             Dim dtDocumentosPorSection As DataTable
             Dim Imp As Boolean
@@ -999,6 +1024,7 @@ Public Class CLS_Buzon
             End If
             _callback.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "HIDELOADING"})
         Catch ex As Exception
+            If Not HasError Then AddError($"CLS_Buzon.RejectedDocument: {ex.Message}")
             HasError = True
         Finally
             If HasError Then StopByError()
@@ -1063,6 +1089,8 @@ Public Class CLS_Buzon
     End Sub
     Public Overridable Sub ConfirmRejectionDocument(BookId As Integer, ListFolio As String, ClaveCiclo As String, dsDocumentos As DataSet, Seccion As EntityObjects.CLS_EnumInfo.Seccion, TituloGrid As String)
         Try
+            HasError = False
+            ErrorList?.Clear()
             Dim dsNewDocumentos As New DataSet
             Dim dtDocumentosPorSection As DataTable
             Dim Imp As Boolean
@@ -1088,6 +1116,7 @@ Public Class CLS_Buzon
             End If
             _callback.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "HIDELOADING"})
         Catch ex As Exception
+            If Not HasError Then AddError($"CLS_Buzon.ConfirmRejectionDocument: {ex.Message}")
             HasError = True
         Finally
             If HasError Then StopByError()
