@@ -211,8 +211,8 @@ Public Class CLS_EstacionesFirmas
     End Sub
 
     Public Overridable Sub LoadStationsList(ByVal TipoEstacion As CLS_EnumInfo.TiposEstacion, ByVal ClaveCicloEstacion As String)
+        Dim result = True
         Try
-            Dim result = True
             ' DescripcionPaso and NumeroPaso are the values returned to ServerZero on a GetStatus
             ' request.
             DescripcionPaso = "Cargando lista de estaciones."
@@ -228,6 +228,9 @@ Public Class CLS_EstacionesFirmas
                 Call _callback.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "HIDELOADING"})
             End If
         Catch ex As Exception
+            If result Then
+                Call AddError(String.Format("LoadStationsList:{0}", ex.Message))
+            End If
             Me.HasError = True
         Finally
             ' Checks the instance-wide HasError, so an error recorded before this load also leads
