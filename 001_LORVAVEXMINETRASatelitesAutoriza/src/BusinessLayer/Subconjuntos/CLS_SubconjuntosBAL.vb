@@ -425,11 +425,13 @@ Namespace BusinessLayer.Subconjuntos
                         ' disk. Otherwise the button is saved with no icon.
                         If Not String.IsNullOrEmpty(ParameterFilePath) Then
                             If File.Exists(ParameterFilePath) Then
-                                ButtonsBAL.UploadIconImageFile(ButtonId, ParameterFilePath, gUsuario.Iniciales)
                                 Filter.IconPath = ParameterFilePath
                             End If
                         End If
                         ButtonId = ButtonsBAL.Save(Filter)
+                        If Not String.IsNullOrEmpty(Filter.IconPath) Then
+                            ButtonsBAL.UploadIconImageFile(ButtonId, Filter.IconPath, gUsuario.Iniciales)
+                        End If
                     End If
 
                     ' A fresh object is needed for each lookup. Reusing the previous one would
@@ -458,11 +460,13 @@ Namespace BusinessLayer.Subconjuntos
 
                         If Not String.IsNullOrEmpty(ParameterFilePath) Then
                             If File.Exists(ParameterFilePath) Then
-                                ButtonsBAL.UploadIconImageFile(ButtonId, ParameterFilePath, gUsuario.Iniciales)
                                 Filter.IconPath = ParameterFilePath
                             End If
                         End If
                         ButtonId = ButtonsBAL.Save(Filter)
+                        If Not String.IsNullOrEmpty(Filter.IconPath) Then
+                            ButtonsBAL.UploadIconImageFile(ButtonId, Filter.IconPath, gUsuario.Iniciales)
+                        End If
                     End If
 
                     Filter = New CLS_ButtonInfo
@@ -488,11 +492,13 @@ Namespace BusinessLayer.Subconjuntos
 
                         If Not String.IsNullOrEmpty(ParameterFilePath) Then
                             If File.Exists(ParameterFilePath) Then
-                                ButtonsBAL.UploadIconImageFile(ButtonId, ParameterFilePath, gUsuario.Iniciales)
                                 Filter.IconPath = ParameterFilePath
                             End If
                         End If
                         ButtonId = ButtonsBAL.Save(Filter)
+                        If Not String.IsNullOrEmpty(Filter.IconPath) Then
+                            ButtonsBAL.UploadIconImageFile(ButtonId, Filter.IconPath, gUsuario.Iniciales)
+                        End If
                     End If
 
                     Filter = New CLS_ButtonInfo
@@ -524,11 +530,13 @@ Namespace BusinessLayer.Subconjuntos
 
                         If Not String.IsNullOrEmpty(ParameterFilePath) Then
                             If File.Exists(ParameterFilePath) Then
-                                ButtonsBAL.UploadIconImageFile(ButtonId, ParameterFilePath, gUsuario.Iniciales)
                                 Filter.IconPath = ParameterFilePath
                             End If
                         End If
                         ButtonId = ButtonsBAL.Save(Filter)
+                        If Not String.IsNullOrEmpty(Filter.IconPath) Then
+                            ButtonsBAL.UploadIconImageFile(ButtonId, Filter.IconPath, gUsuario.Iniciales)
+                        End If
                     End If
                 End If
 
