@@ -377,7 +377,9 @@ Namespace DataLayer
                 If String.IsNullOrEmpty(HeaderTableName) Then
                     Return Nothing
                 End If
-                Return SqlHelper.ExecuteDatatable(String.Format("SELECT * FROM {0} WHERE NUM_DOC >0 AND CLAVECICLOESTACION ='{1}' AND ESTACIONFINAL =0 AND ESTACIONINICIO =0 AND CLAVE NOT IN ({2}) {3}", HeaderTableName, EscapeSql(ClaveCiclo), BuildSqlValueList(ListaClavesEstaciones), QueryOrder), ConnectionString)
+                Dim ListaClaves As String = BuildSqlValueList(ListaClavesEstaciones)
+                Dim QueryClaves As String = If(String.IsNullOrEmpty(ListaClaves), String.Empty, String.Format("AND CLAVE NOT IN ({0})", ListaClaves))
+                Return SqlHelper.ExecuteDatatable(String.Format("SELECT * FROM {0} WHERE NUM_DOC >0 AND CLAVECICLOESTACION ='{1}' AND ESTACIONFINAL =0 AND ESTACIONINICIO =0 {2} {3}", HeaderTableName, EscapeSql(ClaveCiclo), QueryClaves, QueryOrder), ConnectionString)
             Catch ex As Exception
                 Throw New Exception(String.Format("CLS_iCicloConfigEstacionesDAL.GetStationListforChange: {0}", ex.Message))
             End Try
