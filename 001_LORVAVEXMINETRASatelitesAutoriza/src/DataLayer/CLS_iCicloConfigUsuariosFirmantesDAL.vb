@@ -122,12 +122,14 @@ Namespace DataLayer
                 Dim DATOS As DataTable = SqlHelper.ExecuteDatatable(String.Format("SELECT * FROM {0} WHERE ClaveGrupo = '{1}' AND NUM_DOC > 0", Me.HeaderTableName, SqlText(ClaveGrupo)), Me.ConnectionString)
                 Dim ConfigUsuariosFirmantesInfo As CLS_iCicloConfigUsuariosFirmantesInfo = New CLS_iCicloConfigUsuariosFirmantesInfo
                 If (DATOS IsNot Nothing) AndAlso (DATOS.Rows.Count > 0) Then
-                    ' Only the first matching row is mapped, so the list holds zero or one element
-                    ' even when the group has several signers.
-                    ConfigUsuariosFirmantesInfo = Me.GetEntityObject(DATOS.Rows(0))
-                    If ConfigUsuariosFirmantesInfo IsNot Nothing Then
-                        Lista.Add(ConfigUsuariosFirmantesInfo)
-                    End If
+                    ' Every matching row is mapped, so the list holds one element per signer of
+                    ' the group.
+                    For Each row As DataRow In DATOS.Rows
+                        ConfigUsuariosFirmantesInfo = Me.GetEntityObject(row)
+                        If ConfigUsuariosFirmantesInfo IsNot Nothing Then
+                            Lista.Add(ConfigUsuariosFirmantesInfo)
+                        End If
+                    Next
                 End If
                 Return Lista
             Catch ex As Exception
