@@ -101,6 +101,8 @@ Namespace DataLayer
                         If Not IsDBNull(Row.Item("FechaDescartado")) Then .FechaDescartado = CDate(Row.Item("FechaDescartado"))
                         If Not IsDBNull(Row.Item("Devolvolucion")) Then .Devolvolucion = CBool(Row.Item("Devolvolucion"))
                         If Not IsDBNull(Row.Item("FechaDevolucion")) Then .FechaDevolucion = CDate(Row.Item("FechaDevolucion"))
+                        If Not IsDBNull(Row.Item("Cancelado")) Then .Cancelado = CBool(Row.Item("Cancelado"))
+                        If Not IsDBNull(Row.Item("FechaCancelado")) Then .FechaCancelado = CDate(Row.Item("FechaCancelado"))
                         If Not IsDBNull(Row.Item("OrdenEntrega")) Then .OrdenEntrega = CDbl(Row.Item("OrdenEntrega"))
                         If Not IsDBNull(Row.Item("ClaveEstacion")) Then .ClaveEstacion = CStr(Row.Item("ClaveEstacion"))
                         If Not IsDBNull(Row.Item("Finalizado")) Then .Finalizado = CBool(Row.Item("Finalizado"))
