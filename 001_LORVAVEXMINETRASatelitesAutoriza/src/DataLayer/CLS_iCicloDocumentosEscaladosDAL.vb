@@ -267,16 +267,15 @@ Namespace DataLayer
                             Campos = Campos & String.Format("t2.{0} As [{1}] , ", FieldInfo.NombreBD, FieldInfo.Descripcion)
                         End If
                     Next
-                    ' Drops the trailing ", ". At least one non-Titulo field is required. With
-                    ' none, Campos is empty and Substring gets a negative length, which throws
-                    ' into the catch below.
-                    Campos = Campos.Substring(0, Campos.Length - 2)
+                    ' Drops the trailing ", ". When every field is Titulo, Campos stays empty and
+                    ' the field columns are left out of the select.
+                    If Campos.Length > 0 Then Campos = Campos.Substring(0, Campos.Length - 2)
 
 
                     script.AppendLine("select t1.NUM_DOC As Folio, t1.FechaEntrega, ")
                     If Supervisor Then script.AppendLine(String.Format("t1.{0} as Firmante, ", "Iniciales"))
                     script.AppendLine("t1.BookId , t1.DocumentoId,t1.ClaveCicloEstacion , t1.ClaveEstacion,E.Nombre  as Estacion, t1.ClaveGrupo, G.Nombre as Grupo, ")
-                    script.AppendLine(String.Format("{0},", Campos))
+                    If Campos.Length > 0 Then script.AppendLine(String.Format("{0},", Campos))
                     ' The CASE shows the Finalizado text for status 14 and the Escalado text for
                     ' status 15. Any other status yields an empty string.
                     script.AppendLine(String.Format("case when t1.Estatus = {0} then '{1}'", 14, Funciones.StringEstatus(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.Finalizado)))
@@ -433,7 +432,7 @@ Namespace DataLayer
                 script.AppendLine("SET @SQL = @SQL + 'WHERE T1.NUM_DOC >0  AND T2.NUM_DOC >0 AND E.NUM_DOC  >0 AND G.NUM_DOC >0'+ CHAR(13)")
                 script.AppendLine("")
                 script.AppendLine("IF ISNULL(@SUPERVISOR,0)=0 BEGIN")
-                script.AppendLine(String.Format("	SET @SQL = @SQL + 'AND T1.INICIALES='''+@INICIALES+'''  AND ISNULL(T1.ESTATUS,0)=  {0} ORDER BY T1.NUM_DOC, T1.ESTATUS'+ CHAR(13)", 15))
+                script.AppendLine(String.Format("	SET @SQL = @SQL + 'AND T1.INICIALES='''+REPLACE(@INICIALES,'''','''''')+'''  AND ISNULL(T1.ESTATUS,0)=  {0} ORDER BY T1.NUM_DOC, T1.ESTATUS'+ CHAR(13)", 15))
                 script.AppendLine("END ELSE BEGIN")
                 script.AppendLine(String.Format("	SET @SQL = @SQL + 'AND ISNULL(T1.ESTATUS,0)= {0} ORDER BY T1.NUM_DOC, T1.ESTATUS'+ CHAR(13)", 15))
                 script.AppendLine("END")
