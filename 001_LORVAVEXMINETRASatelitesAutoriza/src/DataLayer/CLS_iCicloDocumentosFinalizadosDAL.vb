@@ -231,10 +231,9 @@ Public Class CLS_iCicloDocumentosFinalizadosDAL
                         Campos &= String.Format("t2.{0} As [{1}] , ", drCampo.NombreBD, drCampo.Descripcion)
                     End If
                 Next
-                ' Drops the trailing ", " left by the loop. At least one field must have Titulo
-                ' False; otherwise Campos is empty, Substring is called with length -2 and throws,
-                ' which reaches the caller as the wrapped exception.
-                Campos = Campos.Substring(0, Campos.Length - 2)
+                ' Drops the trailing ", " left by the loop. When every field has Titulo True,
+                ' Campos stays empty and the field columns are left out of the select.
+                If Campos.Length > 0 Then Campos = Campos.Substring(0, Campos.Length - 2)
 
                 sqlTexto.AppendLine("select t1.NUM_DOC As Folio, t1.FechaEntrega, ")
                 ' The Firmante column is added only for supervisors, so the column set of the
@@ -244,7 +243,7 @@ Public Class CLS_iCicloDocumentosFinalizadosDAL
                 End If
 
                 sqlTexto.AppendLine("t1.BookId , t1.DocumentoId,t1.ClaveCicloEstacion , t1.ClaveEstacion,E.Nombre  as Estacion, t1.ClaveGrupo, G.Nombre as Grupo, ")
-                sqlTexto.AppendLine(String.Format("{0},", Campos))
+                If Campos.Length > 0 Then sqlTexto.AppendLine(String.Format("{0},", Campos))
                 ' The filter below keeps only Estatus 14, so every returned row gets the status
                 ' text.
                 sqlTexto.AppendLine(String.Format("case when t1.Estatus = {0} then '{1}'", 14, objFunciones.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.Finalizado)))
@@ -400,7 +399,7 @@ Public Class CLS_iCicloDocumentosFinalizadosDAL
             SQL.AppendLine("SET @SQL = @SQL + 'WHERE T1.NUM_DOC >0  AND T2.NUM_DOC >0 AND E.NUM_DOC  >0 AND G.NUM_DOC >0'+ CHAR(13)")
             SQL.AppendLine("")
             SQL.AppendLine("IF ISNULL(@SUPERVISOR,0)=0 BEGIN")
-            SQL.AppendLine(String.Format("	SET @SQL = @SQL + 'AND T1.INICIALES='''+@INICIALES+'''  AND ISNULL(T1.ESTATUS,0)=  {0} ORDER BY T1.NUM_DOC, T1.ESTATUS'+ CHAR(13)", 14))
+            SQL.AppendLine(String.Format("	SET @SQL = @SQL + 'AND T1.INICIALES='''+REPLACE(@INICIALES,'''','''''')+'''  AND ISNULL(T1.ESTATUS,0)=  {0} ORDER BY T1.NUM_DOC, T1.ESTATUS'+ CHAR(13)", 14))
             SQL.AppendLine("END ELSE BEGIN")
             SQL.AppendLine(String.Format("	SET @SQL = @SQL + 'AND ISNULL(T1.ESTATUS,0)=  {0}  ORDER BY T1.NUM_DOC, T1.ESTATUS'+ CHAR(13)", 14))
             SQL.AppendLine("END")
