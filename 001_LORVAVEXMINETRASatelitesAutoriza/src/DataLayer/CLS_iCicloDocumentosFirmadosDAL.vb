@@ -453,9 +453,8 @@ Namespace DataLayer
                     Next
 
                     ' This strips the trailing ", " left by the loop. If every field is a title,
-                    ' CamposDD is empty and Substring(0, -2) throws ArgumentOutOfRangeException,
-                    ' which is reported through the catch below.
-                    CamposDD = CamposDD.Substring(0, CamposDD.Length - 2)
+                    ' CamposDD is empty and no document columns are added.
+                    If CamposDD.Length > 0 Then CamposDD = CamposDD.Substring(0, CamposDD.Length - 2)
 
                     sbSql.AppendLine("select t1.NUM_DOC As Folio, t1.FechaEntrega, ")
 
@@ -466,7 +465,7 @@ Namespace DataLayer
 
                     sbSql.AppendLine("t1.BookId , t1.DocumentoId,t1.ClaveCicloEstacion , t1.ClaveEstacion,E.Nombre  as Estacion, t1.ClaveGrupo, G.Nombre as Grupo, ")
 
-                    sbSql.AppendLine(String.Format("{0},", CamposDD))
+                    If CamposDD.Length > 0 Then sbSql.AppendLine(String.Format("{0},", CamposDD))
 
                     ' The numeric codes are written as literals next to the enum members and must
                     ' stay in step with their values. Any other status shows as an empty string.
@@ -745,9 +744,9 @@ Namespace DataLayer
                 sbSql.AppendLine("")
 
                 sbSql.AppendLine("IF ISNULL(@SUPERVISOR,0)=0 BEGIN")
-                ' @INICIALES is pasted into the dynamic text inside a quoted literal. If it is
-                ' NULL, @SQL becomes NULL and sp_executesql runs nothing.
-                sbSql.AppendLine(String.Format(vbTab & "SET @SQL = @SQL + 'AND T1.INICIALES='''+@INICIALES+'''  AND ISNULL(T1.FINALIZADO,0)=0 AND ISNULL(T1.ESTATUS,0)= {0} ORDER BY T1.NUM_DOC, T1.ESTATUS'+ CHAR(13)", 2))
+                ' @INICIALES is pasted into the dynamic text inside a quoted literal, with its
+                ' single quotes doubled. If it is NULL, @SQL becomes NULL and sp_executesql runs nothing.
+                sbSql.AppendLine(String.Format(vbTab & "SET @SQL = @SQL + 'AND T1.INICIALES='''+REPLACE(@INICIALES,'''','''''')+'''  AND ISNULL(T1.FINALIZADO,0)=0 AND ISNULL(T1.ESTATUS,0)= {0} ORDER BY T1.NUM_DOC, T1.ESTATUS'+ CHAR(13)", 2))
                 sbSql.AppendLine("END ELSE BEGIN")
                 sbSql.AppendLine(String.Format(vbTab & "SET @SQL = @SQL + 'AND ISNULL(T1.FINALIZADO,0)=0 AND ISNULL(T1.ESTATUS,0)= {0} ORDER BY T1.NUM_DOC, T1.ESTATUS'+ CHAR(13)", 2))
                 sbSql.AppendLine("END")
