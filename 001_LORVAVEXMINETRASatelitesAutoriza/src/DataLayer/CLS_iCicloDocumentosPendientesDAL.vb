@@ -486,14 +486,14 @@ Public Class CLS_iCicloDocumentosPendientesDAL
                         listado &= String.Format("t2.{0} As [{1}] , ", fieldDD.NombreBD, fieldDD.Descripcion)
                     End If
                 Next
-                listado = listado.Substring(0, listado.Length - 2)
+                If listado.Length > 0 Then listado = listado.Substring(0, listado.Length - 2)
 
                 query.AppendLine("select t1.NUM_DOC As Folio, t1.FechaEntrega,")
                 If Supervisor Then
                     query.AppendLine(String.Format("t1.{0} AS Firmante,", "Iniciales"))
                 End If
                 query.AppendLine("t1.BookId, t1.DocumentoId,t1.ClaveCicloEstacion , t1.ClaveEstacion,E.Nombre  as Estacion, t1.ClaveGrupo, G.Nombre as Grupo,")
-                query.AppendLine(String.Format("{0},", listado))
+                If listado.Length > 0 Then query.AppendLine(String.Format("{0},", listado))
                 query.AppendLine(String.Format("case when t1.Estatus= {0} then '{1}'", 0, funcionesDal.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.Pendiente)))
                 query.AppendLine(String.Format("when t1.Estatus = {0} then '{1}'", 1, funcionesDal.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.EnProceso)))
                 query.AppendLine(String.Format("when t1.Estatus = {0} then '{1}'", 2, funcionesDal.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.Firmado)))
@@ -872,7 +872,7 @@ Public Class CLS_iCicloDocumentosPendientesDAL
             query.AppendLine("SET @SQL = @SQL + 'WHERE T1.NUM_DOC >0  AND T2.NUM_DOC >0 AND E.NUM_DOC  >0 AND G.NUM_DOC >0'+ CHAR(13)")
             query.AppendLine("")
             query.AppendLine("IF ISNULL(@SUPERVISOR,0)=0 BEGIN")
-            query.AppendLine("	SET @SQL = @SQL + 'AND T1.INICIALES='''+@INICIALES+''''+ CHAR(13)")
+            query.AppendLine("	SET @SQL = @SQL + 'AND T1.INICIALES='''+REPLACE(@INICIALES,'''','''''')+''''+ CHAR(13)")
             query.AppendLine("END")
             query.AppendLine("SET @SQL = @SQL + 'ORDER BY T1.NUM_DOC, T1.ESTATUS'+ CHAR(13)")
             query.AppendLine("")
