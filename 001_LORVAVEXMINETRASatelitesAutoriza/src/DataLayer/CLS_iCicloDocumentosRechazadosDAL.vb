@@ -242,16 +242,15 @@ Public Class CLS_iCicloDocumentosRechazadosDAL
                 Next
                 ' Drops the trailing ", " left by the loop, so "t2.A As [X] , t2.B As [Y] , "
                 ' becomes "t2.A As [X] , t2.B As [Y] ". If every field is a title, sCampos is
-                ' empty and Substring(0, -2) throws, which surfaces as the wrapped exception
-                ' below.
-                sCampos = sCampos.Substring(0, sCampos.Length - 2)
+                ' empty and no document columns are added.
+                If sCampos.Length > 0 Then sCampos = sCampos.Substring(0, sCampos.Length - 2)
 
                 sScript.AppendLine("select t1.NUM_DOC As Folio, t1.FechaEntrega, ")
                 ' Only supervisors get the signer's initials column, since the non-supervisor
                 ' query is already limited to one signer.
                 If Supervisor Then sScript.AppendLine(String.Format("t1.{0} as Firmante, ", "Iniciales"))
                 sScript.AppendLine("t1.BookId , t1.DocumentoId,t1.ClaveCicloEstacion , t1.ClaveEstacion,E.Nombre  as Estacion, t1.ClaveGrupo, G.Nombre as Grupo, ")
-                sScript.AppendLine(String.Format("{0},", sCampos))
+                If sCampos.Length > 0 Then sScript.AppendLine(String.Format("{0},", sCampos))
                 ' Status codes and labels both come from the same enum value, so the CASE stays in
                 ' step with it.
                 sScript.AppendLine(String.Format("case when t1.Estatus = {0} then '{1}'", CInt(CLS_EnumInfo.EstatusDocumentoDigital.Rechazado), objFuncionesDAL.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.Rechazado)))
@@ -411,7 +410,7 @@ Public Class CLS_iCicloDocumentosRechazadosDAL
             sScript.AppendLine("SET @SQL = @SQL + 'WHERE T1.NUM_DOC >0  AND T2.NUM_DOC >0 AND E.NUM_DOC  >0 AND G.NUM_DOC >0'+ CHAR(13)")
             sScript.AppendLine("")
             sScript.AppendLine("IF ISNULL(@SUPERVISOR,0)=0 BEGIN")
-            sScript.AppendLine(String.Format("	SET @SQL = @SQL + 'AND T1.INICIALES='''+@INICIALES+'''  AND ISNULL(T1.RECHAZADO,0)=1   AND ISNULL(T1.ESTATUS,0)={0} ORDER BY T1.NUM_DOC, T1.ESTATUS '+ CHAR(13)", CInt(CLS_EnumInfo.EstatusDocumentoDigital.Rechazado)))
+            sScript.AppendLine(String.Format("	SET @SQL = @SQL + 'AND T1.INICIALES='''+REPLACE(@INICIALES,'''','''''')+'''  AND ISNULL(T1.RECHAZADO,0)=1   AND ISNULL(T1.ESTATUS,0)={0} ORDER BY T1.NUM_DOC, T1.ESTATUS '+ CHAR(13)", CInt(CLS_EnumInfo.EstatusDocumentoDigital.Rechazado)))
             sScript.AppendLine("END ELSE BEGIN")
             sScript.AppendLine(String.Format("	SET @SQL = @SQL + 'AND ISNULL(T1.RECHAZADO,0)=1   AND ISNULL(T1.ESTATUS,0)= {0} ORDER BY T1.NUM_DOC, T1.ESTATUS '+ CHAR(13)", CInt(CLS_EnumInfo.EstatusDocumentoDigital.Rechazado)))
             sScript.AppendLine("END")
