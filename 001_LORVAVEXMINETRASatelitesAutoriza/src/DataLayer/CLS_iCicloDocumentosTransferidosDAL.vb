@@ -386,7 +386,7 @@ Namespace DataLayer
                 ' Non-supervisors see only their own rows. In both branches the ORDER BY closes
                 ' the statement, so any further clause must be inserted before it.
                 mybuilder.AppendLine("IF ISNULL(@SUPERVISOR,0)=0 BEGIN")
-                mybuilder.AppendLine(String.Format("	SET @SQL = @SQL + 'AND T1.INICIALES='''+@INICIALES+'''  AND ISNULL(T1.ESTATUS,0)= {0} ORDER BY T1.NUM_DOC, T1.ESTATUS'+ CHAR(13)", CInt(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.Transferido)))
+                mybuilder.AppendLine(String.Format("	SET @SQL = @SQL + 'AND T1.INICIALES='''+REPLACE(@INICIALES,'''','''''')+'''  AND ISNULL(T1.ESTATUS,0)= {0} ORDER BY T1.NUM_DOC, T1.ESTATUS'+ CHAR(13)", CInt(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.Transferido)))
                 mybuilder.AppendLine("END ELSE BEGIN")
                 mybuilder.AppendLine(String.Format("	SET @SQL = @SQL + 'AND ISNULL(T1.ESTATUS,0)= {0} ORDER BY T1.NUM_DOC, T1.ESTATUS'+ CHAR(13)", CInt(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.Transferido)))
                 mybuilder.AppendLine("END")
