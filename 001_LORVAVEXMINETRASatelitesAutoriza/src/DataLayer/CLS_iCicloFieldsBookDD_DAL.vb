@@ -324,9 +324,9 @@ Public Class CLS_iCicloFieldsBookDD_DAL
             ' The first entry has no leading CHAR(13). Later ones are joined by CHAR(13), for
             ' example "Folio: 12" then CR then "Fecha: 2020-01-01 00:00:00".
             codSql.AppendLine("		IF @LISTACAMPOS='' BEGIN")
-            codSql.AppendLine("			SET @LISTACAMPOS = @DESCRIPCION +': ' +@VALOR")
+            codSql.AppendLine("			SET @LISTACAMPOS = ISNULL(@DESCRIPCION,'') +': ' +ISNULL(@VALOR,'')")
             codSql.AppendLine("		END ELSE BEGIN")
-            codSql.AppendLine("			SET @LISTACAMPOS = @LISTACAMPOS + CHAR(13) + @DESCRIPCION +': ' +@VALOR")
+            codSql.AppendLine("			SET @LISTACAMPOS = @LISTACAMPOS + CHAR(13) + ISNULL(@DESCRIPCION,'') +': ' +ISNULL(@VALOR,'')")
             codSql.AppendLine("		END")
             codSql.AppendLine("")
             ' Both are reset each pass. An assignment SELECT that matches no row keeps the prior
