@@ -175,7 +175,7 @@ Namespace DataLayer
         ''' <param name="Id">Identificador único de la tabla.</param>
         Public Function Delete(ByVal Id As Integer) As Integer
             Try
-                Return SqlHelper.ExecuteScalar(String.Format("DELETE FROM {0} WHERE NUM_DOC = {1};", HeaderTableName, Id), ConnectionString)
+                Return SqlHelper.ExecuteScalar(String.Format("DELETE FROM {0} WHERE NUM_DOC = {1}; SELECT @@ROWCOUNT;", HeaderTableName, Id), ConnectionString)
             Catch ex As Exception
                 Throw New Exception(String.Format("CLS_iCicloIntemedioDAL.Delete: {0}", ex.Message))
             End Try
