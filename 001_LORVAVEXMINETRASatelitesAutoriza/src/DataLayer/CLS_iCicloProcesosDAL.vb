@@ -163,11 +163,11 @@ Public Class CLS_iCicloProcesosDAL
 
             Dim SQL As New System.Text.StringBuilder
             ' TipoProceso comes back as 0 when NULL.
-            SQL.AppendLine("SELECT CP.NUM_DOC, CP.ClaveProceso, CP.ClaveCiclo,isnull(CP.TipoProceso,0) as TipoProceso, CP.Nombre, CP.Autorizar, CP.ProcesoAutorizar, CP.Rechazar, CP.ProcesoRechazar")
+            SQL.AppendLine("SELECT CP.NUM_DOC, CP.ClaveProceso, CP.ClaveCiclo,isnull(CP.TipoProceso,0) as TipoProceso, CP.Nombre, CP.Autorizar, CP.ProcesoAutorizar, CP.Rechazar, CP.ProcesoRechazar, CP.ParametrosAutorizar, CP.ParametrosRechazado")
 
             ' The cycle filter uses only the first station's ClaveCicloEstacion, so EstacionesInfo
             ' must hold at least one item, and all items are taken to share that cycle.
-            SQL.AppendLine($"FROM {Me.HeaderTableName} CP WHERE ClaveEstacion in ({estaciones}) AND ClaveCiclo='{SqlText(EstacionesInfo(0).ClaveCicloEstacion)}'")
+            SQL.AppendLine($"FROM {Me.HeaderTableName} CP WHERE ClaveEstacion in ({estaciones}) AND ClaveCiclo='{SqlText(EstacionesInfo(0).ClaveCicloEstacion)}' AND CP.NUM_DOC > 0")
 
             Dim Dt As DataTable = LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(SQL.ToString, Me.ConnectionString)
 
@@ -217,7 +217,7 @@ Public Class CLS_iCicloProcesosDAL
             SQL.AppendLine("")
             SQL.AppendLine("INSERT INTO #TMP")
             SQL.AppendLine("SELECT CP.NUM_DOC, CP.ClaveProceso, CP.ClaveEstacion, CP.Nombre, CP.Autorizar, CP.ProcesoAutorizar,'', CP.Rechazar, CP.ProcesoRechazar ,''")
-            SQL.AppendLine($"FROM {Me.HeaderTableName} CP WHERE ClaveEstacion in ({estaciones})")
+            SQL.AppendLine($"FROM {Me.HeaderTableName} CP WHERE ClaveEstacion in ({estaciones}) AND CP.NUM_DOC > 0")
             SQL.AppendLine("")
             ' The WHERE turns the outer join into a match-only update, so a process whose
             ' ProcesoAutorizar has no row in the procedures table keeps '' as its name.
@@ -267,9 +267,8 @@ Public Class CLS_iCicloProcesosDAL
 
             Dim DetailFields As New List(Of List(Of MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues))
             Dim RowFields As List(Of MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues)
-            ' Detalle must not be Nothing, because For Each over Nothing throws. An empty list
-            ' passes no detail rows.
-            For Each Tmp As EntityObjects.CLS_iCicloProcesosDETInfo In iCicloProcesosInfo.Detalle
+            ' A Nothing Detalle, like an empty list, passes no detail rows.
+            For Each Tmp As EntityObjects.CLS_iCicloProcesosDETInfo In If(iCicloProcesosInfo.Detalle, New List(Of EntityObjects.CLS_iCicloProcesosDETInfo))
                 RowFields = New List(Of MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues)
                 With Tmp
                     RowFields.Add(New MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("Campo", .Campo, CoreFoundation.eBOOK.DataLayer.ModEnums.FieldType.Text))
@@ -313,7 +312,7 @@ Public Class CLS_iCicloProcesosDAL
 
             Dim DetailFields As New List(Of List(Of MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues))
             Dim RowFields As List(Of MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues)
-            For Each Tmp As EntityObjects.CLS_iCicloProcesosDETInfo In iCicloProcesosInfo.Detalle
+            For Each Tmp As EntityObjects.CLS_iCicloProcesosDETInfo In If(iCicloProcesosInfo.Detalle, New List(Of EntityObjects.CLS_iCicloProcesosDETInfo))
                 RowFields = New List(Of MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues)
                 With Tmp
                     RowFields.Add(New MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("Campo", .Campo, CoreFoundation.eBOOK.DataLayer.ModEnums.FieldType.Text))
@@ -383,7 +382,7 @@ Public Class CLS_iCicloProcesosDAL
             SQL.AppendLine("")
             SQL.AppendLine("INSERT INTO #TMP")
             SQL.AppendLine("SELECT CP.NUM_DOC, CP.ClaveProceso, CP.ClaveEstacion, CP.Nombre, CP.Autorizar, CP.ProcesoAutorizar,'', CP.Rechazar, CP.ProcesoRechazar ,''")
-            SQL.AppendLine($"FROM {Me.HeaderTableName} CP WHERE ClaveCiclo ='{SqlText(ClaveCiclo)}'")
+            SQL.AppendLine($"FROM {Me.HeaderTableName} CP WHERE ClaveCiclo ='{SqlText(ClaveCiclo)}' AND CP.NUM_DOC > 0")
             SQL.AppendLine("")
             SQL.AppendLine("UPDATE P SET P.NombreProcesoAutorizar= A.Name  FROM #TMP P")
             SQL.AppendLine($"LEFT OUTER JOIN {HeaderTableName} A ON A.NUM_DOC  = P.ProcesoAutorizar ")
