@@ -135,6 +135,10 @@ Public Class CicloConfigTests
         Assert.True(Ciclos.ValidateStationKey("CONF7X", 0))
         Assert.False(New CLS_iCicloReglasBAL().ValidateRuleKey("RIMPORTE", "E1", "CONF7"))
         Assert.True(New CLS_iCicloReglasBAL().ValidateRuleKey("ROTRA1", "E1", "CONF7"))
+        ' A condition key is in use only under its own cycle's rule, although another cycle has a station E1 too.
+        Assert.Equal(Ok, New CicloDemo("CONF7B").Guardar())
+        Assert.False(New CLS_iCicloReglasBAL().ValidateDetailKey("RIMPORTE", "FIMPORTE", "E1", "CONF7"))
+        Assert.True(New CLS_iCicloReglasBAL().ValidateDetailKey("RIMPORTE", "FIMPORTE", "E1", "CONF7B"))
         Assert.False(New CLS_iCicloProcesosBAL().ValidateProcessKey("CONF7", "PFINAL"))
     End Sub
 

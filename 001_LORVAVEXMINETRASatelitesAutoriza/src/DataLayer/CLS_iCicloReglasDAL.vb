@@ -171,6 +171,7 @@ Namespace DataLayer
                 Next
                 'Validamos que tenga informacion 
                 If String.IsNullOrEmpty(cleave) Then cleave = "''"
+                If ListaEstacionesInfo.Count = 0 Then Return objlistaEstacionesInfo
 
                 ' The cycle key is taken from the first station only, so every station passed must
                 ' belong to the same cycle; rules of other cycles are not returned.
@@ -260,9 +261,9 @@ Namespace DataLayer
                     'Insert Detail Table
                     '******************************************************************
                     Dim objDetailColumnsAndValues As New List(Of List(Of CLS_FieldValues))
-                    ' As in Insert, a Nothing Detalle makes this loop throw before anything is
-                    ' written.
-                    For Each dt As CLS_iCicloReglasDETInfo In iCicloReglasInfo.Detalle
+                    ' Unlike Insert, a Nothing Detalle is taken here as a rule with no
+                    ' conditions.
+                    For Each dt As CLS_iCicloReglasDETInfo In If(iCicloReglasInfo.Detalle, New List(Of CLS_iCicloReglasDETInfo))
                         Dim DetailColumnsAndValues As New List(Of CLS_FieldValues)
                         With dt
                             DetailColumnsAndValues.Add(New CLS_FieldValues("ClaveFiltro", dt.ClaveFiltro, eBOOK.DataLayer.ModEnums.FieldType.String))
@@ -410,12 +411,11 @@ Namespace DataLayer
 
 
         ''' <summary>
-        ''' The NUM_DOC filter here is greater-than, not equality, and the row is matched by Clave
-        ''' and ClaveRegla.
+        ''' The row is matched by its header NUM_DOC, ClaveFiltro and ClaveRegla.
         ''' </summary>
         Public Function DeleteDetail(ByVal ClaveDET As String, ClaveRegla As String, ByVal Id As Integer) As Integer
             Try
-                Dim StrSql As String = String.Format("UPDATE {0} SET NUM_DOC = NUM_DOC * -1 WHERE NUM_DOC >{1} AND Clave='{2}' and ClaveRegla='{3}'; SELECT @@RowCount ", DetailTableName, Id, SqlText(ClaveDET), SqlText(ClaveRegla))
+                Dim StrSql As String = String.Format("UPDATE {0} SET NUM_DOC = NUM_DOC * -1 WHERE NUM_DOC ={1} AND ClaveFiltro='{2}' and ClaveRegla='{3}'; SELECT @@RowCount ", DetailTableName, Id, SqlText(ClaveDET), SqlText(ClaveRegla))
                 Dim x As Object = SqlHelper.ExecuteScalar(StrSql, ConnectionString)
                 Return CType(x, Integer)
             Catch ex As Exception
@@ -482,11 +482,11 @@ Namespace DataLayer
 
                 Sql.AppendLine(String.Format("SELECT C.Clave,E.Clave , R.Clave FROM {0} C", TablaCiclo))
                 Sql.AppendLine(String.Format("LEFT JOIN  {0} E on E.ClaveCicloEstacion = C.Clave ", TblEstaciones))
-                ' Unlike ValidateRuleKey, this join does not also require R.ClaveCiclo =
-                ' E.ClaveCicloEstacion; the cycle is narrowed only through C.Clave.
-                Sql.AppendLine(String.Format("LEFT JOIN {0} R ON R.ClaveEstacion = E.Clave ", HeaderTableName))
-                ' Conditions are linked to their rule by ClaveRegla rather than by NUM_DOC.
-                Sql.AppendLine(String.Format("LEFT JOIN {0} D ON D.ClaveRegla = R.Clave ", DetailTableName))
+                ' As in ValidateRuleKey, this join also requires R.ClaveCiclo =
+                ' E.ClaveCicloEstacion.
+                Sql.AppendLine(String.Format("LEFT JOIN {0} R ON R.ClaveEstacion = E.Clave  AND R.ClaveCiclo = E.ClaveCicloEstacion", HeaderTableName))
+                ' Conditions are linked to their rule by ClaveRegla and by NUM_DOC.
+                Sql.AppendLine(String.Format("LEFT JOIN {0} D ON D.ClaveRegla = R.Clave AND D.NUM_DOC = R.NUM_DOC ", DetailTableName))
                 Sql.AppendLine(String.Format("WHERE C.NUM_DOC >0 AND R.NUM_DOC >0 AND E.NUM_DOC >0 AND D.NUM_DOC >0 AND C.Clave ='{0}' AND E.Clave ='{1}' AND R.Clave ='{2}'  AND D.ClaveFiltro ='{3}'", SqlText(ClaveCiclo), SqlText(ClaveEstacion), SqlText(ClaveRegla), SqlText(ClaveDET)))
                 dt = SqlHelper.ExecuteDatatable(Sql.ToString, m_ConnectionString)
                 ' Returns True when the filter key is free under this rule, station and cycle,
