@@ -375,6 +375,7 @@ Namespace DataLayer.Funciones
                         If ProcedureBodyList IsNot Nothing AndAlso ProcedureBodyList.Count > 0 Then
 
                             If Not String.IsNullOrEmpty(ProcessInfo.ParametrosRechazado) Then
+                                ParamsList.Clear()
                                 ' Same format and rules as ParametrosAutorizar above.
                                 Dim Parametros As String() = ProcessInfo.ParametrosRechazado.Split("|")
                                 For Each pax In Parametros
@@ -485,6 +486,7 @@ Namespace DataLayer.Funciones
                         If ProcedureBodyList IsNot Nothing AndAlso ProcedureBodyList.Count > 0 Then
 
                             If Not String.IsNullOrEmpty(ProcessInfo.ParametrosRechazado) Then
+                                ParamsList.Clear()
                                 Dim Parametros As String() = ProcessInfo.ParametrosRechazado.Split("|")
                                 For Each pax In Parametros
                                     If Not String.IsNullOrEmpty(pax) Then
@@ -518,18 +520,22 @@ Namespace DataLayer.Funciones
         Public Function ExecuteNonQuery(CommandText As String, ParamNames As String(), ParamValues As Object()) As Integer
             ' Each call opens and closes its own connection, so no transaction spans calls.
             Dim cnBook As New SqlConnection(ConnectionString)
-            cnBook.Open()
-            Dim cmd As New SqlCommand(CommandText, cnBook)
-            ' Allows 120 seconds. The return value is the row count reported by ExecuteNonQuery.
-            cmd.CommandTimeout = 120
-            If ParamNames IsNot Nothing Then
-                SetCommandParameters(cmd, ParamNames, ParamValues)
-            End If
-            Dim returnValue As Integer = cmd.ExecuteNonQuery()
-            cnBook.Close()
-            If cnBook IsNot Nothing Then cnBook.Dispose()
-            If (cmd IsNot Nothing) Then cmd.Dispose()
-            Return returnValue
+            Dim cmd As SqlCommand = Nothing
+            Try
+                cnBook.Open()
+                cmd = New SqlCommand(CommandText, cnBook)
+                ' Allows 120 seconds. The return value is the row count reported by ExecuteNonQuery.
+                cmd.CommandTimeout = 120
+                If ParamNames IsNot Nothing Then
+                    SetCommandParameters(cmd, ParamNames, ParamValues)
+                End If
+                Dim returnValue As Integer = cmd.ExecuteNonQuery()
+                Return returnValue
+            Finally
+                cnBook.Close()
+                If cnBook IsNot Nothing Then cnBook.Dispose()
+                If (cmd IsNot Nothing) Then cmd.Dispose()
+            End Try
         End Function
         ''' <summary>
         ''' Parameters are matched by position. When the two arrays differ in length, none is added,
@@ -549,20 +555,25 @@ Namespace DataLayer.Funciones
         Public Function ExecuteDatatable(CommandText As String, ParamNames As String(), ParamValues As Object()) As System.Data.DataTable
             Dim dataTable As New System.Data.DataTable()
             Dim cnBook As New SqlConnection(ConnectionString)
-            cnBook.Open()
-            Dim cmd As New SqlCommand(CommandText, cnBook)
-            ' Reads get 480 seconds, longer than the 120 given to ExecuteNonQuery.
-            cmd.CommandTimeout = 480
-            If ParamNames IsNot Nothing Then
-                SetCommandParameters(cmd, ParamNames, ParamValues)
-            End If
-            ' The connection is already open, so Fill leaves it open, and it is closed below.
-            Dim da As New SqlDataAdapter(cmd)
-            da.Fill(dataTable)
-            cnBook.Close()
-            If cnBook IsNot Nothing Then cnBook.Dispose()
-            If cmd IsNot Nothing Then cmd.Dispose()
-            If da IsNot Nothing Then da.Dispose()
+            Dim cmd As SqlCommand = Nothing
+            Dim da As SqlDataAdapter = Nothing
+            Try
+                cnBook.Open()
+                cmd = New SqlCommand(CommandText, cnBook)
+                ' Reads get 480 seconds, longer than the 120 given to ExecuteNonQuery.
+                cmd.CommandTimeout = 480
+                If ParamNames IsNot Nothing Then
+                    SetCommandParameters(cmd, ParamNames, ParamValues)
+                End If
+                ' The connection is already open, so Fill leaves it open, and it is closed below.
+                da = New SqlDataAdapter(cmd)
+                da.Fill(dataTable)
+            Finally
+                cnBook.Close()
+                If cnBook IsNot Nothing Then cnBook.Dispose()
+                If cmd IsNot Nothing Then cmd.Dispose()
+                If da IsNot Nothing Then da.Dispose()
+            End Try
             Return dataTable
         End Function
 
