@@ -143,7 +143,7 @@ Public Class InstallWizardForm
             InstallService(Me.ButtonEditRuta.Text)
             Callback.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "FINISHED"})
         Catch ex As Exception
-            Throw New Exception($"InstallServiceAutorizaNET: {ex.Message}")
+            Callback.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "ERROR", .MssgError = $"InstallServiceAutorizaNET: {ex.Message}"})
         End Try
     End Sub
 #End Region
