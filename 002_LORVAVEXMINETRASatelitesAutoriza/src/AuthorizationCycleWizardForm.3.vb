@@ -17,7 +17,7 @@ Partial Public Class AuthorizationCycleWizardForm
         ci = Me.GetProcess
         Me.CicloAutorizacion = New Core.BusinessLayer.Procesos.CLS_CicloAutorizacion(ci)
         AddHandler Me.CicloAutorizacion.OnCallback, AddressOf CallBack_GralCallBack
-        Me.ListEstacionesInfo.OrderBy(Function(p) p.OrdenEstacion)
+        Me.ListEstacionesInfo = Me.ListEstacionesInfo.OrderBy(Function(p) p.OrdenEstacion).ToList()
         Me.GridControlEstaciones.DataSource = Me.ListEstacionesInfo
 
         Me.TempGridCheckMarkEstaciones = New WinForms.Common.GridCheckBoxRowSelector(Me.GridViewEstaciones)
@@ -56,7 +56,7 @@ Partial Public Class AuthorizationCycleWizardForm
                 Me.ListFieldsBookInfo = New List(Of Core.EntityObjects.CLS_iCIcloFieldsBookDD_Info)
             End If
             Me.ListEstacionesInfo = Me.EstacionBAL.GetStationsList(CicloEstacion)
-            Me.ListEstacionesInfo.OrderBy(Function(p) p.OrdenEstacion)
+            Me.ListEstacionesInfo = Me.ListEstacionesInfo.OrderBy(Function(p) p.OrdenEstacion).ToList()
             Me.GridControlEstaciones.DataSource = Me.ListEstacionesInfo
             Me.GridControlEstaciones.RefreshDataSource()
             ' Rules are only queried when the cycle has stations; otherwise ListReglasInfo keeps
@@ -66,7 +66,7 @@ Partial Public Class AuthorizationCycleWizardForm
             End If
 
             Me.ListaProcesosCicloInfo = Me.ProcesosCicloBAL.GetListProcessObject2(Me.CicloInfo.Clave)
-            Me.ListaProcesosCicloInfo.OrderBy(Function(p) p.Id)
+            Me.ListaProcesosCicloInfo = Me.ListaProcesosCicloInfo.OrderBy(Function(p) p.Id).ToList()
             Me.GridControlProcesos.DataSource = Me.ListaProcesosCicloInfo
 
             Dim TempListGruposFirmantesInfo As List(Of Core.EntityObjects.CLS_iCicloConfigGruposFirmantesInfo)
@@ -249,6 +249,7 @@ Partial Public Class AuthorizationCycleWizardForm
             End If
 
         Catch ex As Exception
+            e.Valid = False
             MessageBox.Show(String.Format("WizardPageDatosGenerales_PageValidating: {0}", ex.Message),
                                           "Error",
                                           MessageBoxButtons.OK)
@@ -260,7 +261,7 @@ Partial Public Class AuthorizationCycleWizardForm
 
             ' Pending edits to the cycle are ended before the next page's field grid is bound.
             Me.EndBindingCiclo()
-            Me.ListFieldsBookInfo.OrderBy(Function(p) p.Id)
+            Me.ListFieldsBookInfo = Me.ListFieldsBookInfo.OrderBy(Function(p) p.Id).ToList()
             Me.GridControlCampos.DataSource = Me.ListFieldsBookInfo
 
         Catch ex As Exception
@@ -298,6 +299,7 @@ Partial Public Class AuthorizationCycleWizardForm
                 subForm.Show()
             Else
                 subForm.ShowDialog()
+                subForm.Dispose()
             End If
         Catch ex As Exception
             MessageBox.Show(String.Format("SimpleButtonNuevoFiltro_Click: {0}", ex.Message),
