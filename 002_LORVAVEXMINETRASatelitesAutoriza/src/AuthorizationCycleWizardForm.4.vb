@@ -53,6 +53,7 @@ Partial Public Class AuthorizationCycleWizardForm
             ElseIf TempGridCheckMarkCampos.SelectedCount > 0 Then
 
                 If MessageBox.Show("Desea eliminar las columnas seleccionados?", "Información", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
+                    Dim InicioEliminados As Integer = ListFieldsBookEliminadosInfo.Count
                     ' Selected rows are only collected here. Removal happens after the loop, so
                     ' ListFieldsBookInfo does not change while the selection is read by index.
                     For I = 0 To TempGridCheckMarkCampos.SelectedCount - 1
@@ -67,9 +68,9 @@ Partial Public Class AuthorizationCycleWizardForm
                     Next
 
                     ' ListFieldsBookEliminadosInfo is never cleared here, so it gathers every
-                    ' column removed so far. Entries from earlier deletions match nothing and
-                    ' remove nothing.
-                    For Each xInfo In ListFieldsBookEliminadosInfo
+                    ' column removed so far. Only the entries added in this deletion are
+                    ' removed from the list.
+                    For Each xInfo In ListFieldsBookEliminadosInfo.Skip(InicioEliminados)
                         ListFieldsBookInfo.RemoveAll(Function(x) x.NombreBD = xInfo.NombreBD)
                     Next
 
@@ -184,6 +185,7 @@ Partial Public Class AuthorizationCycleWizardForm
 
             TextEditNombreBD.EditValue = ""
             LookUpEditPantalla.EditValue = Nothing
+            NuevoCampo = False
 
         Catch ex As Exception
             MessageBox.Show(String.Format("SimpleButtonCancelarCampos_Click: {0}", ex.Message), "Error", MessageBoxButtons.OK)
@@ -239,7 +241,7 @@ Partial Public Class AuthorizationCycleWizardForm
 
             Dim BookFieldsInfo As CLS_iCIcloFieldsBookDD_Info = DirectCast(TempGridCheckMarkCampos.GetSelectedRow(0), CLS_iCIcloFieldsBookDD_Info)
 
-            LookUpEditPantalla.EditValue = BookFieldsInfo.Descripcion
+            LookUpEditPantalla.EditValue = BookFieldsInfo.NombreBD
             TextEditNombreBD.EditValue = BookFieldsInfo.NombreBD
             CheckEditTitulo.Checked = BookFieldsInfo.Titulo
 
