@@ -74,7 +74,7 @@ Partial Public Class AuthorizationCycleWizardForm : Inherits eBookGeneralRibbonF
                                 ' got 4, the end station becomes 5.
                                 endState.OrdenEstacion = ListEstacionesInfo.OrderByDescending(Function(x) x.OrdenEstacion).FirstOrDefault.OrdenEstacion + 1
                             End If
-                            ListEstacionesInfo.OrderBy(Function(x) x.OrdenEstacion)
+                            ListEstacionesInfo.Sort(Function(a, b) a.OrdenEstacion.CompareTo(b.OrdenEstacion))
                             GridControlEstaciones.RefreshDataSource()
                         End If
                     End If
@@ -140,7 +140,7 @@ Partial Public Class AuthorizationCycleWizardForm : Inherits eBookGeneralRibbonF
                             ' The edited station is found by Clave, not by Id.
                             If xEstacion.Clave = estacionWizard.NuevaEstacionInfo.Clave Then
                                 Dim xEstacionTemp = estacionWizard.NuevaEstacionInfo
-                                ListEstacionesInfo.OrderBy(Function(x) x.OrdenEstacion)
+                                ListEstacionesInfo.Sort(Function(a, b) a.OrdenEstacion.CompareTo(b.OrdenEstacion))
                                 GridControlEstaciones.RefreshDataSource()
                                 GridViewEstaciones.ExpandAllGroups()
                                 Exit For
@@ -264,7 +264,7 @@ Partial Public Class AuthorizationCycleWizardForm : Inherits eBookGeneralRibbonF
     Private Sub WizardPageEstaciones_PageCommit(ByVal sender As Object, ByVal e As EventArgs) Handles WizardPageEstaciones.PageCommit
         Try
             If ListEstacionesInfo IsNot Nothing AndAlso ListEstacionesInfo.Count > 0 Then
-                ListEstacionesInfo.OrderBy(Function(x) x.OrdenEstacion)
+                ListEstacionesInfo.Sort(Function(a, b) a.OrdenEstacion.CompareTo(b.OrdenEstacion))
                 ' The tree is bound to the same list instance the grid shows.
                 TreeListEstaciones.DataSource = ListEstacionesInfo
                 TreeListEstaciones.RefreshDataSource()
