@@ -177,7 +177,7 @@ Partial Public Class AuthorizationCycleWizardForm
                     row("OrdenEstacion") = Estacion.OrdenEstacion
                     dtEstaciones.Rows.Add(row)
                 Next
-                ListaProcesosCicloInfo.OrderBy(Function(x) x.ClaveCiclo And x.ClaveProceso And x.Id)
+                ListaProcesosCicloInfo = ListaProcesosCicloInfo.OrderBy(Function(x) x.ClaveCiclo).ThenBy(Function(x) x.ClaveProceso).ThenBy(Function(x) x.Id).ToList()
                 GridControlProcesos.DataSource = ListaProcesosCicloInfo
             End If
         Catch ex As Exception
@@ -300,7 +300,7 @@ Partial Public Class AuthorizationCycleWizardForm
                 For Each obj In ListaProcesosCicloEliminadosInfo
                     ListaProcesosCicloInfo.RemoveAll(Function(Proceso) Proceso.Id = obj.Id)
                 Next
-                ListaProcesosCicloInfo.OrderBy(Function(x) x.ClaveCiclo And x.ClaveProceso And x.Id)
+                ListaProcesosCicloInfo = ListaProcesosCicloInfo.OrderBy(Function(x) x.ClaveCiclo).ThenBy(Function(x) x.ClaveProceso).ThenBy(Function(x) x.Id).ToList()
                 GridControlProcesos.DataSource = ListaProcesosCicloInfo
                 GridControlProcesos.RefreshDataSource()
             End If
@@ -334,7 +334,7 @@ Partial Public Class AuthorizationCycleWizardForm
                 End If
                 HideNewAndModifyProcess()
                 TempGridCheckMarkProcesos.ClearSelection()
-                ListaProcesosCicloInfo.OrderBy(Function(x) x.ClaveCiclo And x.ClaveProceso And x.Id)
+                ListaProcesosCicloInfo = ListaProcesosCicloInfo.OrderBy(Function(x) x.ClaveCiclo).ThenBy(Function(x) x.ClaveProceso).ThenBy(Function(x) x.Id).ToList()
                 GridControlProcesos.DataSource = ListaProcesosCicloInfo
                 GridControlProcesos.RefreshDataSource()
                 ' Both mode flags are cleared so the next confirm needs a new or modify click
