@@ -162,7 +162,7 @@ Partial Class AuthorizationCycleWizardForm2
             If String.IsNullOrEmpty(CicloEstacion) Then CicloEstacion = TextEditClaveCiclo.EditValue
             'Carga el grid de etapas
             ListEstacionesInfo = EstacionBAL.GetStationsList(CicloEstacion)
-            ListEstacionesInfo.OrderBy(Function(x) x.OrdenEstacion)
+            If ListEstacionesInfo IsNot Nothing Then ListEstacionesInfo = ListEstacionesInfo.OrderBy(Function(x) x.OrdenEstacion).ToList()
             GridControlEstaciones.DataSource = ListEstacionesInfo
             GridControlEstaciones.RefreshDataSource()
             ' The rules tree shows the same list as the grid, as Load binds it.
@@ -178,7 +178,7 @@ Partial Class AuthorizationCycleWizardForm2
             'Cargar la lista de procesos del ciclo
             ListaProcesosCicloInfo = ProcesosCicloBAL.GetListProcessObject2(CicloInfo.Clave)
             'Carga el grid de procesos
-            ListaProcesosCicloInfo.OrderBy(Function(x) x.Id)
+            ListaProcesosCicloInfo = ListaProcesosCicloInfo.OrderBy(Function(x) x.Id).ToList()
             GridControlProcesos.DataSource = ListaProcesosCicloInfo
             If ListEstacionesInfo IsNot Nothing AndAlso ListEstacionesInfo.Count > 0 Then
                 ' The signer group list is recreated on every call and filled with one query per
@@ -222,7 +222,7 @@ Partial Class AuthorizationCycleWizardForm2
         Try
             Dim lstReglas As New List(Of CLS_iCicloReglasInfo)
             lstReglas = ListReglasInfo.FindAll(Function(x) x.ClaveEstacion = ClaveEstacion)
-            lstReglas.OrderBy(Function(x) x.ClaveCiclo And x.ClaveEstacion And x.Id)
+            lstReglas = lstReglas.OrderBy(Function(x) x.ClaveCiclo).ThenBy(Function(x) x.ClaveEstacion).ThenBy(Function(x) x.Id).ToList()
             Dim dsReglas As DataSet = ReglaBAL.ConvertDatasetRegla(lstReglas)
             GridViewReglas.ViewCaption = String.Format("Estacion: {0}", ClaveEstacion)
             GridControlReglas.DataSource = dsReglas.Tables("Encabezado")
