@@ -28,7 +28,7 @@ Partial Public Class AuthorizationCycleWizardForm2
         CicloAutorizacion = New CLS_CicloAutorizacion(proceso)
         AddHandler CicloAutorizacion.OnCallback, AddressOf CallBack_GralCallBack
 
-        ListEstacionesInfo.OrderBy(Function(x) x.OrdenEstacion)
+        ListEstacionesInfo = ListEstacionesInfo.OrderBy(Function(x) x.OrdenEstacion).ToList()
         GridControlEstaciones.DataSource = ListEstacionesInfo
 
         TempGridCheckMarkEstaciones = New GridCheckBoxRowSelector(GridViewEstaciones)
