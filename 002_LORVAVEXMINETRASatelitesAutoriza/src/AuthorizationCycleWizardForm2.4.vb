@@ -61,6 +61,7 @@ Partial Public Class AuthorizationCycleWizardForm2
                 End If
             End If
         Catch ex As Exception
+            e.Valid = False
             MessageBox.Show($"WizardPageDatosGenerales_PageValidating: {ex.Message}", "Error", MessageBoxButtons.OK)
         End Try
     End Sub
@@ -69,7 +70,7 @@ Partial Public Class AuthorizationCycleWizardForm2
         Try
             EndBindingCiclo()
 
-            ListFieldsBookInfo.OrderBy(Function(x) x.Id)
+            ListFieldsBookInfo.Sort(Function(x, y) x.Id.CompareTo(y.Id))
             ' The grid holds this same list instance, so later Add and RemoveAll calls show up
             ' after RefreshDataSource without rebinding.
             GridControlCampos.DataSource = ListFieldsBookInfo
@@ -107,6 +108,7 @@ Partial Public Class AuthorizationCycleWizardForm2
                 frm.Show()
             Else
                 frm.ShowDialog()
+                frm.Dispose()
             End If
         Catch ex As Exception
             MessageBox.Show($"SimpleButtonNuevoFiltro_Click: {ex.Message}", "Error", MessageBoxButtons.OK)
@@ -365,7 +367,7 @@ Partial Public Class AuthorizationCycleWizardForm2
                 ' Index 0 is the only selected row, since the count is exactly 1 here.
                 Dim Row = TempGridCheckMarkCampos.GetSelectedRow(0)
 
-                LookUpEditPantalla.EditValue = DirectCast(Row, CLS_iCIcloFieldsBookDD_Info).Descripcion
+                LookUpEditPantalla.EditValue = DirectCast(Row, CLS_iCIcloFieldsBookDD_Info).NombreBD
                 TextEditNombreBD.EditValue = DirectCast(Row, CLS_iCIcloFieldsBookDD_Info).NombreBD
                 CheckEditTitulo.Checked = DirectCast(Row, CLS_iCIcloFieldsBookDD_Info).Titulo
                 ' Modify also disables its own button, so all three entry buttons stay off until
