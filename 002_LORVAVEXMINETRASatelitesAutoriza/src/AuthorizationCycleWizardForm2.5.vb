@@ -116,7 +116,9 @@ Partial Public Class AuthorizationCycleWizardForm2
                     CreateGenericUser(TextEditClaveCiclo.EditValue, "EST-FIN", "G000_FIN", "U000_FIN")
                 End If
             End If
-            ListEstacionesInfo.OrderBy(Function(x) x.OrdenEstacion)
+            Dim ordenadas = ListEstacionesInfo.OrderBy(Function(x) x.OrdenEstacion).ToList()
+            ListEstacionesInfo.Clear()
+            ListEstacionesInfo.AddRange(ordenadas)
             GridControlEstaciones.RefreshDataSource()
 
         Catch ex As Exception
@@ -165,7 +167,9 @@ Partial Public Class AuthorizationCycleWizardForm2
                         auxObjectInfo.OrdenEstacion = maxOrden + 1
                         EstacionBAL.Save(auxObjectInfo)
                     End If
-                    ListEstacionesInfo.OrderBy(Function(x) x.OrdenEstacion)
+                    Dim ordenadas = ListEstacionesInfo.OrderBy(Function(x) x.OrdenEstacion).ToList()
+                    ListEstacionesInfo.Clear()
+                    ListEstacionesInfo.AddRange(ordenadas)
                     GridControlEstaciones.RefreshDataSource()
                 End If
 
@@ -196,7 +200,9 @@ Partial Public Class AuthorizationCycleWizardForm2
                                 auxObjectInfo.OrdenEstacion = maxOrden + 1
                                 EstacionBAL.Save(auxObjectInfo)
                             End If
-                            ListEstacionesInfo.OrderBy(Function(x) x.OrdenEstacion)
+                            Dim ordenadas = ListEstacionesInfo.OrderBy(Function(x) x.OrdenEstacion).ToList()
+                            ListEstacionesInfo.Clear()
+                            ListEstacionesInfo.AddRange(ordenadas)
                             GridControlEstaciones.RefreshDataSource()
                         End If
                     End If
