@@ -76,7 +76,9 @@ Partial Public Class AuthorizationCycleWizardForm2
 
                             For Each REstacion As CLS_iCicloConfigEstacionesInfo In ListEstacionesInfo
                                 If (REstacion.Clave = Form.NuevaEstacionInfo.Clave) Then
-                                    ListEstacionesInfo.OrderBy(Function(x) x.OrdenEstacion)
+                                    Dim EstacionesOrdenadas As List(Of CLS_iCicloConfigEstacionesInfo) = ListEstacionesInfo.OrderBy(Function(x) x.OrdenEstacion).ToList()
+                                    ListEstacionesInfo.Clear()
+                                    ListEstacionesInfo.AddRange(EstacionesOrdenadas)
                                     GridControlEstaciones.RefreshDataSource()
                                     GridViewEstaciones.ExpandAllGroups()
                                     Exit For
@@ -221,7 +223,9 @@ Partial Public Class AuthorizationCycleWizardForm2
     Private Sub WizardPageEstaciones_PageCommit(sender As Object, e As EventArgs) Handles WizardPageEstaciones.PageCommit
         Try
             If (ListEstacionesInfo IsNot Nothing AndAlso ListEstacionesInfo.Count > 0) Then
-                ListEstacionesInfo.OrderBy(Function(x) x.OrdenEstacion)
+                Dim EstacionesOrdenadas As List(Of CLS_iCicloConfigEstacionesInfo) = ListEstacionesInfo.OrderBy(Function(x) x.OrdenEstacion).ToList()
+                ListEstacionesInfo.Clear()
+                ListEstacionesInfo.AddRange(EstacionesOrdenadas)
                 ' The tree is bound to the same list instance as the stations grid, so edits made
                 ' on either side show in both.
                 TreeListEstaciones.DataSource = ListEstacionesInfo
@@ -353,6 +357,7 @@ Partial Public Class AuthorizationCycleWizardForm2
                     ListReglasInfo.Add(NuevaReglaFrm.NuevaRegla)
                     LoadGridControlReglas()
                 End If
+                NuevaReglaFrm.Dispose()
                 ' The rule selection is cleared and the station reselected even when the dialog
                 ' was cancelled.
                 TempGridCheckMarkReglas.ClearSelection()
