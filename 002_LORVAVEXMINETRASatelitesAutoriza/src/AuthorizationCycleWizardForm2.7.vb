@@ -48,6 +48,7 @@ Partial Public Class AuthorizationCycleWizardForm2
                         SelectEstacion(False)
                         LoadGridControlReglas()
                     End If
+                    frm.Dispose()
                 Else
                     If TempGridCheckMarkReglas.SelectedCount = 0 Then
                         MessageBox.Show("No se ha seleccionado una regla", "Información", MessageBoxButtons.OK)
@@ -70,6 +71,7 @@ Partial Public Class AuthorizationCycleWizardForm2
         Try
             If TempGridCheckMarkReglas.SelectedCount > 0 Then
                 If MessageBox.Show("Desea eliminar las reglas seleccionados?", "Información", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+                    ListReglasEliminadosInfo.Clear()
                     For Cont As Integer = 0 To TempGridCheckMarkReglas.SelectedCount - 1
                         Dim ClaveRegla As String = TryCast(TempGridCheckMarkReglas.GetSelectedRow(Cont), DataRowView)("Clave")
                         Dim ClaveEstacion As String = TryCast(TempGridCheckMarkReglas.GetSelectedRow(Cont), DataRowView)("ClaveEstacion")
@@ -87,11 +89,9 @@ Partial Public Class AuthorizationCycleWizardForm2
                         ReglaBAL.DeleteDetail(OrdenEntrga)
                     Next
                     For Each liEliminado In ListReglasEliminadosInfo
-                        ' Outside the For loop, ClaveEstacion is the form's current station, not
-                        ' the per-row value declared inside the loop. The list removal therefore
-                        ' matches on the current station. The loop also walks every entry
-                        ' collected in ListReglasEliminadosInfo, which is not cleared here.
-                        ListReglasInfo.RemoveAll(Function(x) x.Clave = liEliminado.Clave And x.ClaveEstacion = ClaveEstacion)
+                        ' The list removal matches on each removed rule's own station, for the
+                        ' rules collected in this deletion.
+                        ListReglasInfo.RemoveAll(Function(x) x.Clave = liEliminado.Clave And x.ClaveEstacion = liEliminado.ClaveEstacion)
                     Next
                     SelectEstacion(True)
                     LoadGridControlReglas()
@@ -164,7 +164,7 @@ Partial Public Class AuthorizationCycleWizardForm2
         Try
             ' The guard tests the station list, but the grid is bound to ListaProcesosCicloInfo.
             If ListEstacionesInfo IsNot Nothing AndAlso ListEstacionesInfo.Count > 0 Then
-                ListaProcesosCicloInfo.OrderBy(Function(x) CLng(x.ClaveCiclo) And CLng(x.ClaveProceso) And x.Id)
+                ListaProcesosCicloInfo = ListaProcesosCicloInfo.OrderBy(Function(x) x.ClaveCiclo).ThenBy(Function(x) x.ClaveProceso).ThenBy(Function(x) x.Id).ToList()
                 GridControlProcesos.DataSource = ListaProcesosCicloInfo
             End If
         Catch ex As Exception
@@ -201,6 +201,7 @@ Partial Public Class AuthorizationCycleWizardForm2
         Try
             If TempGridCheckMarkProcessE.SelectedCount > 0 Then
                 If MessageBox.Show("Desea eliminar los procesos seleccionados?", "Información", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+                    ListProcesosEstacionesEliminadosInfo.Clear()
                     For Cont As Integer = 0 To TempGridCheckMarkProcessE.SelectedCount - 1
                         Dim ClaveProcesoE As String = TryCast(TempGridCheckMarkProcessE.GetSelectedRow(Cont), DataRowView)("ClaveProceso")
                         Dim ProcesoE As CLS_iCicloProcesosEstacionesInfo = ListProcesosEstacionesInfo.FindAll(Function(x) x.ClaveProceso = ClaveProcesoE And x.ClaveEstacion = ClaveEstacionE).FirstOrDefault
@@ -216,7 +217,7 @@ Partial Public Class AuthorizationCycleWizardForm2
                         End If
                     Next
                     For Each liProcesoE In ListProcesosEstacionesEliminadosInfo
-                        ListProcesosEstacionesInfo.RemoveAll(Function(x) x.ClaveProceso = liProcesoE.ClaveProceso And x.ClaveEstacion = ClaveEstacionE)
+                        ListProcesosEstacionesInfo.RemoveAll(Function(x) x.ClaveProceso = liProcesoE.ClaveProceso And x.ClaveEstacion = liProcesoE.ClaveEstacion)
                     Next
                     SelectEstacion2(False)
                 End If
