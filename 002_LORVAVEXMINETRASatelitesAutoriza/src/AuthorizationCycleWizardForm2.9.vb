@@ -46,6 +46,7 @@ Partial Public Class AuthorizationCycleWizardForm2
                 TextEditParametrosAutorizar.Text = prmsformulario.CadenaParametros
 
             End If
+            prmsformulario.Dispose()
         Catch ex As Exception
             MessageBox.Show($"TextEditParametrosAutorizar_ButtonPressed: {ex.Message}", "Error", MessageBoxButtons.OK)
         End Try
@@ -80,6 +81,7 @@ Partial Public Class AuthorizationCycleWizardForm2
                 TextEditParametrosRechazar.Text = prmsformulario.CadenaParametros
 
             End If
+            prmsformulario.Dispose()
         Catch ex As Exception
             MessageBox.Show($"TextEditParametrosRechazar_ButtonPressed: {ex.Message}", "Error", MessageBoxButtons.OK)
         End Try
