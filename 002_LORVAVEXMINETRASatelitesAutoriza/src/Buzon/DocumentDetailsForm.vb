@@ -216,7 +216,7 @@ Public Class DocumentDetailsForm
         Try
             ' Clicks in any other status do nothing.
             If Me.Estatus = Core.EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.Autorizando Then '0 
-                Dim FormFirmar As New Forms.Buzon.Firmar.SignDocumentForm
+                Using FormFirmar As New Forms.Buzon.Firmar.SignDocumentForm
                 Dim Comentario As String = ""
 
                 FormFirmar.User = gUsuario.Login
@@ -233,6 +233,7 @@ Public Class DocumentDetailsForm
                 Else
                     MessageBox.Show("Firma Cancelada", "Firmar", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 End If
+                End Using
             End If
         Catch ex As Exception
             MessageBox.Show(String.Format("BarButtonItemFirmar_ItemClick: {0}", ex.Message), "Información", MessageBoxButtons.OK)
@@ -309,6 +310,7 @@ Public Class DocumentDetailsForm
                 ' SelectedId is passed as the list of documents to show.
                 .ListaDocumentos = Me.SelectedId
                 .ShowDialog()
+                .Dispose()
             End With
         Catch ex As Exception
             MessageBox.Show(String.Format("BarButtonItemHistorial_ItemClick: {0}", ex.Message), "Información", MessageBoxButtons.OK)
@@ -337,7 +339,7 @@ Public Class DocumentDetailsForm
 
     Private Sub BarButtonItem1_ItemClick(sender As Object, e As ItemClickEventArgs) Handles BarButtonItem1.ItemClick
         Try
-            Dim frm As New Forms.Buzon.Archivos.AttachedDocumentsForm
+            Using frm As New Forms.Buzon.Archivos.AttachedDocumentsForm
             frm.ClaveCiclo = ClaveCiclo
             frm.DocumentoId = SelectedId
             frm.ShowDialog()
@@ -346,6 +348,7 @@ Public Class DocumentDetailsForm
             If frm.Cambios Then
                 Me.LoadIntegratorCapture()
             End If
+            End Using
         Catch ex As Exception
             MessageBox.Show(String.Format("BarButtonItemDigitalizador_ItemClick: {0}", ex.Message), "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -493,6 +496,7 @@ Public Class DocumentDetailsForm
     ''' </summary>
     Private Sub LoadIntegratorCapture()
         If Me.ClientPanel.Controls.Count > 0 Then Me.ClientPanel.Controls.Remove(CtrL_IntegratorCapture1)
+        If CtrL_IntegratorCapture1 IsNot Nothing Then CtrL_IntegratorCapture1.Dispose()
         CtrL_IntegratorCapture1 = New WinForms.eBOOK.Controls.CTRL_IntegratorCapture
         Me.CtrL_IntegratorCapture1.Dock = DockStyle.Fill
         Me.ClientPanel.Controls.Add(Me.CtrL_IntegratorCapture1)
@@ -527,6 +531,7 @@ Public Class DocumentDetailsForm
                     For Each ProcessInfo As Core.EntityObjects.CLS_iCicloGrupoProcesoInfo In ListaProcesos
                         If ProcessInfo IsNot Nothing AndAlso (ProcessInfo.Id > 0) Then
                             If (ProcessInfo.Seccion = Core.EntityObjects.CLS_EnumInfo.SeccionProceso.NoFirmado.ToString) Or (ProcessInfo.Seccion = Core.EntityObjects.CLS_EnumInfo.SeccionProceso.Firmado.ToString) Then
+                                Dim ImageCount As Integer = LargeImageCollection.Images.Count
                                 If Not File.Exists(ProcessInfo.eIconPath) Then
 
                                     'descargar icono de proceso.
@@ -548,7 +553,7 @@ Public Class DocumentDetailsForm
                                     .Caption = ProcessInfo.Nombre
                                     .Description = ProcessInfo.Descripcion
                                     .Name = String.Concat("Button", IndexButton)
-                                    If String.IsNullOrEmpty(ProcessInfo.eIconPath) Then
+                                    If String.IsNullOrEmpty(ProcessInfo.eIconPath) OrElse LargeImageCollection.Images.Count = ImageCount Then
                                         ' At the call site this parameter is ImageCollection1,
                                         ' which the ribbon uses for Images. Index 5 there is the
                                         ' designer's "info_32x32.png".
