@@ -95,11 +95,13 @@ Partial Public Class DocumentInboxForm
             NombreCiclo = e.Group.Caption
             Dim EntCiclo As CLS_iCicloAutorizacionesInfo = New BusinessLayer.CLS_iCicloAutorizacionesBAL().GetEntityObjectByClaveCiclo(CicloActivo)
 
-            ' A value of zero or less leaves the timer exactly as the previous cycle left it.
+            ' A value of zero or less turns the timer off for this cycle.
             If EntCiclo.ActualizarCada > 0 Then
                 Me.TimerActualizar.Enabled = True
                 ' Minutes become milliseconds, so a value of 5 gives 5 * 60 * 1000 = 300000.
                 Me.TimerActualizar.Interval = (EntCiclo.ActualizarCada * 60) * 1000
+            Else
+                Me.TimerActualizar.Enabled = False
             End If
 
             ' The flag is set before ExecGroup, so it is already true while that call runs.
