@@ -143,8 +143,8 @@ Partial Public Class DocumentInboxForm
                                                     ElseIf TempGridCheckMarksSelection.SelectedCount = 1 Then 'Unico
                                                         Dim rowTemp As DataRowView = TempGridCheckMarksSelection.GetSelectedRow(0)
                                                         Dim RowOrigin As DataRow = iCicloAuto.GetRowBookOrigin(rowTemp.Item("ClaveCicloEstacion"), rowTemp.Item("DocumentoId"))
-                                                        If Not String.IsNullOrEmpty(param) AndAlso rowTemp IsNot Nothing AndAlso RowOrigin.Table.Columns.Contains(param) AndAlso Not IsDBNull(RowOrigin(param)) Then
-                                                            refParametros.Add(key, rowTemp(strParams))
+                                                        If Not String.IsNullOrEmpty(strParams) AndAlso rowTemp IsNot Nothing AndAlso RowOrigin.Table.Columns.Contains(strParams) AndAlso Not IsDBNull(RowOrigin(strParams)) Then
+                                                            refParametros.Add(key, RowOrigin(strParams))
                                                         End If
                                                     End If
                                                 End If
@@ -271,8 +271,8 @@ Partial Public Class DocumentInboxForm
                                                     ElseIf TempGridCheckMarksSelection.SelectedCount = 1 Then 'Unico
                                                         Dim rowTemp As DataRowView = TempGridCheckMarksSelection.GetSelectedRow(0)
                                                         Dim RowOrigin As DataRow = iCicloAuto.GetRowBookOrigin(rowTemp.Item("ClaveCicloEstacion"), rowTemp.Item("DocumentoId"))
-                                                        If Not String.IsNullOrEmpty(param) AndAlso rowTemp IsNot Nothing AndAlso RowOrigin.Table.Columns.Contains(param) AndAlso Not IsDBNull(RowOrigin(param)) Then
-                                                            refParametros.Add(key, rowTemp(strParams))
+                                                        If Not String.IsNullOrEmpty(strParams) AndAlso rowTemp IsNot Nothing AndAlso RowOrigin.Table.Columns.Contains(strParams) AndAlso Not IsDBNull(RowOrigin(strParams)) Then
+                                                            refParametros.Add(key, RowOrigin(strParams))
                                                         End If
                                                     End If
                                                 End If
