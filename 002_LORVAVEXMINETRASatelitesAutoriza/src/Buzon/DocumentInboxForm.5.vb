@@ -188,27 +188,28 @@ Partial Public Class DocumentInboxForm
                     DocumentosSeleccionadosEsTransferido = TryCast(TempGridCheckMarksSelection.GetSelectedRow(i), DataRowView).Item("TRANSFERIDO")
                     DocumentoId = TryCast(TempGridCheckMarksSelection.GetSelectedRow(i), DataRowView).Item("FOLIO")
 
-                    ' Iniciales is reassigned on each pass, so for a supervisor the FIRMANTE of
-                    ' the last selected row is what the transfer form receives.
+                    ' For a supervisor, Iniciales stops changing once the first row is added to
+                    ' DocumentosAdicionalesModificantes, so the transfer form receives that row's FIRMANTE.
                     If Supervisor Then
-                        Iniciales = TryCast(TempGridCheckMarksSelection.GetSelectedRow(i), DataRowView).Item("FIRMANTE")
+                        If String.IsNullOrEmpty(DocumentosAdicionalesModificantes) Then
+                            Iniciales = TryCast(TempGridCheckMarksSelection.GetSelectedRow(i), DataRowView).Item("FIRMANTE")
+                        End If
                     Else
                         Iniciales = gUsuario.Iniciales
                     End If
 
                     If Not DocumentoSeleccionadoEstaFirmado And Not DocumentosSeleccionadosEsTransferido Then
-                        ' ConfigBookOrigen is overwritten for every eligible row, so the station
-                        ' type chosen at 243 comes from the last selected row that is neither
-                        ' signed nor transferred.
-                        ConfigBookOrigen = IcicloConfigEstacionesBAL.GetEntityObjectByCodeCycleAndCodeStation(DocumentoNuevaClaveCicloOrigen, DocumentoNuevaClaveEstacionOrigen)
+                        ' ConfigBookOrigen is read for the origin cycle and station taken from
+                        ' the first selected row.
+                        ConfigBookOrigen = IcicloConfigEstacionesBAL.GetEntityObjectByCodeCycleAndCodeStation(ClaveCicloOrigen, ClaveEstacionOrigen)
                         ' Rows are sorted in priority order: different cycle first, then different
                         ' station, then different group. Only rows matching the first selected row
                         ' on all three keys go into DocumentosAdicionalesModificantes, which is
                         ' the only list sent to TransferDocument.
                         If (DocumentoNuevaClaveCicloOrigen <> ClaveCicloOrigen) Then
                             If String.IsNullOrEmpty(DocumentosAdicionalOtroCiclo) Then
-                                ' This list of other-cycle rows triggers the warning at 215, but
-                                ' it is not printed in the message.
+                                ' This list of other-cycle rows triggers the warning at 215 and
+                                ' is printed in the message.
                                 DocumentosAdicionalOtroCiclo = DocumentoNuevaClaveCicloOrigen
                             Else
                                 DocumentosAdicionalOtroCiclo = String.Format("{0},{1}", DocumentosAdicionalOtroCiclo, DocumentoNuevaClaveCicloOrigen)
@@ -247,6 +248,7 @@ Partial Public Class DocumentInboxForm
                 If Not String.IsNullOrEmpty(DocumentosAdicionalOtroCiclo) Or Not String.IsNullOrEmpty(DocumentosAdicionalOtraEstacion) Or Not String.IsNullOrEmpty(DocumentosAdicionalOtroGrupo) Or Not String.IsNullOrEmpty(DocumentosYaFirmados) Or cantidadYaFirmados > 0 Then
                     Mensaje.AppendLine("¿Desea continuar?")
                     Mensaje.AppendLine("Se encontraron los siguientes problemas:")
+                    Mensaje.AppendLine(String.Format("Ciclos Diferentes: {0}", DocumentosAdicionalOtroCiclo))
                     Mensaje.AppendLine(String.Format("Estaciones Diferentes: {0}", DocumentosAdicionalOtraEstacion))
                     Mensaje.AppendLine(String.Format("Grupos diferentes: {0}", DocumentosAdicionalOtroGrupo))
                     Mensaje.AppendLine(String.Format("Cantidad de documentos ya firmados: {0}", cantidadYaFirmados))
@@ -261,14 +263,14 @@ Partial Public Class DocumentInboxForm
                     End If
                 End If
                 ' A No in the warning stops the transfer before the destination form opens.
-                If DoProcess Then
+                If DoProcess AndAlso Not String.IsNullOrEmpty(DocumentosAdicionalesModificantes) Then
 
 
                     ''''''''''''''''''''''''''''''''''''''''''''''
                     ''''''''''' ABRIENDO PANTALLA '''''''''''''''''
                     ''''''''''''''''''''''''''''''''''''''''''''''
                     ' Generando y abriendo pantalla para transferir documento
-                    Dim TransferirDoc As New TransferDocumentForm
+                    Using TransferirDoc As New TransferDocumentForm
                     With TransferirDoc
                         .ClaveCiclo = ClaveCicloOrigen
                         .ClaveEstacionOrigen = ClaveEstacionOrigen
@@ -307,6 +309,7 @@ Partial Public Class DocumentInboxForm
                         End If
 
                     End With
+                    End Using
                 End If
 
             End If
@@ -360,6 +363,7 @@ Partial Public Class DocumentInboxForm
                             .BookId = BookId
                             .ListaDocumentos = ListaDocumentos
                             .ShowDialog()
+                            .Dispose()
                         End With
 
                     End If
@@ -451,6 +455,7 @@ Partial Public Class DocumentInboxForm
                         Else
                             MessageBox.Show("Rechazar Cancelada", "Rechazar", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         End If
+                        RechazarDoc.Dispose()
                     End If
 
                     TempGridCheckMarksSelection.ClearSelection()
