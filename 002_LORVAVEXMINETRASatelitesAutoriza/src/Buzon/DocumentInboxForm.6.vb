@@ -32,6 +32,7 @@ Partial Public Class DocumentInboxForm
                             If ProcessItem.ProgramSectionName = CLS_ButtonInfo.eSectionProgramName.MODULE01_DESCRIPTION.ToString() Then
                                 Dim item_button = ProcessItem
                                 Dim CommandButtonItem As New DevExpress.XtraBars.BarButtonItem()
+                                Dim ImageCountBefore As Integer = LargeImageCollection.Images.Count
                                 If Not IO.File.Exists(item_button.IconPath) Then
                                     Dim ImageFileBuffer = BookBAL.DownloadIconImageFile(item_button.Id)
                                     If ImageFileBuffer IsNot Nothing AndAlso ImageFileBuffer.Length > 0 Then
@@ -52,8 +53,8 @@ Partial Public Class DocumentInboxForm
                                     ' Names run Button0, Button1 and so on, in list order,
                                     ' counting only the buttons added.
                                     .Name = (("Button" + i.ToString()))
-                                    If String.IsNullOrEmpty(item_button.IconPath) Then
-                                        ' An empty IconPath uses the fixed image at index 5, so
+                                    If String.IsNullOrEmpty(item_button.IconPath) OrElse LargeImageCollection.Images.Count = ImageCountBefore Then
+                                        ' An empty IconPath, or an icon that added no image, uses the fixed image at index 5, so
                                         ' the collection must already hold at least six images.
                                         .ImageIndex = 5
                                     Else
@@ -106,6 +107,7 @@ Partial Public Class DocumentInboxForm
                             If ProcessItem.Seccion = CLS_EnumInfo.SeccionProceso.General.ToString() Or ProcessItem.Seccion = CLS_EnumInfo.SeccionProceso.Generado.ToString() Then
                                 Dim item_button = ProcessItem
                                 Dim CommandButtonItem As New DevExpress.XtraBars.BarButtonItem()
+                                Dim ImageCountBefore As Integer = LargeImageCollection.Images.Count
                                 If Not IO.File.Exists(item_button.eIconPath) Then
                                     Dim ImageFileBuffer = BookBAL.DownloadIconImageFile(item_button.Id)
                                     If ImageFileBuffer IsNot Nothing AndAlso ImageFileBuffer.Length > 0 Then
@@ -119,7 +121,7 @@ Partial Public Class DocumentInboxForm
                                     .Caption = item_button.Nombre
                                     .Description = item_button.Descripcion
                                     .Name = (("Button" + i.ToString()))
-                                    If String.IsNullOrEmpty(item_button.eIconPath) Then
+                                    If String.IsNullOrEmpty(item_button.eIconPath) OrElse LargeImageCollection.Images.Count = ImageCountBefore Then
                                         .ImageIndex = 5
                                     Else
                                         .ImageIndex = (LargeImageCollection.Images.Count - 1)
