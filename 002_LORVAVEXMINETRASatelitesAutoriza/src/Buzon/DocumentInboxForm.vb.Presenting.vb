@@ -32,6 +32,7 @@ Partial Public Class DocumentInboxForm
                     X.ClaveCiclo = CicloActivo
                     X.DocumentoId = DocumentoId
                     X.ShowDialog()
+                    X.Dispose()
                 End If
             End If
         Catch ex As Exception
@@ -448,13 +449,19 @@ Partial Public Class DocumentInboxForm
             Dim lbookBAL As New LORVAVEX.MINETRA.CoreFoundation.eBOOK.BusinessLayer.InternalBooks.CLS_IntegratorSubset_BAL
             Dim SistemaSufijo As String = $"INTEGRATOR_{ClaveCiclo}"
             Dim IntegradorConfigInfo As LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.InternalBooks.CLS_IntegratorConfig_Info = intBAL.GetIntegratorConfig(SistemaSufijo)
+            If IntegradorConfigInfo Is Nothing Then
+                For I As Integer = 0 To RibbonPageGroupGeneral.ItemLinks.Count - 1
+                    RibbonPageGroupGeneral.ItemLinks.Remove(RibbonPageGroupGeneral.ItemLinks.Item(0))
+                Next
+                RibbonPageGroupGeneral.Visible = False
+                Exit Sub
+            End If
             Dim infoB As New LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.InternalBooks.CLS_ButtonInfo
             With infoB
                 .ProgramName = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.InternalBooks.CLS_ButtonInfo.eProgramName.GRAL.ToString
                 .ProgramSectionName = String.Empty
-                ' IntegradorConfigInfo is not checked here, so a cycle with no integrator config
-                ' throws on the Id read, and the error surfaces with the ButtonProcessGeneral
-                ' prefix.
+                ' A cycle with no integrator config has already cleared and hidden the group
+                ' above, so the Id read here always has a config.
                 .IdConfiguracion = IntegradorConfigInfo.Id
             End With
             Dim LB1 As New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.InternalBooks.CLS_Button()
