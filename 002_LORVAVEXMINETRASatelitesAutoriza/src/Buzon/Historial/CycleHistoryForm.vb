@@ -143,6 +143,7 @@ Public Class CycleHistoryForm
                     'Toca averiguar cuales fueron los documentos seleccionados
                     Dim Form As New DocumentHistoryForm With {.ClaveCiclo = ClaveCiclo, .BookId = BookId, .ListaDocumentos = stringListaDocumentos}
                     Form.ShowDialog()
+                    Form.Dispose()
                 End If
 
             Else
@@ -378,11 +379,11 @@ Public Class CycleHistoryForm
             End With
 
             '//Una vez a ver cargado las estaciones, se demoran los grupos del comite.
-            Dim GruposTable As DataTable = GrupoBAL.ListGroupsSignatoriesTable("", "")
+            Dim GruposTable As DataTable = GrupoBAL.ListGroupsSignatoriesTable(ClaveCiclo, "")
             Row = GruposTable.NewRow
             Row("ClaveGrupo") = ""
             Row("Nombre") = "TODOS"
-            GruposTable.Rows.Add(Row)
+            GruposTable.Rows.InsertAt(Row, 0)
             ' If this changes the station value, the station handler rebuilds the group list for
             ' the current cycle and station.
             LookUpEditEstacion.ItemIndex = 0
