@@ -205,7 +205,7 @@ Public Class DocumentHistoryForm
                     ' Any sort restored from a saved layout or set by the user is cleared, leaving
                     ' only FECHA ascending. If no FECHA column exists, the existing sort stays.
                     GridViewHistorial.ClearSorting()
-                    GridViewHistorial.Columns("FECHA").SortOrder = ColumnSortOrder.Ascending
+                    Column.SortOrder = ColumnSortOrder.Ascending
                 End If
             Next
         Catch ex As Exception
