@@ -51,7 +51,7 @@ Public Class TransferDocumentForm
                 ' The groups offered depend on the origin group's OrdenEntrega within this
                 ' station.
                 dt = GruposBAL.GetOrdenEntregaByCycleAndStation(ClaveCiclo, ClaveEstacion, CInt(GrupoInfo.OrdenEntrega))
-            ElseIf TipoEstacion = Core.EntityObjects.CLS_EnumInfo.TiposEstacion.LibreAcceso Then
+            ElseIf TipoEstacion = Core.EntityObjects.CLS_EnumInfo.TiposEstacion.LibreAcceso AndAlso ClaveEstacion = ClaveEstacionOrigen Then
                 dt = GruposBAL.GetEntityObjectDatatable(ClaveCiclo, ClaveEstacion, ClaveGrupoOrigen)
             End If
             With LookUpEditGroup.Properties
