@@ -193,6 +193,7 @@ Public Class CycleConfigForm
             Dim request = New AuthorizationCycleWizardForm2()
             request.AccionPrincipal = CLS_EnumInfo.AccionesCiclo.Alta
             request.ShowDialog()
+            request.Dispose()
 
             CicloBAL.SetIsAuto(False)
             CicloBAL.SetWithForm(True)
@@ -238,6 +239,7 @@ Public Class CycleConfigForm
                 request.CicloEstacion = ClaveCiclo
                 request.AccionPrincipal = CLS_EnumInfo.AccionesCiclo.Modificar
                 request.ShowDialog()
+                request.Dispose()
 
                 CicloBAL.SetIsAuto(False)
                 CicloBAL.SetWithForm(True)
@@ -312,6 +314,7 @@ Public Class CycleConfigForm
                 request.CicloEstacion = ClaveCiclo
                 request.AccionPrincipal = CLS_EnumInfo.AccionesCiclo.Visualizacion
                 request.ShowDialog()
+                request.Dispose()
 
                 CicloBAL.SetIsAuto(False)
                 CicloBAL.SetWithForm(True)
@@ -343,6 +346,7 @@ Public Class CycleConfigForm
                 request.ClaveCiclo = ClaveCiclo
                 request.NombreCiclo = NombreCiclo
                 request.ShowDialog()
+                request.Dispose()
             End If
         Catch ex As Exception
             MessageBox.Show($"BarButtonItemDetalle_ItemClick: {ex.Message}", "Error", MessageBoxButtons.OK)
