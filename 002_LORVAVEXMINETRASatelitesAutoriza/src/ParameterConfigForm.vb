@@ -160,7 +160,7 @@ Public Class ParameterConfigForm
                 End If
 
                 For i As Integer = 0 To TempGridCheckMark.SelectedCount - 1
-                    Dim DetalleInfoSelected As CLS_iCicloProcesosDETInfo = TempGridCheckMark.GetSelectedRow(i)
+                    Dim DetalleInfoSelected As Object = TempGridCheckMark.GetSelectedRow(i)
 
                     If DetalleInfoSelected IsNot Nothing Then
                         If TipoProcesoCiclo = CLS_EnumInfo.TipoProcesoCiclo.Procesos Then
