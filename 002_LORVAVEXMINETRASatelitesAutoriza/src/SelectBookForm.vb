@@ -72,6 +72,7 @@ Public Class SelectBookForm : Inherits LORVAVEX.MINETRA.WinForms.eBookGeneralRib
                     ' Item values must equal the stored booktype strings exactly. The numeric
                     ' prefixes make the ascending sort on this column show the groups in the
                     ' listed order.
+                    BookTypesRepositoryItemImageComboBox.Items.Clear()
                     BookTypesRepositoryItemImageComboBox.Items.Add(New ImageComboBoxItem("01_BooksDeUsuario", "01_BooksDeUsuario", 3))
                     BookTypesRepositoryItemImageComboBox.Items.Add(New ImageComboBoxItem("02_BooksImp. Excel", "02_BooksImp. Excel", 1))
                     BookTypesRepositoryItemImageComboBox.Items.Add(New ImageComboBoxItem("03_BooksDeLosModulos", "03_BooksDeLosModulos", 2))
@@ -159,6 +160,7 @@ Public Class SelectBookForm : Inherits LORVAVEX.MINETRA.WinForms.eBookGeneralRib
         ' The filter compares the raw booktype value, so BookType must match it exactly, for
         ' example "04_BooksMensuales".
         BookTypeGridColumn.FilterInfo = New DevExpress.XtraGrid.Columns.ColumnFilterInfo(String.Format("[{0}] = '{1}'", BookTypeGridColumn.FieldName, BookType))
+        Return True
     End Function
 
     Public Sub ReLoad()
