@@ -24,7 +24,7 @@ Partial Public Class SignerGroupsForm
 
                 If String.IsNullOrEmpty(NameTextEdit.Text) Then
                     NameTextEdit.Focus()
-                    CodeTextEdit.Select(0, 0)
+                    NameTextEdit.Select(0, 0)
                     e.ErrorText = "El campo nombre es obligatorio."
                     e.Valid = False
                     Exit Sub
@@ -255,14 +255,14 @@ Partial Public Class SignerGroupsForm
                     Next
 
                     ' Renumbering starts at the lowest delivery order among the deleted groups of
-                    ' this station. Remaining groups get consecutive numbers in list order, not
-                    ' sorted by OrdenEntrega. Example: orders 1,2,3 with 1 deleted gives contador
-                    ' 1, so the old 2 and 3 become 1 and 2.
+                    ' this station. Remaining groups from that order on get consecutive numbers in
+                    ' delivery order. Example: orders 1,2,3 with 1 deleted gives contador 1, so
+                    ' the old 2 and 3 become 1 and 2.
                     Dim contador As Integer = ListGruposFirmantesEliminar.FindAll(Function(x) x.ClaveEstacion = CodeTextEdit.EditValue And
                                                                                                     x.ClaveCiclo = ClaveCiclo).OrderBy(Function(x) x.OrdenEntrega).FirstOrDefault.OrdenEntrega
 
                     ' se reordena la paginacion de grupos por estacion 
-                    For Each ItemGrupoFirmante In ListGruposFirmantes.FindAll(Function(x) x.ClaveCiclo = ClaveCiclo And x.ClaveEstacion = CodeTextEdit.EditValue)
+                    For Each ItemGrupoFirmante In ListGruposFirmantes.FindAll(Function(x) x.ClaveCiclo = ClaveCiclo And x.ClaveEstacion = CodeTextEdit.EditValue And x.OrdenEntrega >= contador).OrderBy(Function(x) x.OrdenEntrega).ToList()
                         ItemGrupoFirmante.OrdenEntrega = contador
                         contador = contador + 1
                         GrupoFirmanteBAL.Save(ItemGrupoFirmante)
@@ -317,10 +317,9 @@ Partial Public Class SignerGroupsForm
                     ModificarGrupo = False
                 End If
 
-                Dim ListaOrdenado = ListGruposFirmantes.OrderBy(Function(x) x.OrdenEntrega)
                 ' The grid shows only groups of the current cycle and station, although
                 ' ListGruposFirmantes can hold groups of other stations.
-                GruposFirmantesGridControl.DataSource = ListGruposFirmantes.FindAll(Function(x) x.ClaveCiclo = ClaveCiclo And x.ClaveEstacion = CodeTextEdit.EditValue)
+                GruposFirmantesGridControl.DataSource = ListGruposFirmantes.FindAll(Function(x) x.ClaveCiclo = ClaveCiclo And x.ClaveEstacion = CodeTextEdit.EditValue).OrderBy(Function(x) x.OrdenEntrega).ToList()
                 GruposFirmantesGridControl.RefreshDataSource()
                 GruposFirmantesGridView.ExpandAllGroups()
                 DisableButtons()
