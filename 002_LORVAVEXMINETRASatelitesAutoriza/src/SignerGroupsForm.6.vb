@@ -32,7 +32,7 @@ Partial Public Class SignerGroupsForm
 
                     Dim GrupoProceso As CLS_iCicloGrupoProcesoInfo = TempGridCheckMarkProcesosGrupos.GetSelectedRow(i)
 
-                    ListGruposProcesosEliminar.AddRange(ListGruposProcesos.FindAll(Function(x) x.Id >= GrupoProceso.Id))
+                    ListGruposProcesosEliminar.AddRange(ListGruposProcesos.FindAll(Function(x) x.Id = GrupoProceso.Id))
                 Next
 
                 ' RemoveAll matches by Id, so a process listed twice in the delete list is simply
@@ -49,8 +49,8 @@ Partial Public Class SignerGroupsForm
                 ' Uses the same cycle, station and group filter as selectGroupForProcess, so the
                 ' grid shows what a click on the group node would show.
                 GruposProcessFilter = ListGruposProcesos.FindAll(Function(x) x.ClaveGrupo = ClaveGrupoProcessTMP And x.ClaveEstacion = CodeTextEdit.EditValue And x.ClaveCiclo = ClaveCiclo)
-                orderby = Function(x) x.ClaveCiclo And x.ClaveEstacion And x.ClaveGrupo
-                GruposProcessFilter.OrderBy(orderby)
+                orderby = Function(x) x.Id
+                GruposProcessFilter = GruposProcessFilter.OrderBy(orderby).ToList()
 
                 GridControlProcesos.DataSource = GruposProcessFilter
                 Me.GridViewProcesos.ExpandAllGroups()
@@ -219,9 +219,9 @@ Partial Public Class SignerGroupsForm
             Dim usersByGroupList = ListUsuariosFirmantes.FindAll(Function(x) x.ClaveGrupo = ClaveGrupoTMP And x.ClaveCiclo = Me.ClaveCiclo And x.ClaveEstacion = Me.CodeTextEdit.EditValue)
 
             Dim orderby As Func(Of CLS_iCicloConfigUsuariosFirmantesInfo, Long)
-            orderby = Function(x) x.ClaveCiclo And x.ClaveEstacion And x.OrdenEntregaInterno
+            orderby = Function(x) x.OrdenEntregaInterno
 
-            usersByGroupList.OrderBy(orderby)
+            usersByGroupList = usersByGroupList.OrderBy(orderby).ToList()
             GridControlUsuariosFirmantes.DataSource = usersByGroupList
             Me.GridViewUsuariosFirmantes.ExpandAllGroups()
             SeleccionUsuarios = True
@@ -239,8 +239,8 @@ Partial Public Class SignerGroupsForm
             If ListGruposProcesos IsNot Nothing AndAlso ListGruposProcesos.Count > 0 Then
                 Dim processByGroupList = ListGruposProcesos.FindAll(Function(x) x.ClaveGrupo = ClaveGrupoProcessTMP And x.ClaveCiclo = Me.ClaveCiclo And x.ClaveEstacion = Me.CodeTextEdit.EditValue)
                 Dim orderby As Func(Of CLS_iCicloGrupoProcesoInfo, Long)
-                orderby = Function(x) x.ClaveCiclo And x.ClaveEstacion And x.Id
-                processByGroupList.OrderBy(orderby)
+                orderby = Function(x) x.Id
+                processByGroupList = processByGroupList.OrderBy(orderby).ToList()
                 GridControlProcesos.DataSource = processByGroupList
                 Me.GridViewProcesos.ExpandAllGroups()
                 SeleccionProcesos = True
