@@ -29,6 +29,7 @@ Partial Public Class SignerGroupsForm
                     ' below depend on it.
                     ClaveGrupoTMP = TreeListGruposFirmantes.FocusedNode.GetDisplayText("ClaveGrupo")
 
+                    ListUsuariosFirmantesEliminar.Clear()
                     For index As Integer = 0 To TempGridCheckMarkUsuariosFirmantes.SelectedCount - 1
                         UsuariosFirmantes = TempGridCheckMarkUsuariosFirmantes.GetSelectedRow(index)
                         ' The rows are copied into the removal list before the delete, so
@@ -51,7 +52,7 @@ Partial Public Class SignerGroupsForm
                     ' renumbers the remaining users to 1, 2.
                     Dim UsuarioOrdenOld As Integer = ListUsuariosFirmantesEliminar.FindAll(Function(x) x.ClaveCiclo = ClaveCiclo And x.ClaveEstacion = CodeTextEdit.EditValue And x.ClaveGrupo = ClaveGrupoTMP).OrderBy(Function(x) x.OrdenEntregaInterno).FirstOrDefault.OrdenEntregaInterno
 
-                    For Each UsuarioFirmante As CLS_iCicloConfigUsuariosFirmantesInfo In ListUsuariosFirmantes.FindAll(Function(x) x.ClaveCiclo = ClaveCiclo AndAlso x.ClaveEstacion = CodeTextEdit.EditValue AndAlso x.ClaveGrupo = ClaveGrupoTMP).OrderBy(Function(x) x.OrdenEntregaInterno)
+                    For Each UsuarioFirmante As CLS_iCicloConfigUsuariosFirmantesInfo In ListUsuariosFirmantes.FindAll(Function(x) x.ClaveCiclo = ClaveCiclo AndAlso x.ClaveEstacion = CodeTextEdit.EditValue AndAlso x.ClaveGrupo = ClaveGrupoTMP AndAlso x.OrdenEntregaInterno >= UsuarioOrdenOld).OrderBy(Function(x) x.OrdenEntregaInterno)
                         UsuarioFirmante.OrdenEntregaInterno = UsuarioOrdenOld
                         UsuarioOrdenOld += 1
 
@@ -63,7 +64,7 @@ Partial Public Class SignerGroupsForm
                     TempGridCheckMarkUsuariosFirmantes.ClearSelection()
 
                     Dim ListaUsuarios = ListUsuariosFirmantes.FindAll(Function(x) x.ClaveGrupo = ClaveGrupoTMP And x.ClaveEstacion = CodeTextEdit.EditValue And x.ClaveCiclo = ClaveCiclo)
-                    ListaUsuarios.OrderBy(Function(x) x.OrdenEntregaInterno)
+                    ListaUsuarios = ListaUsuarios.OrderBy(Function(x) x.OrdenEntregaInterno).ToList()
 
                     GridControlUsuariosFirmantes.DataSource = ListaUsuarios
                     GridViewUsuariosFirmantes.ExpandAllGroups()
@@ -107,9 +108,9 @@ Partial Public Class SignerGroupsForm
     Private Sub WizardPageUsuariosFirmantes_PageCommit(sender As Object, e As EventArgs) Handles WizardPageUsuariosFirmantes.PageCommit
         Try
             If ListGruposFirmantes IsNot Nothing AndAlso ListGruposFirmantes.Count > 0 Then
-                ListGruposFirmantes.OrderBy(Function(x) x.OrdenEntrega)
-                ' The process tree lists only the groups of the current station and cycle.
-                TreeListProcess.DataSource = ListGruposFirmantes.FindAll(Function(x) x.ClaveEstacion = CodeTextEdit.EditValue And x.ClaveCiclo = ClaveCiclo)
+                ' The process tree lists only the groups of the current station and cycle, in
+                ' delivery order.
+                TreeListProcess.DataSource = ListGruposFirmantes.FindAll(Function(x) x.ClaveEstacion = CodeTextEdit.EditValue And x.ClaveCiclo = ClaveCiclo).OrderBy(Function(x) x.OrdenEntrega).ToList()
                 TreeListProcess.RefreshDataSource()
             End If
             ' This is cleared so that adding a process requires a group to be chosen on the
