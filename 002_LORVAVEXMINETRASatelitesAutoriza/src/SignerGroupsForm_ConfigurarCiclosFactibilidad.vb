@@ -80,6 +80,7 @@ Partial Public Class SignerGroupsForm
                 NewForm.Show()
             Else
                 NewForm.ShowDialog()
+                NewForm.Dispose()
             End If
         Catch ex As Exception
             MessageBox.Show(String.Format("SimpleButtonFiltros_Click: {0}", ex.Message), "Error", MessageBoxButtons.OK)
@@ -105,10 +106,9 @@ Partial Public Class SignerGroupsForm
             ' With an empty or missing list the tree is not rebound and keeps its previous data
             ' source.
             If Not ListGruposFirmantes Is Nothing AndAlso ListGruposFirmantes.Count > 0 Then
-                ListGruposFirmantes.OrderBy(Function(x) x.ClaveCiclo And x.ClaveEstacion And x.OrdenEntrega)
                 ' The tree only shows groups for the current cycle and for the station typed in
-                ' CodeTextEdit.
-                TreeListGruposFirmantes.DataSource = ListGruposFirmantes.FindAll(Function(x) x.ClaveCiclo = ClaveCiclo And x.ClaveEstacion = CodeTextEdit.EditValue)
+                ' CodeTextEdit, in delivery order.
+                TreeListGruposFirmantes.DataSource = ListGruposFirmantes.FindAll(Function(x) x.ClaveCiclo = ClaveCiclo And x.ClaveEstacion = CodeTextEdit.EditValue).OrderBy(Function(x) x.OrdenEntrega).ToList()
                 TreeListGruposFirmantes.RefreshDataSource()
             End If
             ' No group is selected yet on entering the page, so the user grid caption is cleared.
@@ -146,7 +146,7 @@ Partial Public Class SignerGroupsForm
             If Not ListUsuariosFirmantes Is Nothing AndAlso ListUsuariosFirmantes.Count > 0 Then
                 ' Users are matched on group, cycle and station all together.
                 Dim ResultadoBusqueda As List(Of CLS_iCicloConfigUsuariosFirmantesInfo) = ListUsuariosFirmantes.FindAll(Function(x) x.ClaveGrupo = ClaveGrupoTMP And x.ClaveCiclo = ClaveCiclo And x.ClaveEstacion = CodeTextEdit.EditValue)
-                ResultadoBusqueda.OrderBy(Function(x) x.OrdenEntregaInterno)
+                ResultadoBusqueda = ResultadoBusqueda.OrderBy(Function(x) x.OrdenEntregaInterno).ToList()
                 GridControlUsuariosFirmantes.DataSource = ResultadoBusqueda
                 GridViewUsuariosFirmantes.ExpandAllGroups()
                 ' SeleccionUsuarios is only set when there were users to search.
@@ -189,7 +189,7 @@ Partial Public Class SignerGroupsForm
                 If Not ListUsuariosFirmantes Is Nothing AndAlso ListUsuariosFirmantes.Count > 0 Then
                     ' Rebinds the grid so the newly added users of the selected group appear.
                     Dim ResultadoBusqueda As List(Of CLS_iCicloConfigUsuariosFirmantesInfo) = ListUsuariosFirmantes.FindAll(Function(x) x.ClaveGrupo = ClaveGrupoTMP And x.ClaveCiclo = ClaveCiclo And x.ClaveEstacion = CodeTextEdit.EditValue)
-                    ResultadoBusqueda.OrderBy(Function(x) x.OrdenEntregaInterno)
+                    ResultadoBusqueda = ResultadoBusqueda.OrderBy(Function(x) x.OrdenEntregaInterno).ToList()
                     GridControlUsuariosFirmantes.DataSource = ResultadoBusqueda
                     GridViewUsuariosFirmantes.ExpandAllGroups()
                 End If
@@ -201,6 +201,8 @@ Partial Public Class SignerGroupsForm
         Catch ex As Exception
             MessageBox.Show(String.Format("SimpleButtonNuevoUsuario_Click: {0}", ex.Message), "Error", MessageBoxButtons.OK)
             Exit Sub
+        Finally
+            If f IsNot Nothing Then f.Dispose()
         End Try
 
     End Sub
