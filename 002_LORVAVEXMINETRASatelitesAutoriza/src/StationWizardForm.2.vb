@@ -197,12 +197,12 @@ Partial Public Class StationWizardForm
 
             ' Both key checks run only for a new station (AccionCiclo = 1); when editing, the key
             ' is checked only for its first character and length. ClaveCiclo must hold an integer
-            ' here: if it doesn't, CInt throws, the catch shows the message, and e.Cancel stays
-            ' False, so focus leaves the field.
-            If EstacionBAL.ValidateStationKey(CStr(CodeTextEdit.EditValue), CInt(ClaveCiclo)) = False And AccionCiclo = 1 Then
+            ' for a new station: if it doesn't, CInt throws, the catch shows the message, and
+            ' e.Cancel stays False, so focus leaves the field.
+            If AccionCiclo = 1 AndAlso EstacionBAL.ValidateStationKey(CStr(CodeTextEdit.EditValue), CInt(ClaveCiclo)) = False Then
                 e.Cancel = True
                 ErroresCiclo = Core.EntityObjects.CLS_EnumInfo.TiposErrores.ClaveRepetida
-            ElseIf ValidarClaveEstacion() = False And AccionCiclo = 1 Then
+            ElseIf AccionCiclo = 1 AndAlso ValidarClaveEstacion() = False Then
                 e.Cancel = True
                 ErroresCiclo = Core.EntityObjects.CLS_EnumInfo.TiposErrores.ClaveRepetida
             ElseIf Char.IsDigit(Mid(CStr(CodeTextEdit.EditValue), 1, 1)) Or Mid(CStr(CodeTextEdit.EditValue), 1, 1) = "_" Then
