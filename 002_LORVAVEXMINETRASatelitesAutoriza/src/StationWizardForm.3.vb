@@ -62,7 +62,7 @@ Partial Public Class StationWizardForm
           Return
         ElseIf String.IsNullOrEmpty(Me.NameTextEdit.Text) Then
           Me.NameTextEdit.Focus()
-          Me.CodeTextEdit.Select(0, 0)
+          Me.NameTextEdit.Select(0, 0)
           e.ErrorText = "El campo nombre es obligatorio."
           e.Valid = False
           Return
@@ -257,9 +257,11 @@ Partial Public Class StationWizardForm
 
           ' Each selected group's signer users and group processes go to the delete lists and
           ' are removed from the working lists, matched by group Id.
+          Dim GruposEliminadosAhora As New List(Of CLS_iCicloConfigGruposFirmantesInfo)
           For i As Integer = 0 To TempGridCheckMarkGruposFirmantes.SelectedCount - 1
 
             Dim GrupoFirmante = CType(Me.TempGridCheckMarkGruposFirmantes.GetSelectedRow(i), CLS_iCicloConfigGruposFirmantesInfo)
+            GruposEliminadosAhora.AddRange(ListGruposFirmantes.FindAll(Function(x) x.Id = GrupoFirmante.Id))
             Me.ListGruposFirmantesEliminar.AddRange(ListGruposFirmantes.FindAll(Function(x) x.Id = GrupoFirmante.Id))
             Me.ListUsuariosFirmantesEliminar.AddRange(ListUsuariosFirmantes.FindAll(Function(x) x.IdGrupo = GrupoFirmante.Id))
             Me.ListUsuariosFirmantes.RemoveAll(Function(x) x.IdGrupo = GrupoFirmante.Id)
@@ -278,15 +280,15 @@ Partial Public Class StationWizardForm
           Next
 
 
-          ' Renumbering starts at the lowest delivery order among this station's groups in the
-          ' delete list.
-          Dim OrdenActualizar = ListGruposFirmantesEliminar.FindAll(Function(x) x.ClaveEstacion = Me.CodeTextEdit.EditValue And x.ClaveCiclo = ClaveCiclo).OrderBy(Function(x) x.OrdenEntrega).FirstOrDefault
+          ' Renumbering starts at the lowest delivery order among this station's groups deleted
+          ' in this action.
+          Dim OrdenActualizar = GruposEliminadosAhora.FindAll(Function(x) x.ClaveEstacion = Me.CodeTextEdit.EditValue And x.ClaveCiclo = ClaveCiclo).OrderBy(Function(x) x.OrdenEntrega).FirstOrDefault
 
           Dim contador As Integer = CInt(OrdenActualizar.OrdenEntrega)
 
-          ' Every remaining group of this station is numbered consecutively from that value, in
-          ' list order.
-          For Each Unknown In Me.ListGruposFirmantes.FindAll(Function(x) x.ClaveEstacion = Me.CodeTextEdit.EditValue And x.ClaveCiclo = ClaveCiclo)
+          ' Remaining groups of this station from that value on are numbered consecutively, in
+          ' delivery order.
+          For Each Unknown In Me.ListGruposFirmantes.FindAll(Function(x) x.ClaveEstacion = Me.CodeTextEdit.EditValue And x.ClaveCiclo = ClaveCiclo And x.OrdenEntrega >= OrdenActualizar.OrdenEntrega).OrderBy(Function(x) x.OrdenEntrega).ToList()
             Unknown.OrdenEntrega = contador
             contador = contador + 1
 
@@ -336,7 +338,9 @@ Partial Public Class StationWizardForm
         End If
 
 
-        Me.ListGruposFirmantes.OrderBy(Function(x) x.OrdenEntrega)
+        Dim ListaOrdenada = Me.ListGruposFirmantes.OrderBy(Function(x) x.OrdenEntrega).ToList()
+        Me.ListGruposFirmantes.Clear()
+        Me.ListGruposFirmantes.AddRange(ListaOrdenada)
 
         ' The grid shows only this station's groups of this cycle and is rebound after each
         ' change.
