@@ -107,11 +107,9 @@ Partial Public Class StationWizardForm
             ' With no groups loaded, the tree keeps whatever data source it already had.
             If (ListGruposFirmantes IsNot Nothing) AndAlso (ListGruposFirmantes.Count > 0) Then
 
-                ListGruposFirmantes.OrderBy(Function(x) x.ClaveCiclo And x.ClaveEstacion And x.OrdenEntrega)
-
                 ' Shows only the groups of the current cycle and of the station code typed on the
-                ' wizard.
-                Me.TreeListGruposFirmantes.DataSource = ListGruposFirmantes.FindAll(Function(x) x.ClaveCiclo = ClaveCiclo And x.ClaveEstacion = CodeTextEdit.EditValue)
+                ' wizard, in delivery order.
+                Me.TreeListGruposFirmantes.DataSource = ListGruposFirmantes.FindAll(Function(x) x.ClaveCiclo = ClaveCiclo And x.ClaveEstacion = CodeTextEdit.EditValue).OrderBy(Function(x) x.OrdenEntrega).ToList()
                 Me.TreeListGruposFirmantes.RefreshDataSource()
 
             End If
@@ -156,7 +154,7 @@ Partial Public Class StationWizardForm
                 Dim TempList As List(Of CLS_iCicloConfigUsuariosFirmantesInfo)
                 ' The users must match the group, the cycle and the station together.
                 TempList = ListUsuariosFirmantes.FindAll(Function(x) (x.ClaveGrupo = ClaveGrupoTMP) And (x.ClaveCiclo = ClaveCiclo) And (x.ClaveEstacion = CodeTextEdit.EditValue))
-                TempList.OrderBy(Function(x) x.OrdenEntregaInterno)
+                TempList = TempList.OrderBy(Function(x) x.OrdenEntregaInterno).ToList()
                 Me.GridControlUsuariosFirmantes.DataSource = TempList
                 Me.GridViewUsuariosFirmantes.ExpandAllGroups()
 
@@ -204,7 +202,7 @@ Partial Public Class StationWizardForm
                     Dim TempList As List(Of CLS_iCicloConfigUsuariosFirmantesInfo)
                     ' Rebinds the grid so the newly added users of the selected group appear.
                     TempList = ListUsuariosFirmantes.FindAll(Function(x) (x.ClaveGrupo = ClaveGrupoTMP) And (x.ClaveCiclo = ClaveCiclo) And (x.ClaveEstacion = CodeTextEdit.EditValue))
-                    TempList.OrderBy(Function(x) x.OrdenEntregaInterno)
+                    TempList = TempList.OrderBy(Function(x) x.OrdenEntregaInterno).ToList()
                     Me.GridControlUsuariosFirmantes.DataSource = TempList
                     Me.GridViewUsuariosFirmantes.ExpandAllGroups()
                 End If
@@ -212,6 +210,7 @@ Partial Public Class StationWizardForm
 
             ' Runs whether the dialog was accepted or cancelled.
             newUserForm.ListaUsuariosTMPInfo.RemoveAll(Function(x) x.Id < 0)
+            newUserForm.Dispose()
 
             ' Cleared on both OK and cancel, which forces a new group selection.
             ClaveGrupoTMP = ""
