@@ -36,6 +36,7 @@ Partial Public Class StationWizardForm
                     ClaveGrupoTMP = TreeListGruposFirmantes.FocusedNode.GetDisplayText("ClaveGrupo")
                     Dim CLS_iCicloConfigUsuariosFirmantesInfoSelected As CLS_iCicloConfigUsuariosFirmantesInfo
                     Dim OrdenDefualt As Integer
+                    Dim InicioEliminar As Integer = ListUsuariosFirmantesEliminar.Count
                     For i As Integer = 0 To TempGridCheckMarkUsuariosFirmantes.SelectedCount - 1
                         CLS_iCicloConfigUsuariosFirmantesInfoSelected = TempGridCheckMarkUsuariosFirmantes.GetSelectedRow(i)
                         ' Removed signers are matched by signer key alone, so rows with the same
@@ -44,14 +45,13 @@ Partial Public Class StationWizardForm
                         ListUsuariosFirmantesEliminar.AddRange(ListUsuariosFirmantes.FindAll(Function(x) x.ClaveUsuarioFirmante.Equals(CLS_iCicloConfigUsuariosFirmantesInfoSelected.ClaveUsuarioFirmante)))
                     Next
 
-                    For Each item In ListUsuariosFirmantesEliminar.FindAll(Function(x) x.ClaveCiclo = ClaveCiclo And x.ClaveEstacion = CodeTextEdit.EditValue And x.ClaveGrupo = ClaveGrupoTMP)
+                    For Each item In ListUsuariosFirmantesEliminar.Skip(InicioEliminar).Where(Function(x) x.ClaveCiclo = ClaveCiclo And x.ClaveEstacion = CodeTextEdit.EditValue And x.ClaveGrupo = ClaveGrupoTMP)
                         ListUsuariosFirmantes.RemoveAll(Function(x) x.ClaveUsuarioFirmante = item.ClaveUsuarioFirmante And x.ClaveEstacion = item.ClaveEstacion And x.ClaveGrupo = item.ClaveGrupo And x.ClaveCiclo = item.ClaveCiclo)
                     Next
 
-                    ' Renumbering starts at the lowest delivery order among this group's removed
-                    ' signers, including ones removed by earlier clicks. For example, with orders
+                    ' Renumbering starts at 1. For example, with orders
                     ' 1,2,3 and signer 1 removed, the remaining 2,3 become 1,2.
-                    OrdenDefualt = ListUsuariosFirmantesEliminar.FindAll(Function(x) x.ClaveCiclo = ClaveCiclo And x.ClaveEstacion = CodeTextEdit.EditValue And x.ClaveGrupo = ClaveGrupoTMP).OrderBy(Function(x) x.OrdenEntregaInterno).FirstOrDefault().OrdenEntregaInterno
+                    OrdenDefualt = 1
                     ' The remaining signers keep their relative order and get consecutive numbers
                     ' from the starting value.
                     For Each item In ListUsuariosFirmantes.FindAll(Function(x) x.ClaveCiclo = ClaveCiclo And x.ClaveEstacion = CodeTextEdit.EditValue And x.ClaveGrupo = ClaveGrupoTMP).OrderBy(Function(x) x.OrdenEntregaInterno)
@@ -61,7 +61,7 @@ Partial Public Class StationWizardForm
                     TempGridCheckMarkUsuariosFirmantes.ClearSelection()
 
                     Dim ListFiltro = ListUsuariosFirmantes.FindAll(Function(x) x.ClaveGrupo = ClaveGrupoTMP And x.ClaveEstacion = CodeTextEdit.EditValue And x.ClaveCiclo = ClaveCiclo)
-                    ListFiltro.OrderBy(Function(x) x.OrdenEntregaInterno)
+                    ListFiltro = ListFiltro.OrderBy(Function(x) x.OrdenEntregaInterno).ToList()
 
                     GridControlUsuariosFirmantes.DataSource = ListFiltro
                     GridViewUsuariosFirmantes.ExpandAllGroups()
@@ -113,7 +113,7 @@ Partial Public Class StationWizardForm
         Try
             If ListGruposFirmantes IsNot Nothing AndAlso ListGruposFirmantes.Count > 0 Then
                 ListGruposFirmantes.OrderBy(Function(x) x.OrdenEntrega)
-                TreeListProcess.DataSource = ListGruposFirmantes.FindAll(Function(x) x.ClaveEstacion = CodeTextEdit.EditValue And x.ClaveCiclo = ClaveCiclo)
+                TreeListProcess.DataSource = ListGruposFirmantes.FindAll(Function(x) x.ClaveEstacion = CodeTextEdit.EditValue And x.ClaveCiclo = ClaveCiclo).OrderBy(Function(x) x.OrdenEntrega).ToList()
                 TreeListProcess.RefreshDataSource()
             End If
             ' Clearing the group key makes SimpleButtonAgregar refuse to add until a group key is
