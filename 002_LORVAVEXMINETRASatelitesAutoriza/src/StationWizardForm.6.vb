@@ -40,6 +40,8 @@ Partial Public Class StationWizardForm
 
             If MessageBox.Show("¿Desea eliminar los procesos seleccionados?", "Eliminar", MessageBoxButtons.OKCancel) = DialogResult.OK Then
 
+                Dim inicioEliminar As Integer = Me.ListGruposProcesosEliminar.Count
+
                 For index = 0 To TempGridCheckMarkProcesosGrupos.SelectedCount - 1
 
                     Dim tmp = CType(TempGridCheckMarkProcesosGrupos.GetSelectedRow(index), Core.EntityObjects.CLS_iCicloGrupoProcesoInfo)
@@ -51,7 +53,7 @@ Partial Public Class StationWizardForm
 
                 Next
 
-                For Each ProcesoTmp In Me.ListGruposProcesosEliminar
+                For Each ProcesoTmp In Me.ListGruposProcesosEliminar.GetRange(inicioEliminar, Me.ListGruposProcesosEliminar.Count - inicioEliminar)
 
                     Me.ListGruposProcesos.RemoveAll(Function(x) x.ClaveGrupo = Me.ClaveGrupoProcessTMP And x.ClaveEstacion = Me.CodeTextEdit.EditValue And x.ClaveProceso = ProcesoTmp.ClaveProceso)
 
@@ -134,7 +136,7 @@ Partial Public Class StationWizardForm
                                                                                                                                         Return x.ClaveGrupo = Me.ClaveGrupoTMP And x.ClaveCiclo = Me.ClaveCiclo And x.ClaveEstacion = Me.CodeTextEdit.EditValue
                                                                                                                                     End Function)
 
-                results.OrderBy(Function(x) x.ClaveCiclo And x.ClaveEstacion And x.OrdenEntregaInterno)
+                results = results.OrderBy(Function(x) x.ClaveCiclo).ThenBy(Function(x) x.ClaveEstacion).ThenBy(Function(x) x.OrdenEntregaInterno).ToList()
 
                 Me.GridControlUsuariosFirmantes.DataSource = results
 
@@ -167,7 +169,7 @@ Partial Public Class StationWizardForm
                                                                                                                               Return x.ClaveGrupo = Me.ClaveGrupoProcessTMP And x.ClaveCiclo = Me.ClaveCiclo And x.ClaveEstacion = Me.CodeTextEdit.EditValue
                                                                                                                           End Function)
 
-                    results.OrderBy(Function(x) x.ClaveCiclo And x.ClaveEstacion And x.Id)
+                    results = results.OrderBy(Function(x) x.ClaveCiclo).ThenBy(Function(x) x.ClaveEstacion).ThenBy(Function(x) x.Id).ToList()
 
                     Me.GridControlProcesos.DataSource = results
 
