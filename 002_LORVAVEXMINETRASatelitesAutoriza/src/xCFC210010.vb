@@ -268,14 +268,15 @@ Public Class xCFC210010
                 If ProcessInfo Is Nothing Then
                     ProcessInfo = New CLS_iCicloGrupoProcesoInfo
                 End If
+                ProcessButtonInfo.MinetraParameters = ParametersButtonEdit.Text
                 xCFC760010.ProcessInfo = ProcessButtonInfo
                 ' The option type is passed as the combo index, not the enum value.
                 xCFC760010.OptionType = MinetraOptionTypeComboBoxEdit.SelectedIndex
-                xCFC760010.ShowDialog()
+                If xCFC760010.ShowDialog() = DialogResult.OK Then
+                    ProcessInfo.MinetraParameters = xCFC760010.ProcessInfo.MinetraParameters
 
-                ProcessInfo.MinetraParameters = xCFC760010.ProcessInfo.MinetraParameters
-
-                ParametersButtonEdit.Text = ProcessInfo.MinetraParameters
+                    ParametersButtonEdit.Text = ProcessInfo.MinetraParameters
+                End If
             End Using
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Infomrmación", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -442,7 +443,7 @@ Public Class xCFC210010
 
     ''' <summary>
     ''' This copies every control into ProcessInfo, saves it, and replaces Id with the value Save
-    ''' returns. Errors are shown, not rethrown.
+    ''' returns. Errors are rethrown with the method name, and BarButtonItemAceptar_ItemClick shows them.
     ''' </summary>
     Private Sub EndCurrentEdit()
         Try
@@ -475,7 +476,7 @@ Public Class xCFC210010
             Dim intRetorno As Integer = GruposProcesosBAL.Save(ProcessInfo)
             ProcessInfo.Id = intRetorno
         Catch ex As Exception
-            MessageBox.Show(String.Format("EndCurrentEdit: {0}", ex.Message))
+            Throw New Exception(String.Format("EndCurrentEdit: {0}", ex.Message))
         End Try
     End Sub
 
