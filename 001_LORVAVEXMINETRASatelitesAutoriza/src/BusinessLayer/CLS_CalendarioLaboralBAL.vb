@@ -475,6 +475,7 @@ Namespace BusinessLayer
                 End If
 
                 tFieldsCol.Add(tField)
+                gtopPosition += 1
 
             Next
 
