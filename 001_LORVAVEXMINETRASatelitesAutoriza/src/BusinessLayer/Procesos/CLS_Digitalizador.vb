@@ -199,8 +199,8 @@ Public Class CLS_Digitalizador
     End Sub
 
     Public Overridable Sub LoadDocuments(DocumentoId As Integer, ClaveCiclo As String)
+        Dim _result As Boolean = True
         Try
-            Dim _result As Boolean = True
             DescripcionPaso = "Cargando lista de documentos digitalizador."
             NumeroPaso = "1"
             _callback.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "SHOWLOADING", .MssgDet = "Cargando documentos digitalizador.", .MssgGral = "Por favor espere..."})
@@ -214,6 +214,9 @@ Public Class CLS_Digitalizador
                 _callback.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "HIDELOADING"})
             End If
         Catch ex As Exception
+            If _result Then
+                Call AddError(String.Format("LoadDocuments:{0}", ex.Message))
+            End If
             HasError = True
         Finally
             ' HasError also reflects errors recorded before this call, since nothing here clears
