@@ -734,6 +734,7 @@ Namespace BusinessLayer.Procesos
                 _callback.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "HIDELOADING"})
 
             Catch ex As Exception
+                If Not Me.HasError Then Me.AddError(String.Format("CLS_CicloAutorizacion.InsertFirstLoad: {0}", ex.Message))
                 Me.HasError = True
             Finally
                 If Me.HasError Then
@@ -805,6 +806,7 @@ Namespace BusinessLayer.Procesos
                 _callback.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "HIDELOADING"})
 
             Catch ex As Exception
+                If Not Me.HasError Then Me.AddError(String.Format("CLS_CicloAutorizacion.GetAllCycle: {0}", ex.Message))
                 Me.HasError = True
             Finally
                 If Me.HasError Then
@@ -1207,6 +1209,7 @@ Namespace BusinessLayer.Procesos
                 _callback.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "HIDELOADING"})
 
             Catch ex As Exception
+                If Not Me.HasError Then Me.AddError(String.Format("CLS_CicloAutorizacion.SaveCycle: {0}", ex.Message))
                 Me.HasError = True
             Finally
                 If Me.HasError Then
@@ -1372,6 +1375,7 @@ Namespace BusinessLayer.Procesos
                 _callback.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "HIDELOADING"})
 
             Catch ex As Exception
+                If Not Me.HasError Then Me.AddError(String.Format("CLS_CicloAutorizacion.DeleteCycle: {0}", ex.Message))
                 Me.HasError = True
             Finally
                 If Me.HasError Then
