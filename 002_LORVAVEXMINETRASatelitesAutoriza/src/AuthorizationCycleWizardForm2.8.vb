@@ -57,6 +57,7 @@ Partial Public Class AuthorizationCycleWizardForm2
                 NuevoProcesoEstacionInfo.Detalle = TempForm.NuevosDetallesE
                 TextEditParametrosAutorizarE.Text = TempForm.CadenaParametros
             End If
+            TempForm.Dispose()
         Catch ex As Exception
             MessageBox.Show(String.Format("TextEditParametrosAutorizarE_ButtonPressed: {0}", ex.Message), "Error", MessageBoxButtons.OK)
         End Try
@@ -98,6 +99,7 @@ Partial Public Class AuthorizationCycleWizardForm2
                 NuevoProcesoEstacionInfo.Detalle = TempForm.NuevosDetallesE
                 TextEditParametrosRechazarE.Text = TempForm.CadenaParametros
             End If
+            TempForm.Dispose()
         Catch ex As Exception
             MessageBox.Show(String.Format("TextEditParametrosRechazarE_ButtonPressed: {0}", ex.Message), "Error", MessageBoxButtons.OK)
         End Try
@@ -236,7 +238,7 @@ Partial Public Class AuthorizationCycleWizardForm2
                     For Each item As CLS_iCicloProcesosInfo In ListaProcesosCicloEliminadosInfo
                         ListaProcesosCicloInfo.RemoveAll(Function(X As CLS_iCicloProcesosInfo) (X.ClaveCiclo = item.ClaveCiclo) AndAlso (X.ClaveProceso = item.ClaveProceso) AndAlso (X.Id = item.Id))
                     Next
-                    ListaProcesosCicloInfo.OrderBy(Function(x) x.ClaveCiclo And x.ClaveProceso And x.Id)
+                    ListaProcesosCicloInfo = ListaProcesosCicloInfo.OrderBy(Function(x) x.ClaveCiclo).ThenBy(Function(x) x.ClaveProceso).ThenBy(Function(x) x.Id).ToList()
                     GridControlProcesos.DataSource = ListaProcesosCicloInfo
                     GridControlProcesos.RefreshDataSource()
                 End If
@@ -262,7 +264,7 @@ Partial Public Class AuthorizationCycleWizardForm2
                 End If
                 HideNewAndModifyProcess()
                 TempGridCheckMarkProcesos.ClearSelection()
-                ListaProcesosCicloInfo.OrderBy(Function(x) x.ClaveCiclo And x.ClaveProceso And x.Id)
+                ListaProcesosCicloInfo = ListaProcesosCicloInfo.OrderBy(Function(x) x.ClaveCiclo).ThenBy(Function(x) x.ClaveProceso).ThenBy(Function(x) x.Id).ToList()
                 GridControlProcesos.DataSource = ListaProcesosCicloInfo
                 GridControlProcesos.RefreshDataSource()
                 ' Flags are cleared and navigation unlocked only after ValidateProcess passes. On
