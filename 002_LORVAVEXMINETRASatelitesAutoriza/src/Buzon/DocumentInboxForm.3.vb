@@ -221,6 +221,7 @@ Namespace Buzon
                     Else
                         MessageBox.Show("Autorización Cancelada", "Autorizar", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     End If
+                    frm.Dispose()
 
                     ' The selection is cleared after signing and also after a cancel.
                     TempGridCheckMarksSelection.ClearSelection()
