@@ -73,6 +73,7 @@ Public Class AttachedDocumentsForm
             If VIEW.ShowDialog() = DialogResult.OK Then
                 Cambios = True
             End If
+            VIEW.Dispose()
             LoadDocuments()
         Catch ex As Exception
             MessageBox.Show(String.Format("BarButtonItemAgregar_ItemClick: {0}", ex.Message), "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
