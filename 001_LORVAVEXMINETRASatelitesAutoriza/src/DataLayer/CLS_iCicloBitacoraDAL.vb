@@ -556,7 +556,7 @@ Namespace DataLayer
                 ' branches, because this test and the tests for 2 to 12 compare without ISNULL.
                 ' For 13 to 15 a NULL becomes 0, which also matches none of them, so a NULL status
                 ' writes no event.
-                Cadena.AppendLine(String.Format("		IF @ESTATUS = {0} BEGIN", 0))
+                Cadena.AppendLine(String.Format("		IF @ESTATUS = {0} BEGIN", CInt(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.Pendiente)))
                 Cadena.AppendLine("			SET @EVENTO ='ENTREGADO'")
                 ' The INICIO and FIN stations are reported as cycle start and end events with the
                 ' user blanked. They are matched by station name.
@@ -589,26 +589,26 @@ Namespace DataLayer
                 Cadena.AppendLine("")
                 ' A signature (status 2) is reported only for real stations, and it is stamped
                 ' with the signing date and comment.
-                Cadena.AppendLine(String.Format("		IF @ESTATUS = {0}  AND ISNULL(@ESTACION,'') <>'INICIO' AND ISNULL(@ESTACION,'') <>'FIN'  BEGIN", 2))
+                Cadena.AppendLine(String.Format("		IF @ESTATUS = {0}  AND ISNULL(@ESTACION,'') <>'INICIO' AND ISNULL(@ESTACION,'') <>'FIN'  BEGIN", CInt(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.Firmado)))
                 Cadena.AppendLine("			SET @EVENTO ='FIRMADO'")
                 Cadena.AppendLine("			INSERT INTO #TRACKING (EVENTO, USUARIO,FECHA,INFO, COMENTARIO, ESTACION ,GRUPO,DOCUMENTOID,SUPERVISOR)  VALUES (@EVENTO,@USUARIOFIRMANTE , @FECHAFIRMA,'',@COMENTARIOFIRMA,@ESTACION ,@GRUPO ,@DOCUMENTOID2,@SUPERVISOR)")
                 Cadena.AppendLine("		END")
                 Cadena.AppendLine("")
                 ' Statuses 4 and 5 are stamped with the delivery date and carry the signing
                 ' comment with an empty INFO.
-                Cadena.AppendLine(String.Format("		IF @ESTATUS = {0} BEGIN", 4))
+                Cadena.AppendLine(String.Format("		IF @ESTATUS = {0} BEGIN", CInt(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.RevisarFirma)))
                 Cadena.AppendLine("			SET @EVENTO ='REVISAR FIRMA'")
                 Cadena.AppendLine("			INSERT INTO #TRACKING (EVENTO, USUARIO,FECHA,INFO, COMENTARIO, ESTACION ,GRUPO,DOCUMENTOID,SUPERVISOR)  VALUES (@EVENTO,@USUARIOFIRMANTE , @FECHAENTREGA,'',@COMENTARIOFIRMA,@ESTACION ,@GRUPO,@DOCUMENTOID2,@SUPERVISOR)")
                 Cadena.AppendLine("		END")
                 Cadena.AppendLine("")
-                Cadena.AppendLine(String.Format("		IF @ESTATUS = {0} BEGIN", 5))
+                Cadena.AppendLine(String.Format("		IF @ESTATUS = {0} BEGIN", CInt(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.EnteradoFirma)))
                 Cadena.AppendLine("			SET @EVENTO ='ENTERADO DE FIRMA'")
                 Cadena.AppendLine("			INSERT INTO #TRACKING (EVENTO, USUARIO,FECHA,INFO, COMENTARIO, ESTACION ,GRUPO,DOCUMENTOID,SUPERVISOR)  VALUES (@EVENTO,@USUARIOFIRMANTE , @FECHAENTREGA,'',@COMENTARIOFIRMA,@ESTACION ,@GRUPO,@DOCUMENTOID2,@SUPERVISOR)")
                 Cadena.AppendLine("		END")
                 Cadena.AppendLine("")
                 ' Status 7 is stamped with the transfer date. INFO names the receiver only when
                 ' TransferidoA is not empty, followed by the supervisor's name when flagged.
-                Cadena.AppendLine(String.Format("		IF @ESTATUS = {0}  BEGIN", 7))
+                Cadena.AppendLine(String.Format("		IF @ESTATUS = {0}  BEGIN", CInt(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.Transferido)))
                 Cadena.AppendLine("			SET @EVENTO ='DOCUMENTO TRANFERIDO'")
                 Cadena.AppendLine("")
                 Cadena.AppendLine("			IF ISNULL(@TRANSFERIDOA,'') <>'' BEGIN")
@@ -630,7 +630,7 @@ Namespace DataLayer
                 ' Statuses 10 and 12 use the rejection date, and status 11 uses the delivery date.
                 ' All three put the rejecting user in INFO when one is recorded, and they carry
                 ' the rejection comment.
-                Cadena.AppendLine(String.Format("		IF @ESTATUS = {0} BEGIN", 10))
+                Cadena.AppendLine(String.Format("		IF @ESTATUS = {0} BEGIN", CInt(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.Rechazado)))
                 Cadena.AppendLine("			SET @EVENTO ='RECHAZADO'")
                 Cadena.AppendLine("			IF ISNULL(@USUARIORECHAZO,'') <>'' BEGIN")
                 Cadena.AppendLine("				SET @INFO = 'RECHAZADO POR: '+@USUARIORECHAZO ")
@@ -638,7 +638,7 @@ Namespace DataLayer
                 Cadena.AppendLine("			INSERT INTO #TRACKING (EVENTO, USUARIO,FECHA,INFO, COMENTARIO, ESTACION ,GRUPO,DOCUMENTOID,SUPERVISOR)  VALUES (@EVENTO,@USUARIOFIRMANTE , @FECHARECHAZADO ,@INFO ,@COMENTARIORECHAZO ,@ESTACION ,@GRUPO,@DOCUMENTOID2,@SUPERVISOR)")
                 Cadena.AppendLine("		END")
                 Cadena.AppendLine("")
-                Cadena.AppendLine(String.Format("		IF @ESTATUS = {0} BEGIN", 11))
+                Cadena.AppendLine(String.Format("		IF @ESTATUS = {0} BEGIN", CInt(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.RevisarRechazo)))
                 Cadena.AppendLine("			SET @EVENTO ='REVISAR RECHAZADO'")
                 Cadena.AppendLine("			IF ISNULL(@USUARIORECHAZO,'') <>'' BEGIN")
                 Cadena.AppendLine("				SET @INFO = 'RECHAZADO POR: '+@USUARIORECHAZO ")
@@ -646,7 +646,7 @@ Namespace DataLayer
                 Cadena.AppendLine("			INSERT INTO #TRACKING (EVENTO, USUARIO,FECHA,INFO, COMENTARIO, ESTACION ,GRUPO,DOCUMENTOID,SUPERVISOR)  VALUES (@EVENTO,@USUARIOFIRMANTE , @FECHAENTREGA  ,@INFO ,@COMENTARIORECHAZO ,@ESTACION ,@GRUPO,@DOCUMENTOID2,@SUPERVISOR)")
                 Cadena.AppendLine("		END")
                 Cadena.AppendLine("")
-                Cadena.AppendLine(String.Format("		IF @ESTATUS = {0} BEGIN", 12))
+                Cadena.AppendLine(String.Format("		IF @ESTATUS = {0} BEGIN", CInt(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.EnteradoRechazo)))
                 Cadena.AppendLine("			SET @EVENTO ='ENTERADO DE RECHAZADO'")
                 Cadena.AppendLine("			IF ISNULL(@USUARIORECHAZO,'') <>'' BEGIN")
                 Cadena.AppendLine("				SET @INFO = 'RECHAZADO POR: '+@USUARIORECHAZO ")
@@ -662,12 +662,12 @@ Namespace DataLayer
                 Cadena.AppendLine("			INSERT INTO #TRACKING (EVENTO, USUARIO,FECHA,INFO, COMENTARIO, ESTACION ,GRUPO,DOCUMENTOID,SUPERVISOR)  VALUES (@EVENTO,@USUARIOFIRMANTE , @FECHAVISTA,'','',@ESTACION ,@GRUPO,@DOCUMENTOID2,@SUPERVISOR)")
                 Cadena.AppendLine("		END")
                 Cadena.AppendLine("")
-                Cadena.AppendLine(String.Format("		IF ISNULL(@ESTATUS,0)={0} BEGIN", 14))
+                Cadena.AppendLine(String.Format("		IF ISNULL(@ESTATUS,0)={0} BEGIN", CInt(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.Finalizado)))
                 Cadena.AppendLine("			SET @EVENTO ='FINALIZADO'")
                 Cadena.AppendLine("			INSERT INTO #TRACKING (EVENTO, USUARIO,FECHA,INFO, COMENTARIO, ESTACION ,GRUPO,DOCUMENTOID,SUPERVISOR)  VALUES (@EVENTO,@USUARIOFIRMANTE , @FECHAENTREGA ,'','',@ESTACION ,@GRUPO,@DOCUMENTOID2,@SUPERVISOR)")
                 Cadena.AppendLine("		END")
                 Cadena.AppendLine("")
-                Cadena.AppendLine(String.Format("		IF ISNULL(@ESTATUS,0)={0} BEGIN", 15))
+                Cadena.AppendLine(String.Format("		IF ISNULL(@ESTATUS,0)={0} BEGIN", CInt(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.Escalado)))
                 Cadena.AppendLine("			SET @EVENTO ='ESCALADO'")
                 Cadena.AppendLine("			SET @INFO = 'ESCALADO A: '+ @ESCALADOA")
                 Cadena.AppendLine("			INSERT INTO #TRACKING (EVENTO, USUARIO,FECHA,INFO, COMENTARIO, ESTACION ,GRUPO,DOCUMENTOID,SUPERVISOR)  VALUES (@EVENTO,@USUARIOFIRMANTE , @FECHAESCALACION ,@INFO,'',@ESTACION ,@GRUPO,@DOCUMENTOID2,@SUPERVISOR)")

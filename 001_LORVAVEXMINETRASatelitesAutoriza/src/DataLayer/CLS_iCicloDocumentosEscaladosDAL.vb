@@ -278,8 +278,8 @@ Namespace DataLayer
                     If Campos.Length > 0 Then script.AppendLine(String.Format("{0},", Campos))
                     ' The CASE shows the Finalizado text for status 14 and the Escalado text for
                     ' status 15. Any other status yields an empty string.
-                    script.AppendLine(String.Format("case when t1.Estatus = {0} then '{1}'", 14, Funciones.StringEstatus(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.Finalizado)))
-                    script.AppendLine(String.Format("when t1.Estatus = {0} then '{1}'", 15, Funciones.StringEstatus(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.Escalado)))
+                    script.AppendLine(String.Format("case when t1.Estatus = {0} then '{1}'", CInt(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.Finalizado), Funciones.StringEstatus(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.Finalizado)))
+                    script.AppendLine(String.Format("when t1.Estatus = {0} then '{1}'", CInt(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.Escalado), Funciones.StringEstatus(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.Escalado)))
                     script.AppendLine("else '' end as Estatus,")
                     script.AppendLine(String.Format("t1.{0} , t1.{1},", "Visto", "FechaVista"))
                     ' A NULL Finalizado is reported as 0.
@@ -304,7 +304,7 @@ Namespace DataLayer
                         ' are listed.
                         script.AppendLine(String.Format("AND t1.Iniciales='{0}'  AND ISNULL(t1.ESTATUS,0)= {1} order by t1.NUM_DOC, t1.Estatus", If([GLOBAL].gUsuario.Iniciales, "").Replace("'", "''"), 15))
                     Else
-                        script.AppendLine(String.Format("AND ISNULL(t1.ESTATUS,0)= {0} order by t1.NUM_DOC, t1.Estatus", 15))
+                        script.AppendLine(String.Format("AND ISNULL(t1.ESTATUS,0)= {0} order by t1.NUM_DOC, t1.Estatus", CInt(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.Escalado)))
                     End If
                     DT = SqlHelper.ExecuteDatatable(script.ToString, Me.ConnectionString)
                     Return DT
@@ -417,8 +417,8 @@ Namespace DataLayer
                 script.AppendLine("IF ISNULL(@LISTACAMPOS,'')<>'' BEGIN")
                 script.AppendLine("	SET @SQL = @SQL + UPPER (@LISTACAMPOS +',')")
                 script.AppendLine("END")
-                script.AppendLine(String.Format("SET @SQL = @SQL + 'CASE WHEN T1.ESTATUS = {0} THEN ''{1}'''+ CHAR(13)", 14, Funciones.StringEstatus(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.Finalizado)))
-                script.AppendLine(String.Format("SET @SQL = @SQL + 'WHEN T1.ESTATUS = {0} THEN ''{1}'''+ CHAR(13)", 15, Funciones.StringEstatus(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.Escalado)))
+                script.AppendLine(String.Format("SET @SQL = @SQL + 'CASE WHEN T1.ESTATUS = {0} THEN ''{1}'''+ CHAR(13)", CInt(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.Finalizado), Funciones.StringEstatus(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.Finalizado)))
+                script.AppendLine(String.Format("SET @SQL = @SQL + 'WHEN T1.ESTATUS = {0} THEN ''{1}'''+ CHAR(13)", CInt(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.Escalado), Funciones.StringEstatus(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.Escalado)))
                 script.AppendLine("SET @SQL = @SQL + 'ELSE '''' END AS ESTATUS,'+ CHAR(13)")
                 script.AppendLine(String.Format("SET @SQL = @SQL + 'T1.{0} , T1.{1},'+ CHAR(13)", "Visto", "FechaVista"))
                 script.AppendLine(String.Format("SET @SQL = @SQL + 'T1.{0},'+ CHAR(13)", "FechaEscalacion"))
@@ -432,9 +432,9 @@ Namespace DataLayer
                 script.AppendLine("SET @SQL = @SQL + 'WHERE T1.NUM_DOC >0  AND T2.NUM_DOC >0 AND E.NUM_DOC  >0 AND G.NUM_DOC >0'+ CHAR(13)")
                 script.AppendLine("")
                 script.AppendLine("IF ISNULL(@SUPERVISOR,0)=0 BEGIN")
-                script.AppendLine(String.Format("	SET @SQL = @SQL + 'AND T1.INICIALES='''+REPLACE(@INICIALES,'''','''''')+'''  AND ISNULL(T1.ESTATUS,0)=  {0} ORDER BY T1.NUM_DOC, T1.ESTATUS'+ CHAR(13)", 15))
+                script.AppendLine(String.Format("	SET @SQL = @SQL + 'AND T1.INICIALES='''+REPLACE(@INICIALES,'''','''''')+'''  AND ISNULL(T1.ESTATUS,0)=  {0} ORDER BY T1.NUM_DOC, T1.ESTATUS'+ CHAR(13)", CInt(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.Escalado)))
                 script.AppendLine("END ELSE BEGIN")
-                script.AppendLine(String.Format("	SET @SQL = @SQL + 'AND ISNULL(T1.ESTATUS,0)= {0} ORDER BY T1.NUM_DOC, T1.ESTATUS'+ CHAR(13)", 15))
+                script.AppendLine(String.Format("	SET @SQL = @SQL + 'AND ISNULL(T1.ESTATUS,0)= {0} ORDER BY T1.NUM_DOC, T1.ESTATUS'+ CHAR(13)", CInt(EntityObjects.CLS_EnumInfo.EstatusDocumentoDigital.Escalado)))
                 script.AppendLine("END")
                 script.AppendLine("")
                 script.AppendLine("EXECUTE SP_EXECUTESQL @SQL")

@@ -246,7 +246,7 @@ Public Class CLS_iCicloDocumentosFinalizadosDAL
                 If Campos.Length > 0 Then sqlTexto.AppendLine(String.Format("{0},", Campos))
                 ' The filter below keeps only Estatus 14, so every returned row gets the status
                 ' text.
-                sqlTexto.AppendLine(String.Format("case when t1.Estatus = {0} then '{1}'", 14, objFunciones.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.Finalizado)))
+                sqlTexto.AppendLine(String.Format("case when t1.Estatus = {0} then '{1}'", CInt(CLS_EnumInfo.EstatusDocumentoDigital.Finalizado), objFunciones.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.Finalizado)))
                 sqlTexto.AppendLine("else '' end as Estatus,")
                 sqlTexto.AppendLine(String.Format("t1.{0} , t1.{1},", "Visto", "FechaVista"))
                 sqlTexto.AppendLine(String.Format("isnull(t1.{0},0) as {1}", "Finalizado", "Finalizado"))
@@ -267,7 +267,7 @@ Public Class CLS_iCicloDocumentosFinalizadosDAL
                     ' Single quotes are doubled so the value stays inside the literal.
                     sqlTexto.AppendLine(String.Format("AND t1.Iniciales='{0}'  AND ISNULL(t1.ESTATUS,0)= {1} order by t1.NUM_DOC, t1.Estatus", Replace(CStr(PROCNASA.GLOBAL.gUsuario.Iniciales), "'", "''"), 14))
                 Else
-                    sqlTexto.AppendLine(String.Format("AND ISNULL(t1.ESTATUS,0)= {0} order by t1.NUM_DOC, t1.Estatus", 14))
+                    sqlTexto.AppendLine(String.Format("AND ISNULL(t1.ESTATUS,0)= {0} order by t1.NUM_DOC, t1.Estatus", CInt(CLS_EnumInfo.EstatusDocumentoDigital.Finalizado)))
                 End If
                 Dim dt As DataTable = PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(sqlTexto.ToString, Me.ConnectionString)
                 Return dt
@@ -389,7 +389,7 @@ Public Class CLS_iCicloDocumentosFinalizadosDAL
             SQL.AppendLine("IF ISNULL(@LISTACAMPOS,'')<>'' BEGIN")
             SQL.AppendLine("	SET @SQL = @SQL + UPPER (@LISTACAMPOS +',')")
             SQL.AppendLine("END")
-            SQL.AppendLine(String.Format("SET @SQL = @SQL + 'CASE WHEN T1.ESTATUS = {0} THEN ''{1}'''+ CHAR(13)", 14, objFunciones.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.Finalizado)))
+            SQL.AppendLine(String.Format("SET @SQL = @SQL + 'CASE WHEN T1.ESTATUS = {0} THEN ''{1}'''+ CHAR(13)", CInt(CLS_EnumInfo.EstatusDocumentoDigital.Finalizado), objFunciones.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.Finalizado)))
             SQL.AppendLine("SET @SQL = @SQL + 'ELSE '''' END AS ESTATUS'+ CHAR(13)")
             SQL.AppendLine("SET @SQL = @SQL + 'FROM '+@BOOKNAME_FINALIZADOS+' T1 '+ CHAR(13)")
             SQL.AppendLine("SET @SQL = @SQL + 'LEFT OUTER JOIN #TMP TMP ON TMP.NUM_DOC = T1.NUM_DOC'+ CHAR(13)")
@@ -399,9 +399,9 @@ Public Class CLS_iCicloDocumentosFinalizadosDAL
             SQL.AppendLine("SET @SQL = @SQL + 'WHERE T1.NUM_DOC >0  AND T2.NUM_DOC >0 AND E.NUM_DOC  >0 AND G.NUM_DOC >0'+ CHAR(13)")
             SQL.AppendLine("")
             SQL.AppendLine("IF ISNULL(@SUPERVISOR,0)=0 BEGIN")
-            SQL.AppendLine(String.Format("	SET @SQL = @SQL + 'AND T1.INICIALES='''+REPLACE(@INICIALES,'''','''''')+'''  AND ISNULL(T1.ESTATUS,0)=  {0} ORDER BY T1.NUM_DOC, T1.ESTATUS'+ CHAR(13)", 14))
+            SQL.AppendLine(String.Format("	SET @SQL = @SQL + 'AND T1.INICIALES='''+REPLACE(@INICIALES,'''','''''')+'''  AND ISNULL(T1.ESTATUS,0)=  {0} ORDER BY T1.NUM_DOC, T1.ESTATUS'+ CHAR(13)", CInt(CLS_EnumInfo.EstatusDocumentoDigital.Finalizado)))
             SQL.AppendLine("END ELSE BEGIN")
-            SQL.AppendLine(String.Format("	SET @SQL = @SQL + 'AND ISNULL(T1.ESTATUS,0)=  {0}  ORDER BY T1.NUM_DOC, T1.ESTATUS'+ CHAR(13)", 14))
+            SQL.AppendLine(String.Format("	SET @SQL = @SQL + 'AND ISNULL(T1.ESTATUS,0)=  {0}  ORDER BY T1.NUM_DOC, T1.ESTATUS'+ CHAR(13)", CInt(CLS_EnumInfo.EstatusDocumentoDigital.Finalizado)))
             SQL.AppendLine("END")
             SQL.AppendLine("EXECUTE SP_EXECUTESQL @SQL")
             SQL.AppendLine("DROP TABLE #TMP")

@@ -467,15 +467,15 @@ Namespace DataLayer
 
                     If CamposDD.Length > 0 Then sbSql.AppendLine(String.Format("{0},", CamposDD))
 
-                    ' The numeric codes are written as literals next to the enum members and must
-                    ' stay in step with their values. Any other status shows as an empty string.
-                    sbSql.AppendLine(String.Format("case when t1.Estatus= {0} then '{1}'", 0, objFuncionesDAl.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.Pendiente)))
-                    sbSql.AppendLine(String.Format("when t1.Estatus = {0} then '{1}'", 1, objFuncionesDAl.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.EnProceso)))
-                    sbSql.AppendLine(String.Format("when t1.Estatus = {0} then '{1}'", 2, objFuncionesDAl.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.Firmado)))
-                    sbSql.AppendLine(String.Format("when t1.Estatus = {0} then '{1}'", 3, objFuncionesDAl.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.Cancelado)))
-                    sbSql.AppendLine(String.Format("when t1.Estatus = {0} then '{1}'", 4, objFuncionesDAl.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.RevisarFirma)))
-                    sbSql.AppendLine(String.Format("when t1.Estatus = {0} then '{1}'", 5, objFuncionesDAl.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.EnteradoFirma)))
-                    sbSql.AppendLine(String.Format("when t1.Estatus = {0} then '{1}'", 14, objFuncionesDAl.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.Finalizado)))
+                    ' Each code is paired with the text of its enum member. Any other status shows as
+                    ' an empty string.
+                    sbSql.AppendLine(String.Format("case when t1.Estatus= {0} then '{1}'", CInt(CLS_EnumInfo.EstatusDocumentoDigital.Pendiente), objFuncionesDAl.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.Pendiente)))
+                    sbSql.AppendLine(String.Format("when t1.Estatus = {0} then '{1}'", CInt(CLS_EnumInfo.EstatusDocumentoDigital.EnProceso), objFuncionesDAl.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.EnProceso)))
+                    sbSql.AppendLine(String.Format("when t1.Estatus = {0} then '{1}'", CInt(CLS_EnumInfo.EstatusDocumentoDigital.Firmado), objFuncionesDAl.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.Firmado)))
+                    sbSql.AppendLine(String.Format("when t1.Estatus = {0} then '{1}'", CInt(CLS_EnumInfo.EstatusDocumentoDigital.Cancelado), objFuncionesDAl.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.Cancelado)))
+                    sbSql.AppendLine(String.Format("when t1.Estatus = {0} then '{1}'", CInt(CLS_EnumInfo.EstatusDocumentoDigital.RevisarFirma), objFuncionesDAl.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.RevisarFirma)))
+                    sbSql.AppendLine(String.Format("when t1.Estatus = {0} then '{1}'", CInt(CLS_EnumInfo.EstatusDocumentoDigital.EnteradoFirma), objFuncionesDAl.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.EnteradoFirma)))
+                    sbSql.AppendLine(String.Format("when t1.Estatus = {0} then '{1}'", CInt(CLS_EnumInfo.EstatusDocumentoDigital.Finalizado), objFuncionesDAl.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.Finalizado)))
                     sbSql.AppendLine("else '' end as Estatus,")
 
                     sbSql.AppendLine(String.Format("t1.{0} , t1.{1},", _
@@ -714,10 +714,10 @@ Namespace DataLayer
                 ' Only codes 2, 4, 5 and 14 get captions here. The filter added at the end keeps
                 ' only status 2, so the other branches never show. The captions sit inside a
                 ' literal that is itself inside a literal, hence the doubled quotes.
-                sbSql.AppendLine(String.Format("SET @SQL = @SQL + 'CASE WHEN T1.ESTATUS = {0} THEN ''{1}'''+ CHAR(13)", 2, objFuncionesDAl.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.Firmado)))
-                sbSql.AppendLine(String.Format("SET @SQL = @SQL + 'WHEN T1.ESTATUS = {0} THEN ''{1}'''+ CHAR(13)", 4, objFuncionesDAl.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.RevisarFirma)))
-                sbSql.AppendLine(String.Format("SET @SQL = @SQL + 'WHEN T1.ESTATUS = {0} THEN ''{1}'''+ CHAR(13)", 5, objFuncionesDAl.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.EnteradoFirma)))
-                sbSql.AppendLine(String.Format("SET @SQL = @SQL + 'WHEN T1.ESTATUS = {0} THEN ''{1}'''+ CHAR(13)", 14, objFuncionesDAl.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.Finalizado)))
+                sbSql.AppendLine(String.Format("SET @SQL = @SQL + 'CASE WHEN T1.ESTATUS = {0} THEN ''{1}'''+ CHAR(13)", CInt(CLS_EnumInfo.EstatusDocumentoDigital.Firmado), objFuncionesDAl.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.Firmado)))
+                sbSql.AppendLine(String.Format("SET @SQL = @SQL + 'WHEN T1.ESTATUS = {0} THEN ''{1}'''+ CHAR(13)", CInt(CLS_EnumInfo.EstatusDocumentoDigital.RevisarFirma), objFuncionesDAl.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.RevisarFirma)))
+                sbSql.AppendLine(String.Format("SET @SQL = @SQL + 'WHEN T1.ESTATUS = {0} THEN ''{1}'''+ CHAR(13)", CInt(CLS_EnumInfo.EstatusDocumentoDigital.EnteradoFirma), objFuncionesDAl.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.EnteradoFirma)))
+                sbSql.AppendLine(String.Format("SET @SQL = @SQL + 'WHEN T1.ESTATUS = {0} THEN ''{1}'''+ CHAR(13)", CInt(CLS_EnumInfo.EstatusDocumentoDigital.Finalizado), objFuncionesDAl.StringEstatus(CLS_EnumInfo.EstatusDocumentoDigital.Finalizado)))
                 sbSql.AppendLine("SET @SQL = @SQL + 'ELSE '''' END AS ESTATUS,'+ CHAR(13)")
 
                 sbSql.AppendLine(String.Format("SET @SQL = @SQL + 'T1.{0} , T1.{1},'+ CHAR(13)", _
@@ -746,9 +746,9 @@ Namespace DataLayer
                 sbSql.AppendLine("IF ISNULL(@SUPERVISOR,0)=0 BEGIN")
                 ' @INICIALES is pasted into the dynamic text inside a quoted literal, with its
                 ' single quotes doubled. If it is NULL, @SQL becomes NULL and sp_executesql runs nothing.
-                sbSql.AppendLine(String.Format(vbTab & "SET @SQL = @SQL + 'AND T1.INICIALES='''+REPLACE(@INICIALES,'''','''''')+'''  AND ISNULL(T1.FINALIZADO,0)=0 AND ISNULL(T1.ESTATUS,0)= {0} ORDER BY T1.NUM_DOC, T1.ESTATUS'+ CHAR(13)", 2))
+                sbSql.AppendLine(String.Format(vbTab & "SET @SQL = @SQL + 'AND T1.INICIALES='''+REPLACE(@INICIALES,'''','''''')+'''  AND ISNULL(T1.FINALIZADO,0)=0 AND ISNULL(T1.ESTATUS,0)= {0} ORDER BY T1.NUM_DOC, T1.ESTATUS'+ CHAR(13)", CInt(CLS_EnumInfo.EstatusDocumentoDigital.Firmado)))
                 sbSql.AppendLine("END ELSE BEGIN")
-                sbSql.AppendLine(String.Format(vbTab & "SET @SQL = @SQL + 'AND ISNULL(T1.FINALIZADO,0)=0 AND ISNULL(T1.ESTATUS,0)= {0} ORDER BY T1.NUM_DOC, T1.ESTATUS'+ CHAR(13)", 2))
+                sbSql.AppendLine(String.Format(vbTab & "SET @SQL = @SQL + 'AND ISNULL(T1.FINALIZADO,0)=0 AND ISNULL(T1.ESTATUS,0)= {0} ORDER BY T1.NUM_DOC, T1.ESTATUS'+ CHAR(13)", CInt(CLS_EnumInfo.EstatusDocumentoDigital.Firmado)))
                 sbSql.AppendLine("END")
                 sbSql.AppendLine("")
                 sbSql.AppendLine("EXECUTE SP_EXECUTESQL @SQL")
