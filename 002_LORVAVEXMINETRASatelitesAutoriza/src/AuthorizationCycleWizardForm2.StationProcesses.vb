@@ -76,7 +76,7 @@ Partial Public Class AuthorizationCycleWizardForm2
                         Dim ClaveRegla As String = TryCast(TempGridCheckMarkReglas.GetSelectedRow(Cont), DataRowView)("Clave")
                         Dim ClaveEstacion As String = TryCast(TempGridCheckMarkReglas.GetSelectedRow(Cont), DataRowView)("ClaveEstacion")
                         ' NUM_DOC identifies the rule record for both ReglaBAL deletes.
-                        Dim OrdenEntrga As Int32 = TryCast(TempGridCheckMarkReglas.GetSelectedRow(Cont), DataRowView)("NUM_DOC")
+                        Dim IdRegla As Int32 = TryCast(TempGridCheckMarkReglas.GetSelectedRow(Cont), DataRowView)("NUM_DOC")
                         If ListReglasInfo IsNot Nothing Then
                             ' Removed rules are kept in ListReglasEliminadosInfo as well as being
                             ' dropped from ListReglasInfo.
@@ -85,8 +85,8 @@ Partial Public Class AuthorizationCycleWizardForm2
                         ' Each selected row is deleted through ReglaBAL inside the loop, before
                         ' the in-memory list is touched. The header and detail are deleted by the
                         ' row's NUM_DOC value.
-                        ReglaBAL.Delete(OrdenEntrga)
-                        ReglaBAL.DeleteDetail(OrdenEntrga)
+                        ReglaBAL.Delete(IdRegla)
+                        ReglaBAL.DeleteDetail(IdRegla)
                     Next
                     For Each liEliminado In ListReglasEliminadosInfo
                         ' The list removal matches on each removed rule's own station, for the

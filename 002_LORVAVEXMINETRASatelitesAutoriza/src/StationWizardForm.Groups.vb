@@ -288,8 +288,8 @@ Partial Public Class StationWizardForm
 
           ' Remaining groups of this station from that value on are numbered consecutively, in
           ' delivery order.
-          For Each Unknown In Me.ListGruposFirmantes.FindAll(Function(x) x.ClaveEstacion = Me.CodeTextEdit.EditValue And x.ClaveCiclo = ClaveCiclo And x.OrdenEntrega >= OrdenActualizar.OrdenEntrega).OrderBy(Function(x) x.OrdenEntrega).ToList()
-            Unknown.OrdenEntrega = contador
+          For Each GrupoRestante In Me.ListGruposFirmantes.FindAll(Function(x) x.ClaveEstacion = Me.CodeTextEdit.EditValue And x.ClaveCiclo = ClaveCiclo And x.OrdenEntrega >= OrdenActualizar.OrdenEntrega).OrderBy(Function(x) x.OrdenEntrega).ToList()
+            GrupoRestante.OrdenEntrega = contador
             contador = contador + 1
 
           Next

@@ -420,7 +420,7 @@ Namespace BusinessLayer
 
             Dim tFieldsCol As New CLS_Template_Field_Collection
 
-            Dim gtopPosition As Double = 0
+            Dim tabIndex As Double = 0
             For Each str As String In strList
 
                 Dim tField As New CLS_Template_Fields
@@ -430,7 +430,7 @@ Namespace BusinessLayer
                 tField.Coord_Y = CInt(data(1))
                 tField.FieldName = data(2)
                 tField.Description = data(3)
-                tField.TabIndex = CInt(gtopPosition)
+                tField.TabIndex = CInt(tabIndex)
 
                 ' A type not listed leaves FieldType unset. Only Numero reads the letter column.
                 Select Case data(4)
@@ -475,7 +475,7 @@ Namespace BusinessLayer
                 End If
 
                 tFieldsCol.Add(tField)
-                gtopPosition += 1
+                tabIndex += 1
 
             Next
 

@@ -309,7 +309,7 @@ Namespace BusinessLayer
 
 
             Dim collection As New CLS_Template_Field_Collection()
-            Dim a As Double = 0
+            Dim TabIndex As Double = 0
             For Each item As String In fields
                 Dim Template_Field As New CLS_Template_Fields
                 ' Fields are split on commas, so no value in these strings may contain a comma.
@@ -323,8 +323,8 @@ Namespace BusinessLayer
                 Template_Field.Coord_Y = CInt(templateAttributes(1))
                 Template_Field.FieldName = templateAttributes(2)
                 Template_Field.Description = templateAttributes(3)
-                ' The variable a rises by one per field, so TabIndex follows the list order.
-                Template_Field.TabIndex = CInt(a)
+                ' TabIndex rises by one per field, so it follows the list order.
+                Template_Field.TabIndex = CInt(TabIndex)
                 ' A type not listed leaves FieldType unset. Only Numero reads the letter at
                 ' position 5.
                 Select Case templateAttributes(4)
@@ -367,7 +367,7 @@ Namespace BusinessLayer
                     Template_Field.ActualizaChecka = True
                 End If
                 collection.Add(Template_Field)
-                a += 1
+                TabIndex += 1
             Next
 
             Return collection

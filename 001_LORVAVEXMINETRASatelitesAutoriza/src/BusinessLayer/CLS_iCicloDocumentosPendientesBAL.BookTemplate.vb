@@ -70,7 +70,7 @@ Namespace BusinessLayer
             _fieldList.Add(String.Format("{0},{1},{2},TransferidoAEstacion,Texto,,{3},{4},No,0,No,Si,No,No,,E,Estacion ala cual se transfirio el documento", 480, 300, "TransferidoAEstacion", 112, 50))
 
             Dim _tmp_collection As New CLS_Template_Field_Collection
-            Dim _id As Double = 0
+            Dim _tabIndex As Double = 0
             For Each _item As String In _fieldList
                 Dim _field As New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Template_Fields
                 ' Splitting on commas means no part may contain a comma. A comma before the
@@ -81,7 +81,7 @@ Namespace BusinessLayer
                 _field.Coord_Y = CInt(_temp(1))
                 _field.FieldName = _temp(2)
                 _field.Description = _temp(3)
-                _field.TabIndex = CInt(_id)
+                _field.TabIndex = CInt(_tabIndex)
                 _field.Documentation = _temp(16)
                 ' A type outside these six leaves FieldType unassigned. Only "Numero" reads the
                 ' letter in part 5.
@@ -123,7 +123,7 @@ Namespace BusinessLayer
                     _field.ActualizaChecka = True
                 End If
                 _tmp_collection.Add(_field)
-                _id += 1
+                _tabIndex += 1
             Next
             Return _tmp_collection
         End Function
