@@ -6,7 +6,7 @@ set -euo pipefail
 cd "$(dirname "$0")"
 PORT=14330
 mkdir -p .run/data
-dotnet build 002_LORVAVEXMINETRASatelitesAutoriza/src/LORVAVEXMINETRASatelitesAutoriza.vbproj -nologo -v q >/dev/null
+dotnet build LORVAVEX.MINETRA.Satelites.AutorizaNET.Forms/LORVAVEXMINETRASatelitesAutoriza.vbproj -nologo -v q >/dev/null
 dotnet build stubs/SqlServer/SqlServer.vbproj -nologo -v q >/dev/null
 dotnet build stubs/ServiceHost/ServiceHost.vbproj -nologo -v q >/dev/null
 if ! (exec 3<>/dev/tcp/127.0.0.1/$PORT) 2>/dev/null; then
@@ -16,5 +16,5 @@ if ! (exec 3<>/dev/tcp/127.0.0.1/$PORT) 2>/dev/null; then
 fi
 export MONO_IOMAP=all
 # The engine (stand-in for the module's Windows service) runs beside the program and stops when the program ends.
-exec 3> >(exec mono stubs/ServiceHost/bin/Debug/net48/ServiceHost.exe 002_LORVAVEXMINETRASatelitesAutoriza/src/bin/Debug/net48/AutorizaNET.exe.config >> .run/servicehost.log 2>&1)
-exec mono 002_LORVAVEXMINETRASatelitesAutoriza/src/bin/Debug/net48/AutorizaNET.exe "$@"
+exec 3> >(exec mono stubs/ServiceHost/bin/Debug/net48/ServiceHost.exe LORVAVEX.MINETRA.Satelites.AutorizaNET.Forms/bin/Debug/net48/AutorizaNET.exe.config >> .run/servicehost.log 2>&1)
+exec mono LORVAVEX.MINETRA.Satelites.AutorizaNET.Forms/bin/Debug/net48/AutorizaNET.exe "$@"

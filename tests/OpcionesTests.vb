@@ -34,7 +34,7 @@ Public Class OpcionesTests
         ' A scratch copy of the built program whose settings point at the fixture's database.
         Dim Folder As String = Path.Combine(Path.GetTempPath(), "autorizanet-chkauto-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Folder)
-        For Each Archivo In Directory.GetFiles(Path.Combine(SqlServerFixture.RepositoryRoot(), "002_LORVAVEXMINETRASatelitesAutoriza", "src", "bin", SqlServerFixture.Configuration(), "net48"))
+        For Each Archivo In Directory.GetFiles(Path.Combine(SqlServerFixture.RepositoryRoot(), "LORVAVEX.MINETRA.Satelites.AutorizaNET.Forms", "bin", SqlServerFixture.Configuration(), "net48"))
             File.Copy(Archivo, Path.Combine(Folder, Path.GetFileName(Archivo)))
         Next
         Dim Config As String = Path.Combine(Folder, "AutorizaNET.exe.config")
