@@ -232,6 +232,15 @@ Partial Class AuthorizationCycleWizardForm2
         End Try
     End Sub
     ''' <summary>
+    ''' Orders ListEstacionesInfo by OrdenEstacion in place, so the grid and the tree that hold this
+    ''' same list show the new order.
+    ''' </summary>
+    Private Sub OrdenarEstaciones()
+        Dim EstacionesOrdenadas As List(Of CLS_iCicloConfigEstacionesInfo) = ListEstacionesInfo.OrderBy(Function(x) x.OrdenEstacion).ToList()
+        ListEstacionesInfo.Clear()
+        ListEstacionesInfo.AddRange(EstacionesOrdenadas)
+    End Sub
+    ''' <summary>
     ''' Reads the focused station's key and order; with isClick True it first selects the first tree
     ''' node.
     ''' </summary>

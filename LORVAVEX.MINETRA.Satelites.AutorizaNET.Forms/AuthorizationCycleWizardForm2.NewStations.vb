@@ -116,9 +116,7 @@ Partial Public Class AuthorizationCycleWizardForm2
                     CreateGenericUser(TextEditClaveCiclo.EditValue, "EST-FIN", "G000_FIN", "U000_FIN")
                 End If
             End If
-            Dim ordenadas = ListEstacionesInfo.OrderBy(Function(x) x.OrdenEstacion).ToList()
-            ListEstacionesInfo.Clear()
-            ListEstacionesInfo.AddRange(ordenadas)
+            OrdenarEstaciones()
             GridControlEstaciones.RefreshDataSource()
 
         Catch ex As Exception
@@ -167,9 +165,7 @@ Partial Public Class AuthorizationCycleWizardForm2
                         auxObjectInfo.OrdenEstacion = maxOrden + 1
                         EstacionBAL.Save(auxObjectInfo)
                     End If
-                    Dim ordenadas = ListEstacionesInfo.OrderBy(Function(x) x.OrdenEstacion).ToList()
-                    ListEstacionesInfo.Clear()
-                    ListEstacionesInfo.AddRange(ordenadas)
+                    OrdenarEstaciones()
                     GridControlEstaciones.RefreshDataSource()
                 End If
 
@@ -200,9 +196,7 @@ Partial Public Class AuthorizationCycleWizardForm2
                                 auxObjectInfo.OrdenEstacion = maxOrden + 1
                                 EstacionBAL.Save(auxObjectInfo)
                             End If
-                            Dim ordenadas = ListEstacionesInfo.OrderBy(Function(x) x.OrdenEstacion).ToList()
-                            ListEstacionesInfo.Clear()
-                            ListEstacionesInfo.AddRange(ordenadas)
+                            OrdenarEstaciones()
                             GridControlEstaciones.RefreshDataSource()
                         End If
                     End If

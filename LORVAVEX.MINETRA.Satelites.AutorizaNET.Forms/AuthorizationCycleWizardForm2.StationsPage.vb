@@ -76,9 +76,7 @@ Partial Public Class AuthorizationCycleWizardForm2
 
                             For Each REstacion As CLS_iCicloConfigEstacionesInfo In ListEstacionesInfo
                                 If (REstacion.Clave = Form.NuevaEstacionInfo.Clave) Then
-                                    Dim EstacionesOrdenadas As List(Of CLS_iCicloConfigEstacionesInfo) = ListEstacionesInfo.OrderBy(Function(x) x.OrdenEstacion).ToList()
-                                    ListEstacionesInfo.Clear()
-                                    ListEstacionesInfo.AddRange(EstacionesOrdenadas)
+                                    OrdenarEstaciones()
                                     GridControlEstaciones.RefreshDataSource()
                                     GridViewEstaciones.ExpandAllGroups()
                                     Exit For
@@ -223,9 +221,7 @@ Partial Public Class AuthorizationCycleWizardForm2
     Private Sub WizardPageEstaciones_PageCommit(sender As Object, e As EventArgs) Handles WizardPageEstaciones.PageCommit
         Try
             If (ListEstacionesInfo IsNot Nothing AndAlso ListEstacionesInfo.Count > 0) Then
-                Dim EstacionesOrdenadas As List(Of CLS_iCicloConfigEstacionesInfo) = ListEstacionesInfo.OrderBy(Function(x) x.OrdenEstacion).ToList()
-                ListEstacionesInfo.Clear()
-                ListEstacionesInfo.AddRange(EstacionesOrdenadas)
+                OrdenarEstaciones()
                 ' The tree is bound to the same list instance as the stations grid, so edits made
                 ' on either side show in both.
                 TreeListEstaciones.DataSource = ListEstacionesInfo
