@@ -114,6 +114,55 @@ Public Class MotorTests
         Assert.Equal(1, Bitacora("MOTOR3", 2, CLS_EnumInfo.EstatusDocumentoDigital.EnteradoRechazo).Rows.Count)
     End Sub
 
+    Private Sub FirmarComo(Clave As String, DocumentoId As Integer, Iniciales As String)
+        Dim Fila As DataRow = Filas("iCicloDocumentosPendientes_" & Clave, String.Format("DocumentoId={0} AND Iniciales='{1}'", DocumentoId, Iniciales)).Rows(0)
+        Assert.True(Pendientes.ExecuteSignDocument(CStr(Fila("NUM_DOC")), Iniciales, "Visto bueno", Clave).Columns.Contains("OK"))
+    End Sub
+
+    <Fact>
+    Public Sub InAnOrderedStationTheFirstGroupOfTheNextOrderReceivesTheSignedDocument()
+        ' E1 follows order: JP's group first, then GE1B (ADM) and GE1C (RG), both at order 2.
+        CicloDemo.EnPrimeraEstacion("MOTOR7", Sub(Demo)
+                                                  SegundoGrupo(Demo)
+                                                  Demo.Grupos.Add(New CLS_iCicloConfigGruposFirmantesInfo With {.ClaveGrupo = "GE1C", .ClaveCiclo = Demo.Clave, .ClaveEstacion = "E1", .Nombre = "Grupo E1 C", .OrdenEntrega = 2})
+                                                  Demo.Usuarios.Add(New CLS_iCicloConfigUsuariosFirmantesInfo With {.ClaveGrupo = "GE1C", .ClaveCiclo = Demo.Clave, .ClaveEstacion = "E1", .Iniciales = "RG", .UsuarioGrupo = "RGARCIA", .OrdenEntregaInterno = 1})
+                                              End Sub)
+        Firmar("MOTOR7", 1, "JP")
+        Dim Siguiente As DataRow = Pendiente("MOTOR7", 1)
+        Assert.Equal("ADM", Siguiente("Iniciales"))
+        Assert.Equal("GE1B", Siguiente("ClaveGrupo"))
+        Assert.Equal(2, CInt(Siguiente("OrdenEntrega")))
+        Assert.Equal(1, Filas("iCicloDocumentosFirmados_MOTOR7", "DocumentoId=1 AND ClaveEstacion='E1'").Rows.Count)
+        Firmar("MOTOR7", 1, "ADM")
+        Assert.Equal("E2", Pendiente("MOTOR7", 1)("ClaveEstacion"))
+    End Sub
+
+    <Fact>
+    Public Sub AnUnorderedStationCountsEachDocumentsOwnSignaturesOnceAndMovesItAtTheMinimum()
+        ' E1 without order needs two signatures: GE1 (JP), GE1B (ADM) and GE1C (RG) at order 1, GE1D (ML) at order 2.
+        CicloDemo.EnPrimeraEstacion("MOTOR8", Sub(Demo)
+                                                  Demo.Estaciones(1).SeguirOrden = False
+                                                  Demo.Estaciones(1).FirmasMinimas = 2
+                                                  For Each Grupo In {New With {.Clave = "GE1B", .Orden = 1, .Iniciales = "ADM", .Login = "ADMIN"},
+                                                                     New With {.Clave = "GE1C", .Orden = 1, .Iniciales = "RG", .Login = "RGARCIA"},
+                                                                     New With {.Clave = "GE1D", .Orden = 2, .Iniciales = "ML", .Login = "MLOPEZ"}}
+                                                      Demo.Grupos.Add(New CLS_iCicloConfigGruposFirmantesInfo With {.ClaveGrupo = Grupo.Clave, .ClaveCiclo = Demo.Clave, .ClaveEstacion = "E1", .Nombre = Grupo.Clave, .OrdenEntrega = Grupo.Orden})
+                                                      Demo.Usuarios.Add(New CLS_iCicloConfigUsuariosFirmantesInfo With {.ClaveGrupo = Grupo.Clave, .ClaveCiclo = Demo.Clave, .ClaveEstacion = "E1", .Iniciales = Grupo.Iniciales, .UsuarioGrupo = Grupo.Login, .OrdenEntregaInterno = 1})
+                                                  Next
+                                              End Sub)
+        For Each Iniciales As String In {"JP", "ADM", "RG", "ML"}
+            FirmarComo("MOTOR8", 1, Iniciales)
+        Next
+        FirmarComo("MOTOR8", 2, "JP")
+        Pendientes.SignDocument()
+        ' Document 1 moves on with each of its four signatures saved once.
+        Assert.Equal(1, Filas("iCicloDocumentosPendientes_MOTOR8", "DocumentoId=1 AND ClaveEstacion='E2'").Rows.Count)
+        Assert.Equal({"ADM", "JP", "ML", "RG"}, Filas("iCicloDocumentosFirmados_MOTOR8", "DocumentoId=1 AND ClaveEstacion='E1'").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Iniciales"))).OrderBy(Function(i) i).ToArray())
+        ' Document 2 has one signature of two: it waits for the other groups.
+        Assert.Equal(0, Filas("iCicloDocumentosPendientes_MOTOR8", "DocumentoId=2 AND ClaveEstacion='E2'").Rows.Count)
+        Assert.Equal(3, Filas("iCicloDocumentosPendientes_MOTOR8", "DocumentoId=2 AND ClaveEstacion='E1' AND ISNULL(Firmado,0)=0").Rows.Count)
+    End Sub
+
     ''' <summary>E1 gets a second group (order 2, ADM) after JP's group, and a time limit of two days.</summary>
     Private Shared Sub SegundoGrupo(Demo As CicloDemo)
         Demo.Grupos.Add(New CLS_iCicloConfigGruposFirmantesInfo With {.ClaveGrupo = "GE1B", .ClaveCiclo = Demo.Clave, .ClaveEstacion = "E1", .Nombre = "Grupo E1 B", .OrdenEntrega = 2})
@@ -138,9 +187,18 @@ Public Class MotorTests
     <Fact>
     Public Sub DocumentLeftPastItsStationTimeIsEscalatedToTheNextGroup()
         CicloDemo.EnPrimeraEstacion("MOTOR5", AddressOf SegundoGrupo)
-        Dim Tabla As String = New CLS_MAESTRA().GetHeaderTableName("iCicloDocumentosPendientes_MOTOR5")
-        Call New CLS_FuncionesDAL().ExecuteDatatable(String.Format("UPDATE {0} SET FechaEntrega = @Fecha WHERE DocumentoId = 4", Tabla), {"@Fecha"}, {Date.Now.AddDays(-10)})
+        ' In MOTOR9 the second group has order 3, so no group follows JP's right after it.
+        CicloDemo.EnPrimeraEstacion("MOTOR9", Sub(Demo)
+                                                  SegundoGrupo(Demo)
+                                                  Demo.Grupos.Last().OrdenEntrega = 3
+                                              End Sub)
+        For Each Clave As String In {"MOTOR5", "MOTOR9"}
+            Dim Tabla As String = New CLS_MAESTRA().GetHeaderTableName("iCicloDocumentosPendientes_" & Clave)
+            Call New CLS_FuncionesDAL().ExecuteDatatable(String.Format("UPDATE {0} SET FechaEntrega = @Fecha WHERE DocumentoId = 4", Tabla), {"@Fecha"}, {Date.Now.AddDays(-10)})
+        Next
         Pendientes.ScaleSignDocument()
+        Assert.Equal("JP", Pendiente("MOTOR9", 4)("Iniciales"))
+        Assert.Equal(0, Filas("iCicloDocumentosEscalados_MOTOR9").Rows.Count)
         Dim Fila As DataRow = Pendiente("MOTOR5", 4)
         Assert.Equal("ADM", Fila("Iniciales"))
         Assert.Equal("GE1B", Fila("ClaveGrupo"))

@@ -89,27 +89,27 @@ Namespace BusinessLayer
                                                             ' group, and the last group in order keeps it.
                                                             If grpo.OrdenEntrega < ordenMaxStation Then
                                                                 'definimos quien es el usuario moderado y a quien se le envia el documento
+                                                                ' With no target group found, nothing is saved and the
+                                                                ' document stays where it is.
                                                                 If Not userFirmanteASend Is Nothing Then
-                                                                    ' Both initials stay empty when no target group is
-                                                                    ' found.
                                                                     iniciales = usuarios.FindAll(AddressOf grpo.FindUserLogin).FirstOrDefault.UsuarioGrupo
                                                                     iniAEnviar = usuarios.FindAll(AddressOf grpo.FindUserAutho).FirstOrDefault.Iniciales
-                                                                End If
-                                                                ' A missing escalation object skips the escalation
-                                                                ' record and its log entry, but the document is
-                                                                ' still moved below.
-                                                                Dim objEscalado As CLS_iCicloDocumentosEscaladosInfo = escaladosBal.ConvertToEntityObject(docPend, iniAEnviar)
-                                                                If Not objEscalado Is Nothing Then
-                                                                    escaladosBal.Save(objEscalado, nombreEscalados)
-                                                                    Dim bitacora As CLS_iCicloBitacoraInfo = escaladosBal.ConvertEscalationToBitacora(objEscalado)
-                                                                    bitacora.FechaAccion = objEscalado.FechaEscalacion
-                                                                    If Not bitacora Is Nothing Then
-                                                                        bitacora.Supervisor = False
-                                                                        bitacora.InfoDocumento = funciones.GenerateTitle2(bitacora.ClaveCicloEstacion, CInt(bitacora.BookId), CInt(bitacora.DocumentoId))
-                                                                        bitacorabal.Save(bitacora, nombreBitacora)
+                                                                    ' A missing escalation object skips the escalation
+                                                                    ' record and its log entry, but the document is
+                                                                    ' still moved below.
+                                                                    Dim objEscalado As CLS_iCicloDocumentosEscaladosInfo = escaladosBal.ConvertToEntityObject(docPend, iniAEnviar)
+                                                                    If Not objEscalado Is Nothing Then
+                                                                        escaladosBal.Save(objEscalado, nombreEscalados)
+                                                                        Dim bitacora As CLS_iCicloBitacoraInfo = escaladosBal.ConvertEscalationToBitacora(objEscalado)
+                                                                        bitacora.FechaAccion = objEscalado.FechaEscalacion
+                                                                        If Not bitacora Is Nothing Then
+                                                                            bitacora.Supervisor = False
+                                                                            bitacora.InfoDocumento = funciones.GenerateTitle2(bitacora.ClaveCicloEstacion, CInt(bitacora.BookId), CInt(bitacora.DocumentoId))
+                                                                            bitacorabal.Save(bitacora, nombreBitacora)
+                                                                        End If
                                                                     End If
+                                                                    pendiente = LoadNewPendiente2(docPend, iniAEnviar, CInt(userFirmanteASend.OrdenEntrega), iniciales, docPend.ClaveEstacion, userFirmanteASend.ClaveGrupo, EstatusDocumentoDigital.Pendiente)
                                                                 End If
-                                                                pendiente = LoadNewPendiente2(docPend, iniAEnviar, CInt(userFirmanteASend.OrdenEntrega), iniciales, docPend.ClaveEstacion, userFirmanteASend.ClaveGrupo, EstatusDocumentoDigital.Pendiente)
                                                             End If
                                                         Else
                                                             ' In unordered mode the document stays in its group

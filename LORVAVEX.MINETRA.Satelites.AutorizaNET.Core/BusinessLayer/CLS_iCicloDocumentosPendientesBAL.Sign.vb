@@ -133,7 +133,9 @@ Partial Public Class CLS_iCicloDocumentosPendientesBAL
 
                                             If oListPedientesAFirmar IsNot Nothing AndAlso oListPedientesAFirmar.Count > 0 Then
                                                 'obtenemos los grupos firmante de cada estacion
-                                                Dim ListGruposFirmantes = lstGroups.FindAll(Function(x) x.ClaveGrupo = group.ClaveGrupo AndAlso x.ClaveEstacion = stationF.Clave AndAlso x.ClaveCiclo = eCycle.Clave)
+                                                ' This is the first group at the next delivery order, the same
+                                                ' step the escalation takes (OrdenEntrega + 1).
+                                                Dim ListGruposFirmantes = lstGroups.FindAll(Function(x) x.OrdenEntrega = group.OrdenEntrega + 1 AndAlso x.ClaveEstacion = stationF.Clave AndAlso x.ClaveCiclo = eCycle.Clave).Take(1).ToList()
                                                 'obtenemos los usuarios de firma
                                                 Dim LstUserFirm = oUsersBAL.SigningUsersList(ListGruposFirmantes)
                                                 For Each PendienteAFirmar In oListPedientesAFirmar
@@ -141,12 +143,26 @@ Partial Public Class CLS_iCicloDocumentosPendientesBAL
                                                     strIniciales = ""
                                                     strUsuario = ""
                                                     ' A pending whose OrdenEntrega is below
-                                                    ' groupFirmante is signed. Then one new Pendiente
-                                                    ' record is written at the same station for each
-                                                    ' entry of the current group, and the original is
-                                                    ' deleted. Continue For skips routing, so the
-                                                    ' document does not leave this station in this pass.
+                                                    ' groupFirmante is signed once. Then a new
+                                                    ' Pendiente record is written at the same station
+                                                    ' for the first user of the next group, as
+                                                    ' AssignNewPending does for the first group, and the
+                                                    ' original is deleted. Continue For skips routing, so
+                                                    ' the document does not leave this station in this pass.
                                                     If PendienteAFirmar.OrdenEntrega < groupFirmante Then
+
+                                                        'Convert to Entity class
+                                                        eFirmado = oFirmadosBAL.ConvertToEntityObject(PendienteAFirmar, False, False, False)
+                                                        'Save register
+                                                        oFirmadosBAL.Save(eFirmado, strFirmadosName)
+                                                        'save in bitacora
+                                                        oInfoBitacora = oFirmadosBAL.ConvertSignToBitacora(eFirmado)
+                                                        oInfoBitacora.FechaAccion = eFirmado.FechaFirma
+                                                        oInfoBitacora.Supervisor = False
+                                                        oInfoBitacora.InfoDocumento = oFunctions.GenerateTitle2(oInfoBitacora.ClaveCicloEstacion, oInfoBitacora.BookId, oInfoBitacora.DocumentoId)
+                                                        If oInfoBitacora IsNot Nothing Then oBitacoraBAL.Save(oInfoBitacora, strBitacoraName)
+
+                                                        'Fin firmado
 
                                                         ' obtenemos el primer grupo firmante por cada estacion
                                                         For Each gof In ListGruposFirmantes.OrderBy(Function(x) x.OrdenEntrega)
@@ -154,21 +170,8 @@ Partial Public Class CLS_iCicloDocumentosPendientesBAL
                                                             NewCyStationPending = New CLS_iCicloDocumentosPendientesInfo
                                                             Dim ListNewPendiente As New List(Of CLS_iCicloDocumentosPendientesInfo)
                                                             'Seleccionamos las iniciales
-                                                            strIniciales = LstUserFirm.FindAll(Function(x) x.Iniciales = gof.Iniciales And x.ClaveGrupo = gof.ClaveGrupo).FirstOrDefault().Iniciales
-                                                            strUsuario = LstUserFirm.FindAll(Function(x) x.Iniciales = gof.Iniciales And x.ClaveGrupo = gof.ClaveGrupo).FirstOrDefault().UsuarioGrupo
-
-                                                            'Convert to Entity class
-                                                            eFirmado = oFirmadosBAL.ConvertToEntityObject(PendienteAFirmar, False, False, False)
-                                                            'Save register
-                                                            oFirmadosBAL.Save(eFirmado, strFirmadosName)
-                                                            'save in bitacora
-                                                            oInfoBitacora = oFirmadosBAL.ConvertSignToBitacora(eFirmado)
-                                                            oInfoBitacora.FechaAccion = eFirmado.FechaFirma
-                                                            oInfoBitacora.Supervisor = False
-                                                            oInfoBitacora.InfoDocumento = oFunctions.GenerateTitle2(oInfoBitacora.ClaveCicloEstacion, oInfoBitacora.BookId, oInfoBitacora.DocumentoId)
-                                                            If oInfoBitacora IsNot Nothing Then oBitacoraBAL.Save(oInfoBitacora, strBitacoraName)
-
-                                                            'Fin firmado
+                                                            strIniciales = LstUserFirm.FindAll(Function(x) x.ClaveGrupo = gof.ClaveGrupo).FirstOrDefault().Iniciales
+                                                            strUsuario = LstUserFirm.FindAll(Function(x) x.ClaveGrupo = gof.ClaveGrupo).FirstOrDefault().UsuarioGrupo
 
 
                                                             'inicio de envio a la siguiente estacion
@@ -185,12 +188,12 @@ Partial Public Class CLS_iCicloDocumentosPendientesBAL
                                                                 If oInfoBitacora IsNot Nothing Then oBitacoraBAL.Save(oInfoBitacora, strBitacoraName)
                                                             Next
 
-                                                            'delete record on iCicloDocumentoPendientes for sing on iCicloDocumentosFirmados
-                                                            oPendientesBAL.Delete2(PendienteAFirmar.Id, strPendientesName)
-
                                                             'fin de envio a la siguiente estacion
 
                                                         Next
+
+                                                        'delete record on iCicloDocumentoPendientes for sing on iCicloDocumentosFirmados
+                                                        oPendientesBAL.Delete2(PendienteAFirmar.Id, strPendientesName)
 
 
                                                         Continue For
@@ -483,10 +486,9 @@ Partial Public Class CLS_iCicloDocumentosPendientesBAL
                                         'sign existing
                                         If (oInfoPendiente IsNot Nothing AndAlso oInfoPendiente.Rows.Count > 0) Then
                                             Dim IsSecond As Boolean
-                                            ' counterPending is set to zero here, before the loop
-                                            ' over document rows starts.
-                                            counterPending = 0
                                             For Each rG As DataRow In oInfoPendiente.Rows
+                                                ' Each document counts its own signatures.
+                                                counterPending = 0
 
                                                 For Each rEG As DataRow In OrdenDeEntrega.Rows
                                                     ' IsSecond is reset for each delivery-order row.
@@ -629,6 +631,8 @@ Partial Public Class CLS_iCicloDocumentosPendientesBAL
                                                                                     If oInfoBitacora IsNot Nothing Then oBitacoraBAL.Save(oInfoBitacora, strBitacoraName)
 
                                                                                     oPendientesBAL.Delete2(ePendienteS.Id, strPendientesName)
+                                                                                    ' Signed here, so its own group's turn below does not sign it again.
+                                                                                    lstoListPendientes.RemoveAll(Function(x) x.Id = ePendienteS.Id)
                                                                                 Else
 
                                                                                     'validamos no firmado manc.
@@ -724,10 +728,9 @@ Partial Public Class CLS_iCicloDocumentosPendientesBAL
                                                     End If
                                                 Next ' next Orden de entrega
 
-                                                ' The document moves on only when the counter equals
-                                                ' SignMinimun exactly. The signing block above
-                                                ' triggers on greater-or-equal.
-                                                If SignMinimun = counterPending Then
+                                                ' The document moves on once the counter reaches
+                                                ' SignMinimun, as the signing block above does.
+                                                If counterPending >= SignMinimun Then
 
                                                     ' eP describes the document for routing. BookId and
                                                     ' DocumentoId come from the pending row, and the
