@@ -36,6 +36,8 @@ Public Class CLS_iCicloDocumentosAdjuntosDAL
         End Get
         Set(value As String)
             m_BookName = value
+            ' Reads and deletes that get no NewBookName use the book set here.
+            If Not String.IsNullOrEmpty(ConnectionString) Then HeaderTableName = MaestraDal.GetHeaderTableName(value)
         End Set
     End Property
 

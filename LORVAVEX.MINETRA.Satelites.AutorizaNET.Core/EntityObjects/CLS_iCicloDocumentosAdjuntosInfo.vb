@@ -19,7 +19,7 @@ Public Class CLS_iCicloDocumentosAdjuntosInfo
    ''' summing or ordering.
    ''' </summary>
    Private _FileSize As String
-   Private _FileData As Byte
+   Private _FileData As Byte()
 
    Public Class FieldNames
       ''' <summary>
@@ -123,12 +123,12 @@ Public Class CLS_iCicloDocumentosAdjuntosInfo
    End Property
 
 
-   Public Property FileData() As Byte
+   Public Property FileData() As Byte()
       Get
          Return _FileData
       End Get
 
-      Set(ByVal Value As Byte)
+      Set(ByVal Value As Byte())
          _FileData = Value
       End Set
 
