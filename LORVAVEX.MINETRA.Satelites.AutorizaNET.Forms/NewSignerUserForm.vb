@@ -408,9 +408,9 @@ Public Class NewSignerUserForm
     ''' <summary>
     ''' Returns True when the user is already listed, adding Nombre on its own line to
     ''' UsuariosExistentes. Otherwise it returns False and may raise Orden1 or Orden2 to the next
-    ''' free order. While ListaUsuariosTMPInfo is empty, it checks the saved entries in
-    ''' ListaUsuariosInfo for this group, station and cycle. Once ListaUsuariosTMPInfo holds
-    ''' entries, only those are checked, matched by initials and group.
+    ''' free order. It checks the saved entries in ListaUsuariosInfo for this group, station and
+    ''' cycle. Once ListaUsuariosTMPInfo holds entries, it also checks those, matched by initials
+    ''' and group.
     ''' </summary>
     Private Function ValidarUsuario(Iniciales As String, Nombre As String, ClaveG As String, ClaveEstacion As String, ClaveCiclo As String, ByRef UsuariosExistentes As String, ByRef Orden1 As Integer, ByRef Orden2 As Integer) As Boolean
         Try
@@ -436,6 +436,7 @@ Public Class NewSignerUserForm
                 End If
             ElseIf ListaUsuariosTMPInfo IsNot Nothing AndAlso ListaUsuariosTMPInfo.Count > 0 Then
                 Dim ListaTEMP As List(Of CLS_iCicloConfigUsuariosFirmantesInfo) = ListaUsuariosTMPInfo.FindAll(Function(x) x.Iniciales = Iniciales And x.ClaveGrupo = ClaveG)
+                ListaTEMP.AddRange(ListaUsuariosInfo.FindAll(Function(x) x.Iniciales = Iniciales And x.ClaveGrupo = ClaveG And x.ClaveEstacion = ClaveEstacion And x.ClaveCiclo = ClaveCiclo))
                 If ListaTEMP IsNot Nothing AndAlso ListaTEMP.Count > 0 Then
                     If String.IsNullOrEmpty(UsuariosExistentes) Then
                         UsuariosExistentes = String.Format("{0}", Nombre)

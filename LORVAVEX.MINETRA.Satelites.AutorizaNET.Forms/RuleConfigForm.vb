@@ -38,8 +38,7 @@ Public Class RuleConfigForm
     ''' </summary>
     Dim IdDet As Integer = 0
     ''' <summary>
-    ''' Always holds the id of the row most recently added. Accept, Cancel and the key checks act on
-    ''' that row only.
+    ''' Always holds the id of the row most recently added. Accept and Cancel act on that row only.
     ''' </summary>
     Dim IdDetTMP As Integer = 0
     Dim Field As New CoreFoundation.eBook.BusinessLayer.CLS_Template_Fields
@@ -589,7 +588,7 @@ Public Class RuleConfigForm
                     view.SetColumnError(view.Columns("Clave"), "Tamaño minimo 6 caracteres")
                 ElseIf Char.IsDigit(Mid(ClaveDet, 1, 1)) Or Mid(ClaveDet, 1, 1) = "_" Then 'la primer letra es digito
                     view.SetColumnError(view.Columns("Clave"), "La clave debe Iniciar con letra")
-                ElseIf Not ValidateDetailKey(ClaveDet, TextEditClave.EditValue) Or Not ReglasBAL.ValidateDetailKey(TextEditClave.EditValue, ClaveDet, ClaveEstacion, ClaveCiclo) Then
+                ElseIf Not ValidateDetailKey(ClaveDet, TextEditClave.EditValue, cicloDetInfo.IdDET) Or Not ReglasBAL.ValidateDetailKey(TextEditClave.EditValue, ClaveDet, ClaveEstacion, ClaveCiclo) Then
                     view.SetColumnError(view.Columns("Clave"), "Clave ya esta siendo usada")
                 Else
                     view.SetColumnError(view.Columns("Clave"), "")
@@ -627,8 +626,8 @@ Public Class RuleConfigForm
     Private Sub BarButtonItemCancelar_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles BarButtonItemCancelar.ItemClick
         If (MessageBox.Show("Desea cancelar, se perderan los cambios realizados?", "Información", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes) Then
             ' For a new rule, the stored rule and its details are deleted by NuevaRegla.Id before
-            ' closing.
-            If AccionCiclo = CLS_EnumInfo.AccionesCiclo.Nuevo Then
+            ' closing. With no detail row added yet, there is no rule to delete.
+            If AccionCiclo = CLS_EnumInfo.AccionesCiclo.Nuevo AndAlso NuevaRegla IsNot Nothing Then
                 ReglasBAL.Delete(NuevaRegla.Id)
                 ReglasBAL.DeleteDetail(NuevaRegla.Id)
             End If
@@ -715,9 +714,9 @@ Public Class RuleConfigForm
                     Return False
                 End If
 
-                ' The logical operator may be empty only on row -1, the first row added in this
-                ' form. Every later row must join the previous one with an operator.
-                If String.IsNullOrEmpty(operador) And Not IdDetTMP = -1 Then
+                ' The logical operator may be empty only on the rule's first detail row. Every
+                ' later row must join the previous one with an operator.
+                If String.IsNullOrEmpty(operador) And Not NuevaRegla.Detalle.IndexOf(det) = 0 Then
                     MessageBox.Show("No se ha seleccionado un operador.", "Validar", MessageBoxButtons.OK)
                     Return False
                 End If
@@ -744,12 +743,12 @@ Public Class RuleConfigForm
 
     ''' <summary>
     ''' Returns False when another row of the same rule already uses ClaveDet. The row being edited
-    ''' is not counted.
+    ''' (IdDetalle) is not counted.
     ''' </summary>
-    Private Function ValidateDetailKey(ClaveDet As String, ClaveRegla As String) As Boolean
+    Private Function ValidateDetailKey(ClaveDet As String, ClaveRegla As String, IdDetalle As Integer) As Boolean
         Try
             If Not NuevaRegla.Detalle Is Nothing AndAlso NuevaRegla.Detalle.Count > 0 Then
-                Dim det As List(Of CLS_iCicloReglasDETInfo) = NuevaRegla.Detalle.FindAll(Function(x) x.ClaveFiltro = ClaveDet And x.ClaveRegla = ClaveRegla And x.IdDET <> IdDetTMP)
+                Dim det As List(Of CLS_iCicloReglasDETInfo) = NuevaRegla.Detalle.FindAll(Function(x) x.ClaveFiltro = ClaveDet And x.ClaveRegla = ClaveRegla And x.IdDET <> IdDetalle)
                 If Not det Is Nothing AndAlso det.Count > 0 Then
                     Return False
                 End If

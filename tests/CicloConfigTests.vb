@@ -114,6 +114,60 @@ Public Class CicloConfigTests
         Dim Flechas = Diagrama.Items.OfType(Of DevExpress.XtraDiagram.DiagramConnector)().ToList()
         Assert.True(Flechas.Where(Function(f) f.Content = "").Count() >= 3)
         Assert.Single(Flechas, Function(f) f.Content = "Importe < 10000")
+        ' With diagramado.txt beside the program, arrows join the rectangles: E1, set to go on to EST-FIN, leaves from its own.
+        Dim Cambio As New CicloDemo("CONF8")
+        Cambio.Estaciones(1).CambiarOrden = True
+        Cambio.Estaciones(1).SiguienteEstacion = "EST-FIN"
+        Assert.Equal(Ok, Cambio.Guardar())
+        Dim Archivo As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "diagramado.txt")
+        IO.File.WriteAllText(Archivo, "")
+        Try
+            Dim Uniones = LORVAVEX.MINETRA.Satelites.AutorizaNET.MOD_General.GetDiagram("CONF8", "Compras CONF8").Items.OfType(Of DevExpress.XtraDiagram.DiagramConnector)()
+            Assert.Contains(Uniones, Function(f) f.BeginItem.Content = "Estación E1" AndAlso f.EndItem.Content = "Estación EST-FIN")
+        Finally
+            IO.File.Delete(Archivo)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RuleDialogChecksEachRowsKeyAndOperator()
+        Dim Demo As CicloDemo = Guardado("CONF9")
+        ' The saved rule opened to change it: its row keeps a key of its own, and a row added after it needs an operator.
+        Dim Regla As CLS_iCicloReglasInfo = Demo.Reglas(0)
+        Regla.Detalle(0).IdDET = 1
+        Using Cambio As New RuleConfigForm With {.AccionCiclo = CLS_EnumInfo.AccionesCiclo.Actualizar, .NuevaRegla = Regla, .ClaveCiclo = "CONF9", .ClaveEstacion = "E1", .BookName = "OrdenesCompra", .ListaEstacionesInfo = Demo.Estaciones}
+            Cambio.Show()
+            Dim Clave As Integer = Cambio.GridControlDET.Columns.Cast(Of DataGridViewColumn)().First(Function(c) TypeOf c.Tag Is DevExpress.XtraGrid.Columns.GridColumn AndAlso CType(c.Tag, DevExpress.XtraGrid.Columns.GridColumn).FieldName = "ClaveFiltro").Index
+            Cambio.GridViewDET.FocusedRowHandle = 0
+            Cambio.GridControlDET.Rows(0).Cells(Clave).Value = "FMONTO1"
+            Assert.Equal("FMONTO1", Regla.Detalle(0).ClaveFiltro)
+            Assert.False(Cambio.GridViewDET.HasColumnErrors)
+            Cambio.LookUpEditEstaciones.EditValue = "EST-FIN"
+            Cambio.SimpleButtonNuevo.PerformClick()
+            With Regla.Detalle(1)
+                .ClaveFiltro = "FPROVEE" : .dbFieldName = "Proveedor" : .dbDescFieldName = "Proveedor" : .dbFieldNameType = "Texto"
+                .OperadorComparacion = "Igual a" : .DefaultValue = "Aceros del Norte"
+            End With
+            Using Watcher As New DialogWatcher()
+                Cambio.SimpleButtonAceptar.PerformClick()
+                Assert.Contains(Watcher.Seen, Function(s) s.Contains("No se ha seleccionado un operador."))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SignerDialogRefusesAUserTheGroupAlreadyHas()
+        Dim Guardados As New List(Of CLS_iCicloConfigUsuariosFirmantesInfo) From {
+            New CLS_iCicloConfigUsuariosFirmantesInfo With {.ClaveCiclo = "CONF10", .ClaveEstacion = "E1", .ClaveGrupo = "GE1", .Iniciales = "JP", .UsuarioGrupo = "JPEREZ", .OrdenEntregaInterno = 1}}
+        Using Dialogo As New NewSignerUserForm With {.ClaveCiclo = "CONF10", .ClaveEstacion = "E1", .ClaveGrupo = "GE1", .SeguirOrden = CLS_EnumInfo.SeguirOrden.NO, .ListaUsuariosInfo = Guardados}
+            Dialogo.Show()
+            Using Watcher As New DialogWatcher()
+                Dialogo.CodeLookUpEdit.EditValue = "ML"
+                Dialogo.CodeLookUpEdit.EditValue = "JP"
+                Assert.Contains(Watcher.Seen, Function(s) s.Contains("El usuario JPEREZ ya pertenece"))
+            End Using
+            Assert.Equal({"ML"}, Dialogo.ListaUsuariosTMPInfo.Select(Function(u) u.Iniciales).ToArray())
+        End Using
     End Sub
 
     <Fact>

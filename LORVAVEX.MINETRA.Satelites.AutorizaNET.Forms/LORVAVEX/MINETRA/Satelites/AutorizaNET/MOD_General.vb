@@ -110,6 +110,8 @@ Module MOD_General
                 ' stores "150,50" and the second stores "400,50". A duplicate Clave makes Add
                 ' throw.
                 DictionaryEstacionLocation.Add(Station.Clave, $"{x_Location + 100},{y_Location}")
+                ' Each key maps to the index its rectangle takes in Items, for the arrows below.
+                DictionaryEstacionItem.Add(Station.Clave, DiagramControl1.Items.Count)
                 Create_RectangleItem(Station.Nombre, x_Location, y_Location, Item_Width, Item_Height, estilo(stilo))
             Next
 
@@ -124,8 +126,7 @@ Module MOD_General
 
 
             ' Rectangles were added first, so Items indexes 0 to n-1 are the stations and the
-            ' arrows appended later do not shift them. Each key maps to the rectangle index used
-            ' by the arrow code below.
+            ' arrows appended later do not shift them.
             For Each ItemEstacion As CLS_iCicloConfigEstacionesInfo In ListEstacionesInfo.FindAll(Function(x) x.CambiarOrden = False).OrderBy(Function(x) x.OrdenEstacion)
                 If Origen <> 0 And Origen < ListEstacionesInfo.Count Then
                     'Create Flechas "entre cada estacion"
@@ -134,7 +135,6 @@ Module MOD_General
                     End If
 
                 End If
-                DictionaryEstacionItem.Add(ItemEstacion.Clave, Origen)
                 Origen = Origen + 1
             Next
 
