@@ -206,4 +206,20 @@ Public Class MotorTests
         Assert.Equal(1, Filas("iCicloDocumentosEscalados_MOTOR5", "DocumentoId=4").Rows.Count)
         Assert.Equal(1, Bitacora("MOTOR5", 4, CLS_EnumInfo.EstatusDocumentoDigital.Escalado).Rows.Count)
     End Sub
+
+    <Fact>
+    Public Sub InAnUnorderedStationALateDocumentPassesToTheGroupsNextUserEachTime()
+        ' E1 without order, two days to sign; its group has JP, ML and RG in that order.
+        CicloDemo.EnPrimeraEstacion("MOTOR10", Sub(Demo)
+                                                   Demo.Estaciones(1).SeguirOrden = False
+                                                   Demo.Estaciones(1).TiempoLimite = 2
+                                                   Demo.Usuarios.Add(New CLS_iCicloConfigUsuariosFirmantesInfo With {.ClaveGrupo = "GE1", .ClaveCiclo = Demo.Clave, .ClaveEstacion = "E1", .Iniciales = "RG", .UsuarioGrupo = "RGARCIA", .OrdenEntregaInterno = 3})
+                                               End Sub)
+        Dim Tabla As String = New CLS_MAESTRA().GetHeaderTableName("iCicloDocumentosPendientes_MOTOR10")
+        For Each Siguiente As String In {"ML", "RG"}
+            Call New CLS_FuncionesDAL().ExecuteDatatable(String.Format("UPDATE {0} SET FechaEntrega = @Fecha WHERE DocumentoId = 4", Tabla), {"@Fecha"}, {Date.Now.AddDays(-10)})
+            Pendientes.ScaleSignDocument()
+            Assert.Equal(Siguiente, Pendiente("MOTOR10", 4)("Iniciales"))
+        Next
+    End Sub
 End Class

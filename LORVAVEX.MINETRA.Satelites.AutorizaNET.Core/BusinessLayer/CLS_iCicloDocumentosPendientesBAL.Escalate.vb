@@ -117,6 +117,8 @@ Namespace BusinessLayer
                                                             ' already at the group's highest internal order
                                                             ' keeps it.
                                                             Dim maxOrden As Integer = usuarios.FindAll(AddressOf grpo.FindUserLast).OrderByDescending(Function(x) x.OrdenEntregaInterno).FirstOrDefault.OrdenEntregaInterno
+                                                            ' The user in turn is the one who holds this document.
+                                                            grpo.Iniciales = docPend.Iniciales
                                                             Dim usFirLogin As CLS_iCicloConfigUsuariosFirmantesInfo = usuarios.FindAll(AddressOf grpo.FindUseFirm).FirstOrDefault
                                                             If usFirLogin.OrdenEntregaInterno < maxOrden Then
                                                                 Dim usFirLastStep As CLS_iCicloConfigUsuariosFirmantesInfo = usuarios.FindAll(AddressOf grpo.FindUserForLastStep).FirstOrDefault
