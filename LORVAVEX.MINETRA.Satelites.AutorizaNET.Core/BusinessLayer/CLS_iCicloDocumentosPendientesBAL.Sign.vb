@@ -133,9 +133,9 @@ Partial Public Class CLS_iCicloDocumentosPendientesBAL
 
                                             If oListPedientesAFirmar IsNot Nothing AndAlso oListPedientesAFirmar.Count > 0 Then
                                                 'obtenemos los grupos firmante de cada estacion
-                                                ' This is the first group at the next delivery order, the same
-                                                ' step the escalation takes (OrdenEntrega + 1).
-                                                Dim ListGruposFirmantes = lstGroups.FindAll(Function(x) x.OrdenEntrega = group.OrdenEntrega + 1 AndAlso x.ClaveEstacion = stationF.Clave AndAlso x.ClaveCiclo = eCycle.Clave).Take(1).ToList()
+                                                ' This is the first group at the next delivery order, found as the
+                                                ' escalation finds it (ExistOnMoved: OrdenEntrega + 1).
+                                                Dim ListGruposFirmantes = lstGroups.FindAll(AddressOf group.ExistOnMoved).Take(1).ToList()
                                                 'obtenemos los usuarios de firma
                                                 Dim LstUserFirm = oUsersBAL.SigningUsersList(ListGruposFirmantes)
                                                 For Each PendienteAFirmar In oListPedientesAFirmar
